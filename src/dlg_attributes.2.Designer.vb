@@ -1,0 +1,57 @@
+Partial Class dlg_attributes
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents pnl_main As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents btn_cancel As System.Windows.Forms.Button
+    Friend WithEvents box As System.Windows.Forms.TextBox
+    Friend WithEvents att As System.Windows.Forms.ListView
+    Friend WithEvents column_attr As System.Windows.Forms.ColumnHeader
+    Friend WithEvents column_value As System.Windows.Forms.ColumnHeader
+    Friend WithEvents column_type As System.Windows.Forms.ColumnHeader
+    Friend WithEvents column_size As System.Windows.Forms.ColumnHeader
+    Friend WithEvents column_op_idx As System.Windows.Forms.ColumnHeader
+    Friend WithEvents pnl_bottom As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents column_must As System.Windows.Forms.ColumnHeader
+    Friend WithEvents txt_edit As System.Windows.Forms.TextBox
+    Friend WithEvents ctx_att As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents ctx_att_quick As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ctx_att_cpy_name As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ctx_att_copy_value As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ctx_att_sep2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ctx_att_hex As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ctx_att_multi As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ctx_att_edit As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents column_single As System.Windows.Forms.ColumnHeader
+    Friend WithEvents column_ro As System.Windows.Forms.ColumnHeader
+    Friend WithEvents stp_bottom As System.Windows.Forms.StatusStrip
+    Friend WithEvents lbl_status As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents lbl As System.Windows.Forms.Label
+    Friend WithEvents ctx_att_sep1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ctx_att_sep3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ctx_add_member As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ctx_remove As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btn_ok As System.Windows.Forms.Button
+    Friend WithEvents lbl_objclass As System.Windows.Forms.Label
+    Friend WithEvents cmb_class As System.Windows.Forms.ComboBox
+    Friend WithEvents pnl_rdn As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents lbl_objname As System.Windows.Forms.Label
+    Friend WithEvents pnl_objclass As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents txt_rdn As System.Windows.Forms.TextBox
+    Friend WithEvents timer_objectclass As System.Windows.Forms.Timer
+    Friend WithEvents ctx_add_attribute As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tool As System.Windows.Forms.ToolStrip
+    Friend WithEvents btn_filled As System.Windows.Forms.ToolStripButton
+    Friend WithEvents btn_add_attribute As System.Windows.Forms.ToolStripButton
+    Friend WithEvents btn_add_member As System.Windows.Forms.ToolStripButton
+    Friend WithEvents btn_att_remove As System.Windows.Forms.ToolStripButton
+    Friend WithEvents btn_novdns As System.Windows.Forms.ToolStripButton
+    Friend WithEvents btn_hex As System.Windows.Forms.ToolStripButton
+    Friend WithEvents btn_multi As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ctx_att_filled As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btn_friendly As System.Windows.Forms.ToolStripButton
+    Friend WithEvents lst_multi As System.Windows.Forms.ListView
+    Friend WithEvents clm_dn As System.Windows.Forms.ColumnHeader
+    Friend WithEvents lbl_dummy As System.Windows.Forms.Label
+    Friend WithEvents ctx_erase_multi As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents img_att As System.Windows.Forms.ImageList
+End Class

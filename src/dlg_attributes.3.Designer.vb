@@ -1,0 +1,4 @@
+Partial Class dlg_attributes
+    Inherits System.Windows.Forms.Form
+
+End Class

@@ -1,0 +1,49 @@
+Partial Class dlg_filterfac_edit
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents chk_userAccountControl_pwdnotexpire As System.Windows.Forms.CheckBox
+    Friend WithEvents chk_userAccountControl_trust As System.Windows.Forms.CheckBox
+    Friend WithEvents chk_userAccountControl_pwdexpired As System.Windows.Forms.CheckBox
+    Friend WithEvents chk_userAccountControl_nopreauth As System.Windows.Forms.CheckBox
+    Friend WithEvents chk_userAccountControl_notdelegated As System.Windows.Forms.CheckBox
+    Friend WithEvents chk_userAccountControl_mns As System.Windows.Forms.CheckBox
+    Friend WithEvents chk_userAccountControl_ws As System.Windows.Forms.CheckBox
+    Friend WithEvents chk_userAccountControl_pwdreversible As System.Windows.Forms.CheckBox
+    Friend WithEvents chk_userAccountControl_pwdcantchange As System.Windows.Forms.CheckBox
+    Friend WithEvents chk_userAccountControl_pwdnotrquired As System.Windows.Forms.CheckBox
+    Friend WithEvents chk_userAccountControl_lockout As System.Windows.Forms.CheckBox
+    Friend WithEvents chk_userAccountControl_homedir As System.Windows.Forms.CheckBox
+    Friend WithEvents chk_userAccountControl_normal As System.Windows.Forms.CheckBox
+    Friend WithEvents chk_userAccountControl_disabled As System.Windows.Forms.CheckBox
+    Friend WithEvents chk_userAccountControl_script As System.Windows.Forms.CheckBox
+    Friend WithEvents rdb_useraccountcontrol_value As System.Windows.Forms.RadioButton
+    Friend WithEvents editADgroupType As System.Windows.Forms.Panel
+    Friend WithEvents rdb_groupType_or As System.Windows.Forms.RadioButton
+    Friend WithEvents chk_groupType_system As System.Windows.Forms.CheckBox
+    Friend WithEvents rdb_groupType_and As System.Windows.Forms.RadioButton
+    Friend WithEvents grp_groupType_type As System.Windows.Forms.GroupBox
+    Friend WithEvents chk_groupType_security As System.Windows.Forms.CheckBox
+    Friend WithEvents rdb_groupType_value As System.Windows.Forms.RadioButton
+    Friend WithEvents grp_groupType_scope As System.Windows.Forms.GroupBox
+    Friend WithEvents chk_groupType_auth_query As System.Windows.Forms.CheckBox
+    Friend WithEvents chk_groupType_auth_basic As System.Windows.Forms.CheckBox
+    Friend WithEvents chk_groupType_domlocal As System.Windows.Forms.CheckBox
+    Friend WithEvents chk_groupType_global As System.Windows.Forms.CheckBox
+    Friend WithEvents chk_groupType_universal As System.Windows.Forms.CheckBox
+    Friend WithEvents sep_groupType As System.Windows.Forms.GroupBox
+    Friend WithEvents editADsamAccountType As System.Windows.Forms.Panel
+    Friend WithEvents rdb_samAccountType_appquery As System.Windows.Forms.RadioButton
+    Friend WithEvents rdb_samAccountType_aliasnonecure As System.Windows.Forms.RadioButton
+    Friend WithEvents rdb_samAccountType_alias As System.Windows.Forms.RadioButton
+    Friend WithEvents rdb_samAccountType_appbasic As System.Windows.Forms.RadioButton
+    Friend WithEvents rdb_samAccountType_trust As System.Windows.Forms.RadioButton
+    Friend WithEvents rdb_samAccountType_machine As System.Windows.Forms.RadioButton
+    Friend WithEvents rdb_samAccountType_groupnonsecure As System.Windows.Forms.RadioButton
+    Friend WithEvents rdb_samAccountType_user As System.Windows.Forms.RadioButton
+    Friend WithEvents rdb_samAccountType_group As System.Windows.Forms.RadioButton
+    Friend WithEvents lbl_groupType_distribution As System.Windows.Forms.Label
+    Friend WithEvents editADsystemFlags As System.Windows.Forms.Panel
+    Friend WithEvents lbl_systemflags_rdn As System.Windows.Forms.Label
+    Friend WithEvents lbl_systemflags_operational As System.Windows.Forms.Label
+    Friend WithEvents lbl_systemflags_constructed2 As System.Windows.Forms.Label
+End Class

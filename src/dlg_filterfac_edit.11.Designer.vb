@@ -1,0 +1,54 @@
+Partial Class dlg_filterfac_edit
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents chk_systemflags_rdn As System.Windows.Forms.CheckBox
+    Friend WithEvents chk_systemflags_operational As System.Windows.Forms.CheckBox
+    Friend WithEvents lbl_systemflags_constructed3 As System.Windows.Forms.Label
+    Friend WithEvents lbl_systemflags_cfgrename As System.Windows.Forms.Label
+    Friend WithEvents chk_systemflags_cfgrename As System.Windows.Forms.CheckBox
+    Friend WithEvents lbl_systemflags_cfgmove As System.Windows.Forms.Label
+    Friend WithEvents chk_systemflags_cfgmove As System.Windows.Forms.CheckBox
+    Friend WithEvents lbl_systemflags_cfgmoverest As System.Windows.Forms.Label
+    Friend WithEvents chk_systemflags_cfgmoverest As System.Windows.Forms.CheckBox
+    Friend WithEvents lbl_systemflags_nodelete As System.Windows.Forms.Label
+    Friend WithEvents lbl_systemflags_base As System.Windows.Forms.Label
+    Friend WithEvents chk_systemflags_base As System.Windows.Forms.CheckBox
+    Friend WithEvents lbl_systemflags_noreplicate2 As System.Windows.Forms.Label
+    Friend WithEvents lbl_systemflags_gc2 As System.Windows.Forms.Label
+    Friend WithEvents chk_systemflags_nodelete As System.Windows.Forms.CheckBox
+    Friend WithEvents lbl_systemflags_constructed1 As System.Windows.Forms.Label
+    Friend WithEvents chk_systemflags_constructed As System.Windows.Forms.CheckBox
+    Friend WithEvents lbl_systemflags_gc1 As System.Windows.Forms.Label
+    Friend WithEvents lbl_systemflags_immediatedelete As System.Windows.Forms.Label
+    Friend WithEvents chk_systemflags_gc As System.Windows.Forms.CheckBox
+    Friend WithEvents lbl_systemflags_norename As System.Windows.Forms.Label
+    Friend WithEvents lbl_systemflags_noreplicate1 As System.Windows.Forms.Label
+    Friend WithEvents chk_systemflags_immediatedelete As System.Windows.Forms.CheckBox
+    Friend WithEvents lbl_systemflags_noreplicate3 As System.Windows.Forms.Label
+    Friend WithEvents lbl_systemflags_gc3 As System.Windows.Forms.Label
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents rdb_systemFlags_or As System.Windows.Forms.RadioButton
+    Friend WithEvents chk_systemflags_norename As System.Windows.Forms.CheckBox
+    Friend WithEvents rdb_systemFlags_and As System.Windows.Forms.RadioButton
+    Friend WithEvents rdb_systemFlags_value As System.Windows.Forms.RadioButton
+    Friend WithEvents sep_systemflags As System.Windows.Forms.GroupBox
+    Friend WithEvents chk_systemflags_noreplicate As System.Windows.Forms.CheckBox
+    Friend WithEvents chk_systemflags_nomove As System.Windows.Forms.CheckBox
+    Friend WithEvents lbl_systemflags_nomove As System.Windows.Forms.Label
+    Friend WithEvents editADsearchFlags As System.Windows.Forms.Panel
+    Friend WithEvents chk_searchFlags_rodc As System.Windows.Forms.CheckBox
+    Friend WithEvents chk_searchFlags_confidential As System.Windows.Forms.CheckBox
+    Friend WithEvents chk_searchFlags_noaudit As System.Windows.Forms.CheckBox
+    Friend WithEvents chk_searchFlags_anr As System.Windows.Forms.CheckBox
+    Friend WithEvents chk_searchFlags_vlv As System.Windows.Forms.CheckBox
+    Friend WithEvents chk_searchFlags_tuple As System.Windows.Forms.CheckBox
+    Friend WithEvents chk_searchFlags_preserve As System.Windows.Forms.CheckBox
+    Friend WithEvents Label20 As System.Windows.Forms.Label
+    Friend WithEvents rdb_searchFlags_or As System.Windows.Forms.RadioButton
+    Friend WithEvents chk_searchFlags_idxcont As System.Windows.Forms.CheckBox
+    Friend WithEvents rdb_searchFlags_and As System.Windows.Forms.RadioButton
+    Friend WithEvents rdb_searchFlags_value As System.Windows.Forms.RadioButton
+    Friend WithEvents sep_searchFlags As System.Windows.Forms.GroupBox
+    Friend WithEvents chk_searchFlags_copy As System.Windows.Forms.CheckBox
+    Friend WithEvents chk_searchFlags_idx As System.Windows.Forms.CheckBox
+End Class

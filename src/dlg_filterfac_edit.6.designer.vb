@@ -1,0 +1,50 @@
+Partial Class dlg_filterfac_edit
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents lbl_bitpos_12 As System.Windows.Forms.Label
+    Friend WithEvents lbl_bitpos_04 As System.Windows.Forms.Label
+    Friend WithEvents lbl_bit_pts3 As System.Windows.Forms.Label
+    Friend WithEvents lbl_bit_pts4 As System.Windows.Forms.Label
+    Friend WithEvents lbl_bit_4096 As System.Windows.Forms.Label
+    Friend WithEvents lbl_bit_1024 As System.Windows.Forms.Label
+    Friend WithEvents lbl_bit_pts2 As System.Windows.Forms.Label
+    Friend WithEvents lbl_bit_32768 As System.Windows.Forms.Label
+    Friend WithEvents rdb_int_and As System.Windows.Forms.RadioButton
+    Friend WithEvents rdb_int_or As System.Windows.Forms.RadioButton
+    Friend WithEvents chk_int_bitwise As System.Windows.Forms.CheckBox
+    Friend WithEvents lbl_bit_pts1 As System.Windows.Forms.Label
+    Friend WithEvents mnu_bit As System.Windows.Forms.MenuStrip
+    Friend WithEvents mnu_bit_button As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_bit_00000001 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents bit_blink_timer As System.Windows.Forms.Timer
+    Friend WithEvents mnu_bit_00000002 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_bit_00000004 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_bit_00000008 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_bit_00000010 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_bit_00000020 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_bit_00000040 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_bit_00000080 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_bit_00000100 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_bit_00000200 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_bit_00000400 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_bit_00000800 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_bit_00001000 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_bit_00002000 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_bit_00004000 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_bit_00008000 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_bit_00010000 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_bit_00020000 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_bit_00040000 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_bit_00080000 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_bit_00100000 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_bit_00200000 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_bit_00400000 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_bit_00800000 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_bit_01000000 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_bit_02000000 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_bit_04000000 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_bit_08000000 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_bit_10000000 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_bit_20000000 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_bit_40000000 As System.Windows.Forms.ToolStripMenuItem
+End Class

@@ -1,0 +1,54 @@
+Partial Class dlg_filterfac_edit
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents mnu_bit_80000000 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents editBool As System.Windows.Forms.Panel
+    Friend WithEvents rdb_false As System.Windows.Forms.RadioButton
+    Friend WithEvents rdb_true As System.Windows.Forms.RadioButton
+    Friend WithEvents pnl_bottom As System.Windows.Forms.Panel
+    Friend WithEvents editLong As System.Windows.Forms.Panel
+    Friend WithEvents lbl_editLong_hex As System.Windows.Forms.Label
+    Friend WithEvents txt_editLong_hex As System.Windows.Forms.TextBox
+    Friend WithEvents txt_editLong_low As System.Windows.Forms.TextBox
+    Friend WithEvents lbl_editLong_dec As System.Windows.Forms.Label
+    Friend WithEvents lbl_editLong_low As System.Windows.Forms.Label
+    Friend WithEvents lbl_editLong_high As System.Windows.Forms.Label
+    Friend WithEvents txt_editLong_high As System.Windows.Forms.TextBox
+    Friend WithEvents txt_editLong_dec As System.Windows.Forms.TextBox
+    Friend WithEvents editNovEmail As System.Windows.Forms.Panel
+    Friend WithEvents lbl_novemail_str As System.Windows.Forms.Label
+    Friend WithEvents lbl_novemail_tag As System.Windows.Forms.Label
+    Friend WithEvents txt_novemail_adr As System.Windows.Forms.TextBox
+    Friend WithEvents lbl_novpath_name As System.Windows.Forms.Label
+    Friend WithEvents lbl_novpath_tag As System.Windows.Forms.Label
+    Friend WithEvents lbl_novpath_str As System.Windows.Forms.Label
+    Friend WithEvents txt_novpath_str As System.Windows.Forms.TextBox
+    Friend WithEvents editNovPath As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents btn_novpath_browse As System.Windows.Forms.Button
+    Friend WithEvents txt_novpath_name As System.Windows.Forms.TextBox
+    Friend WithEvents cmb_novpath_tag As System.Windows.Forms.ComboBox
+    Friend WithEvents cmb_novemail_tag As System.Windows.Forms.ComboBox
+    Friend WithEvents btn_global As System.Windows.Forms.Button
+    Friend WithEvents btn_factory As System.Windows.Forms.Button
+    Friend WithEvents editNovTypedName As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents btn_novtypedname_browse As System.Windows.Forms.Button
+    Friend WithEvents lbl_novtypedname_obj As System.Windows.Forms.Label
+    Friend WithEvents lbl_novtypedname_interval As System.Windows.Forms.Label
+    Friend WithEvents lbl_novtypedname_level As System.Windows.Forms.Label
+    Friend WithEvents txt_novtypedname_obj As System.Windows.Forms.TextBox
+    Friend WithEvents txt_novtypedname_interval As System.Windows.Forms.TextBox
+    Friend WithEvents txt_novtypedname_level As System.Windows.Forms.TextBox
+    Friend WithEvents editNovBacklink As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents txt_editnovbacklink_remote As System.Windows.Forms.TextBox
+    Friend WithEvents btn_editnovbacklink_browse As System.Windows.Forms.Button
+    Friend WithEvents lbl_editnovbacklink_obj As System.Windows.Forms.Label
+    Friend WithEvents lbl_editnovbacklink_remote As System.Windows.Forms.Label
+    Friend WithEvents txt_editnovbacklink_obj As System.Windows.Forms.TextBox
+    Friend WithEvents editNovTimeStamp As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents txt_novtimestamp_eventid As System.Windows.Forms.TextBox
+    Friend WithEvents lbl_novtimestmap_1 As System.Windows.Forms.Label
+    Friend WithEvents lbl_novtimestmap_3 As System.Windows.Forms.Label
+    Friend WithEvents lbl_novtimestmap_2 As System.Windows.Forms.Label
+    Friend WithEvents datetime_novtimestmap_date As System.Windows.Forms.DateTimePicker
+    Friend WithEvents editNovObjectACL As System.Windows.Forms.TableLayoutPanel
+End Class

@@ -1,0 +1,53 @@
+Partial Class dlg_filterfac_edit
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents btn_nov_acl_br As System.Windows.Forms.Button
+    Friend WithEvents lbl_nov_acl_trustee As System.Windows.Forms.Label
+    Friend WithEvents lbl_nov_acl_attr As System.Windows.Forms.Label
+    Friend WithEvents lbl_nov_acl_scope As System.Windows.Forms.Label
+    Friend WithEvents txt_nov_acl_trustee As System.Windows.Forms.TextBox
+    Friend WithEvents txt_nov_acl_attr As System.Windows.Forms.TextBox
+    Friend WithEvents pnl_nov_acl_attr As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents btn_nov_acl_select As System.Windows.Forms.Button
+    Friend WithEvents pnl_nov_acl_btn As System.Windows.Forms.Panel
+    Friend WithEvents lbl_nov_acl_priv As System.Windows.Forms.Label
+    Friend WithEvents chk_nov_acl_scope As System.Windows.Forms.CheckBox
+    Friend WithEvents pnl_pa As System.Windows.Forms.Panel
+    Friend WithEvents chk_pa_r As System.Windows.Forms.CheckBox
+    Friend WithEvents chk_pa_c As System.Windows.Forms.CheckBox
+    Friend WithEvents chk_pa_s As System.Windows.Forms.CheckBox
+    Friend WithEvents chk_pa_a As System.Windows.Forms.CheckBox
+    Friend WithEvents chk_pa_w As System.Windows.Forms.CheckBox
+    Friend WithEvents chk_pa_i As System.Windows.Forms.CheckBox
+    Friend WithEvents pnl_po As System.Windows.Forms.Panel
+    Friend WithEvents chk_po_i As System.Windows.Forms.CheckBox
+    Friend WithEvents chk_po_c As System.Windows.Forms.CheckBox
+    Friend WithEvents chk_po_s As System.Windows.Forms.CheckBox
+    Friend WithEvents chk_po_b As System.Windows.Forms.CheckBox
+    Friend WithEvents chk_po_d As System.Windows.Forms.CheckBox
+    Friend WithEvents chk_po_r As System.Windows.Forms.CheckBox
+    Friend WithEvents cmb_nov_acl_wk As System.Windows.Forms.ComboBox
+    Friend WithEvents pnl_nov_acl_trust As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents pnl_editInt_bits As System.Windows.Forms.Panel
+    Friend WithEvents pnl_filter_settings As System.Windows.Forms.Panel
+    Friend WithEvents btn_op As System.Windows.Forms.Button
+    Friend WithEvents btn_browse As System.Windows.Forms.Button
+    Friend WithEvents editDN As System.Windows.Forms.Panel
+    Friend WithEvents ctx_operator As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents btn_op_eq As System.Windows.Forms.ToolStripButton
+    Friend WithEvents btn_op_neq As System.Windows.Forms.ToolStripButton
+    Friend WithEvents btn_op_less As System.Windows.Forms.ToolStripButton
+    Friend WithEvents btn_op_lesseq As System.Windows.Forms.ToolStripButton
+    Friend WithEvents btn_op_gt As System.Windows.Forms.ToolStripButton
+    Friend WithEvents btn_op_gteq As System.Windows.Forms.ToolStripButton
+    Friend WithEvents btn_op_approx As System.Windows.Forms.ToolStripButton
+    Friend WithEvents btn_op_exists As System.Windows.Forms.ToolStripButton
+    Friend WithEvents btn_op_notexists As System.Windows.Forms.ToolStripButton
+    Friend WithEvents editMSDNWith As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents btn_msdnwith_browse As System.Windows.Forms.Button
+    Friend WithEvents lbl_msdnwith_dn As System.Windows.Forms.Label
+    Friend WithEvents txt_msdnwith_dn As System.Windows.Forms.TextBox
+    Friend WithEvents lbl_msdnwith_with As System.Windows.Forms.Label
+    Friend WithEvents txt_msdnwith_with As System.Windows.Forms.TextBox
+    Friend WithEvents editMSDateInterval As System.Windows.Forms.Panel
+End Class

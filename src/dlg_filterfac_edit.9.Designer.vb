@@ -1,0 +1,49 @@
+Partial Class dlg_filterfac_edit
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents btn_msdatetime_never As System.Windows.Forms.Button
+    Friend WithEvents lbl_msdate_header2 As System.Windows.Forms.Label
+    Friend WithEvents msdatetime_time As System.Windows.Forms.DateTimePicker
+    Friend WithEvents lbl_msdate_header1 As System.Windows.Forms.Label
+    Friend WithEvents msdatetime_date As System.Windows.Forms.DateTimePicker
+    Friend WithEvents btn_msdatetime_null As System.Windows.Forms.Button
+    Friend WithEvents pnl_MSDateInterval As System.Windows.Forms.Panel
+    Friend WithEvents lbl_MSDateInterval As System.Windows.Forms.Label
+    Friend WithEvents btn_msdatetime_now As System.Windows.Forms.Button
+    Friend WithEvents cmb_msdatetime As System.Windows.Forms.ComboBox
+    Friend WithEvents cmb_datetime As System.Windows.Forms.ComboBox
+    Friend WithEvents btn_datetime_now As System.Windows.Forms.Button
+    Friend WithEvents editMSIntervalInterval As System.Windows.Forms.Panel
+    Friend WithEvents txt_msinterval_secs As System.Windows.Forms.TextBox
+    Friend WithEvents lbl_msinterval_secs As System.Windows.Forms.Label
+    Friend WithEvents txt_msinterval_mins As System.Windows.Forms.TextBox
+    Friend WithEvents lbl_msinterval_mins As System.Windows.Forms.Label
+    Friend WithEvents txt_msinterval_hours As System.Windows.Forms.TextBox
+    Friend WithEvents lbl_msinterval_hours As System.Windows.Forms.Label
+    Friend WithEvents txt_msinterval_days As System.Windows.Forms.TextBox
+    Friend WithEvents lbl_msinterval_days As System.Windows.Forms.Label
+    Friend WithEvents btn_msinterval_never As System.Windows.Forms.Button
+    Friend WithEvents lbl_MSIntervalInterval As System.Windows.Forms.Label
+    Friend WithEvents pnl_top_edit As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents lbl_att_header As System.Windows.Forms.Label
+    Friend WithEvents cmb As System.Windows.Forms.ComboBox
+    Friend WithEvents pnl_date As System.Windows.Forms.Panel
+    Friend WithEvents lbl_date As System.Windows.Forms.Label
+    Friend WithEvents datetime_novtimestamp_time As System.Windows.Forms.DateTimePicker
+    Friend WithEvents txt_novtimestamp_repnum As System.Windows.Forms.TextBox
+    Friend WithEvents editSID As System.Windows.Forms.Panel
+    Friend WithEvents btn_sid_br As System.Windows.Forms.Button
+    Friend WithEvents cmb_sid As System.Windows.Forms.ComboBox
+    Friend WithEvents lbl_sid As System.Windows.Forms.Label
+    Friend WithEvents txt_sid As System.Windows.Forms.TextBox
+    Friend WithEvents rdb_useraccountcontrol_and As System.Windows.Forms.RadioButton
+    Friend WithEvents rdb_useraccountcontrol_or As System.Windows.Forms.RadioButton
+    Friend WithEvents editADuserAccountControl As System.Windows.Forms.Panel
+    Friend WithEvents sep_useraccontControl As System.Windows.Forms.GroupBox
+    Friend WithEvents chk_userAccountControl_dc As System.Windows.Forms.CheckBox
+    Friend WithEvents chk_userAccountControl_tempduplicate As System.Windows.Forms.CheckBox
+    Friend WithEvents chk_userAccountControl_trustedfordelegauth As System.Windows.Forms.CheckBox
+    Friend WithEvents chk_userAccountControl_des As System.Windows.Forms.CheckBox
+    Friend WithEvents chk_userAccountControl_trustedfordelegation As System.Windows.Forms.CheckBox
+    Friend WithEvents chk_userAccountControl_smartcard As System.Windows.Forms.CheckBox
+End Class

@@ -1,0 +1,62 @@
+Partial Class dlg_options
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents lbl_container_1 As System.Windows.Forms.Label
+    Friend WithEvents line_container_1 As System.Windows.Forms.GroupBox
+    Friend WithEvents lbl_pseudos_3 As System.Windows.Forms.Label
+    Friend WithEvents btn_pseudo_e55 As System.Windows.Forms.Button
+    Friend WithEvents btn_pseudo_dirx As System.Windows.Forms.Button
+    Friend WithEvents btn_pseudo_generic As System.Windows.Forms.Button
+    Friend WithEvents btn_pseudo_iplanet As System.Windows.Forms.Button
+    Friend WithEvents btn_pseudo_openldap As System.Windows.Forms.Button
+    Friend WithEvents btn_pseudo_edir As System.Windows.Forms.Button
+    Friend WithEvents btn_pseudo_ads As System.Windows.Forms.Button
+    Friend WithEvents lbl_pseudos_2 As System.Windows.Forms.Label
+    Friend WithEvents lbl_pseudos_1 As System.Windows.Forms.Label
+    Friend WithEvents line_container_2 As System.Windows.Forms.GroupBox
+    Friend WithEvents tab_ldap_settings As System.Windows.Forms.TabPage
+    Friend WithEvents lbl_ldapcon_timeout1 As System.Windows.Forms.Label
+    Friend WithEvents lbl_ldapcon_timeout2 As System.Windows.Forms.Label
+    Friend WithEvents txt_ldapcon_timeout As System.Windows.Forms.TextBox
+    Friend WithEvents txt_pagesize As System.Windows.Forms.TextBox
+    Friend WithEvents chk_converttime As System.Windows.Forms.CheckBox
+    Friend WithEvents lbl_max_page_size As System.Windows.Forms.Label
+    Friend WithEvents lbl_ldap_header_2 As System.Windows.Forms.Label
+    Friend WithEvents chk_dontSortAtts As System.Windows.Forms.CheckBox
+    Friend WithEvents btn_adjust As System.Windows.Forms.Button
+    Friend WithEvents chk_pagedresults As System.Windows.Forms.CheckBox
+    Friend WithEvents chk_use_schema As System.Windows.Forms.CheckBox
+    Friend WithEvents chk_show_syntax As System.Windows.Forms.CheckBox
+    Friend WithEvents lbl_ldap_header_1 As System.Windows.Forms.Label
+    Friend WithEvents tab_attributes As System.Windows.Forms.TabPage
+    Friend WithEvents lbl_attr_1 As System.Windows.Forms.Label
+    Friend WithEvents tab_objects As System.Windows.Forms.TabPage
+    Friend WithEvents btn_load_list As System.Windows.Forms.Button
+    Friend WithEvents btn_filter_save As System.Windows.Forms.Button
+    Friend WithEvents btn_filter_transfer As System.Windows.Forms.Button
+    Friend WithEvents lbl_objs_2 As System.Windows.Forms.Label
+    Friend WithEvents lbl_objs_3 As System.Windows.Forms.Label
+    Friend WithEvents lbl_objs_1 As System.Windows.Forms.Label
+    Friend WithEvents tab_general As System.Windows.Forms.TabPage
+    Friend WithEvents cmb_update As System.Windows.Forms.ComboBox
+    Friend WithEvents btn_update As System.Windows.Forms.Button
+    Friend WithEvents chk_update As System.Windows.Forms.CheckBox
+    Friend WithEvents chk_readonlymode As System.Windows.Forms.CheckBox
+    Friend WithEvents txt_files_prof As System.Windows.Forms.TextBox
+    Friend WithEvents txt_files_cache As System.Windows.Forms.TextBox
+    Friend WithEvents chk_autolastlogon As System.Windows.Forms.CheckBox
+    Friend WithEvents lbl_conection As System.Windows.Forms.Label
+    Friend WithEvents btn_files_all As System.Windows.Forms.Button
+    Friend WithEvents lbl_files_cache As System.Windows.Forms.Label
+    Friend WithEvents btn_files_cache As System.Windows.Forms.Button
+    Friend WithEvents lbl_files_prof As System.Windows.Forms.Label
+    Friend WithEvents btn_files_prof As System.Windows.Forms.Button
+    Friend WithEvents line_general_2 As System.Windows.Forms.GroupBox
+    Friend WithEvents lbl_files_header As System.Windows.Forms.Label
+    Friend WithEvents tbc As System.Windows.Forms.TabControl
+    Friend WithEvents btn_loadattr As System.Windows.Forms.Button
+    Friend WithEvents btn_loadattr_list As System.Windows.Forms.Button
+    Friend WithEvents btn_saveattr As System.Windows.Forms.Button
+    Friend WithEvents cmb_attr As System.Windows.Forms.ComboBox
+
+End Class

@@ -1,0 +1,51 @@
+Partial Class lex
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents mnu_att As System.Windows.Forms.ToolStrip
+    Friend WithEvents pnl_bottom As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents lbl_status1 As System.Windows.Forms.Label
+    Friend WithEvents pgb_status1 As System.Windows.Forms.ProgressBar
+    Friend WithEvents btn_abort As System.Windows.Forms.Button
+    Friend WithEvents att As System.Windows.Forms.ListView
+    Friend WithEvents column_attr As System.Windows.Forms.ColumnHeader
+    Friend WithEvents column_value As System.Windows.Forms.ColumnHeader
+    Friend WithEvents column_type As System.Windows.Forms.ColumnHeader
+    Friend WithEvents pnl_horizontal As System.Windows.Forms.SplitContainer
+    Friend WithEvents pnl_left As System.Windows.Forms.SplitContainer
+    Friend WithEvents pnl_right As System.Windows.Forms.SplitContainer
+    Friend WithEvents lbl_att As System.Windows.Forms.Label
+    Friend WithEvents btn_down As System.Windows.Forms.Button
+    Friend WithEvents mnu_con_schema As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_con_rootdse As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents menu_con_sep2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnu_edit_paste As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents clm_object As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ctx_trv As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents ctx_trv_rootdse As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents column_size As System.Windows.Forms.ColumnHeader
+    Friend WithEvents btn_att_multi_r As System.Windows.Forms.ToolStripButton
+    Friend WithEvents btn_att_reload_r As System.Windows.Forms.ToolStripButton
+    Friend WithEvents column_op_idx As System.Windows.Forms.ColumnHeader
+    Friend WithEvents img_att As System.Windows.Forms.ImageList
+    Friend WithEvents ctx_trv_schema As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ctx_att As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents ctx_att_hex As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ctx_att_multi As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ctx_att_cpy_name As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ctx_att_copy_value As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents timer_trv_focus As System.Windows.Forms.Timer
+    Friend WithEvents ctx_lst As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents ctx_lst_schema As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ctx_lst_attribs As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ctx_lst_explore As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ctx_lst_sep1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ctx_trv_attribs As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ctx_trv_explore As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ctx_trv_sep1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents btn_trv_explode_l As System.Windows.Forms.ToolStripButton
+    Friend WithEvents btn_lst_explode As System.Windows.Forms.ToolStripButton
+    Friend WithEvents btn_lst_up As System.Windows.Forms.ToolStripButton
+    Friend WithEvents btn_att_explode_r As System.Windows.Forms.ToolStripButton
+    Friend WithEvents btn_trv_explode_r As System.Windows.Forms.ToolStripButton
+    Friend WithEvents mnu_tools_import As System.Windows.Forms.ToolStripMenuItem
+End Class

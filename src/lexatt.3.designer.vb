@@ -1,0 +1,4 @@
+Partial Class lexatt
+    Inherits System.Windows.Forms.Form
+
+End Class
