@@ -183,7 +183,7 @@ Partial Public Class lex
     ''' </summary>
     Public Sub show_trv()
         trv.BeginUpdate()
-        If trv.Nodes.Count <> 0 AndAlso ouTree.Text = trv.Nodes(0).Text AndAlso ouTree.Tag = ouTree.Tag Then
+        If trv.Nodes.Count <> 0 AndAlso ouTree.Text = trv.Nodes(0).Text AndAlso ouTree.Tag = trv.Nodes(0).Tag Then
             'revisit all childnodes, download newly created containers
             sync_nodes(Me, trv.Nodes(0), ouTree)
         Else

@@ -628,6 +628,96 @@ Module mod_helper_convert
     End Function
 
     '---------------------------------------------------------------------------'
+    ' string to date functions (inverses of the three above)
+
+    ''' <summary>
+    ''' Reverses datetime_to_timestring. Reads UTCTime (YYMMDDhhmm[ss]Z, C_UTCTimeStringRegExp) and
+    ''' GeneralizedTime (YYYYMMDDhhmmss[.fraction]Z, C_generalizedTimeStringRegExp), a +hhmm/-hhmm
+    ''' offset instead of Z included, as UTC; G_timeBias is taken off only when G_convertToLocalTime
+    ''' is set. Two-digit years 00 to 49 are 20xx, 50 to 99 are 19xx. A value that came from the
+    ''' server also shows which syntax the server writes (0 UTC, 1 Generalized, 2 with fraction);
+    ''' it is kept in parentLex.timeStringSyntax, so datetime_to_timestring writes that form back.
+    ''' Returns False, dt unchanged, when the text is no time string.
+    ''' </summary>
+    Public Function timestring_to_datetime(ByVal timeString As String, ByRef dt As Date, ByVal fromServer As Boolean, ByVal parentLex As lex) As Boolean
+        Dim m As System.Text.RegularExpressions.Match
+        Dim syntax, year, second, offset As Integer
+        Dim result As Date
+
+        If IsNothing(timeString) Then Return False
+        timeString = timeString.Trim
+        Try
+            m = System.Text.RegularExpressions.Regex.Match(timeString, C_generalizedTimeStringRegExp)
+            If m.Success Then
+                year = CInt(m.Groups("year").Value)
+                syntax = IIf(m.Groups("fraction").Success, C_timeStringSyntax_GeneralizedFraction, C_timeStringSyntax_Generalized)
+            Else
+                m = System.Text.RegularExpressions.Regex.Match(timeString, C_UTCTimeStringRegExp)
+                If Not m.Success Then Return False
+                year = CInt(m.Groups("year").Value)
+                year += IIf(year < 50, 2000, 1900)
+                syntax = C_timeStringSyntax_UTC
+            End If
+            If m.Groups("second").Success Then second = CInt(m.Groups("second").Value)
+
+            ' Month, day and hour out of range make the constructor throw: not a time string.
+            result = New Date(year, CInt(m.Groups("month").Value), CInt(m.Groups("day").Value), _
+                              CInt(m.Groups("hour").Value), CInt(m.Groups("minute").Value), second)
+            If m.Groups("fraction").Success Then
+                result = result.AddTicks(CLng(Val("0." & m.Groups("fraction").Value) * TimeSpan.TicksPerSecond))
+            End If
+            ' "153000+0100" is local time one hour ahead of UTC, i.e. 14:30 UTC.
+            If m.Groups("biashour").Success Then
+                offset = CInt(m.Groups("biashour").Value) * 60 + CInt(m.Groups("biasmin").Value)
+                If timeString.Chars(m.Groups("biashour").Index - 1) = "-"c Then offset = -offset
+                result = result.AddMinutes(-offset)
+            End If
+
+            If G_convertToLocalTime Then result = result.AddMinutes(-G_timeBias)
+        Catch ex As Exception
+            Return False
+        End Try
+
+        dt = result
+        If fromServer AndAlso Not IsNothing(parentLex) Then parentLex.timeStringSyntax = syntax
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' Reverses datetime_to_intervalticks: 100 ns ticks since 1601-01-01, no G_timeBias applied;
+    ''' timeBias minutes (the filter editor passes 0) are taken off like G_timeBias in
+    ''' intervalticks_to_datetime_string. Negative ticks, or more than Date can hold (the "never"
+    ''' value Long.MaxValue), give False.
+    ''' </summary>
+    Public Function intervalticks_to_datetime(ByVal ticks As Long, ByRef dt As Date, ByVal timeBias As Integer) As Boolean
+        If ticks < 0 Then Return False
+        Try
+            dt = New Date(1601, 1, 1, 0, 0, 0).AddTicks(ticks).AddMinutes(-timeBias)
+        Catch ex As Exception
+            Return False
+        End Try
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' Reverses datetime_to_epoch: seconds since 1970-01-01 UTC, with G_timeBias taken off when
+    ''' G_convertToLocalTime is set. Every UInteger is a valid date, so the result is always True.
+    ''' </summary>
+    Public Function epoch_to_datetime(ByVal epoch As UInteger, ByRef dt As Date) As Boolean
+        dt = New Date(1970, 1, 1, 0, 0, 0).AddSeconds(epoch)
+        If G_convertToLocalTime Then dt = dt.AddMinutes(-G_timeBias)
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' Minutes to add to local time to get UTC (Berlin in winter gives -60), daylight saving
+    ''' included, as datetime_to_timestring and the functions above use G_timeBias.
+    ''' </summary>
+    Public Function getTimeBias() As Integer
+        Return CInt(-TimeZoneInfo.Local.GetUtcOffset(Now).TotalMinutes)
+    End Function
+
+    '---------------------------------------------------------------------------'
     ' decimal and hex digits to binary
     Public Function binary_to_ulong(ByVal Binary As String) As ULong
         Dim i As Integer

@@ -1436,6 +1436,143 @@ Module mod_helper_types
 
     End Function
 
+    ''' <summary>
+    ''' True when both tables hold the same keys; keys are looked up with hash2's comparer
+    ''' (ciComparer for the attribute filter lists). Two Nothing tables are equal.
+    ''' </summary>
+    Function hashkey_is_equal(ByVal hash1 As Hashtable, ByVal hash2 As Hashtable) As Boolean
+        If IsNothing(hash1) OrElse IsNothing(hash2) Then Return IsNothing(hash1) AndAlso IsNothing(hash2)
+        If hash1.Count <> hash2.Count Then Return False
+        For Each key As Object In hash1.Keys
+            If Not hash2.ContainsKey(key) Then Return False
+        Next
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' Same length and the same text at every position (case-insensitive under Option Compare
+    ''' Text, like the attribute names these lists hold).
+    ''' </summary>
+    Function array_is_equal(ByVal arr1() As String, ByVal arr2() As String) As Boolean
+        If IsNothing(arr1) OrElse IsNothing(arr2) Then Return IsNothing(arr1) AndAlso IsNothing(arr2)
+        If arr1.Length <> arr2.Length Then Return False
+        For i As Integer = 0 To arr1.Length - 1
+            If arr1(i) <> arr2(i) Then Return False
+        Next
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' Byte-wise equality of two binary values; Nothing equals only Nothing.
+    ''' </summary>
+    Function hexray_is_equal(ByVal octet1() As Byte, ByVal octet2() As Byte) As Boolean
+        If IsNothing(octet1) OrElse IsNothing(octet2) Then Return octet1 Is octet2
+        If octet1.Length <> octet2.Length Then Return False
+        For i As Integer = 0 To octet1.Length - 1
+            If octet1(i) <> octet2(i) Then Return False
+        Next
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' True when one of the raw values (String or Byte()) equals value, compared as
+    ''' values_different does, so byte arrays are compared by content.
+    ''' </summary>
+    Function array_contains(ByVal values() As Object, ByVal value As Object) As Boolean
+        If IsNothing(values) Then Return False
+        For Each v As Object In values
+            If Not values_different(v, value) Then Return True
+        Next
+        Return False
+    End Function
+
+    ''' <summary>
+    ''' Key test like ContainsKey, but byte-array keys are compared by content instead of by
+    ''' reference.
+    ''' </summary>
+    Function hash_contains(ByVal table As Hashtable, ByVal value As Object) As Boolean
+        If IsNothing(table) Then Return False
+        For Each key As Object In table.Keys
+            If Not values_different(key, value) Then Return True
+        Next
+        Return False
+    End Function
+
+    ''' <summary>
+    ''' True when the list shows a vertical scroll bar: it is scrolled down, or its last row ends
+    ''' below the visible area.
+    ''' </summary>
+    Function scroll_bar_visible(ByVal lv As ListView) As Boolean
+        If lv.Items.Count = 0 Then Return False
+        If Not IsNothing(lv.TopItem) AndAlso lv.TopItem.Index > 0 Then Return True
+        Return lv.Items(lv.Items.Count - 1).Bounds.Bottom > lv.ClientSize.Height
+    End Function
+
+    ''' <summary>
+    ''' True while the system clipboard still holds the text the program copied itself (the
+    ''' vbCrLf-join of G_clipboard), so a paste can take the raw values from G_clipboardRaw.
+    ''' Line breaks are compared without regard to CR, which some clipboards drop.
+    ''' </summary>
+    Function clipBoardisLexed() As Boolean
+        If G_clipboard.Length = 0 Then Return False
+        Try
+            If Not Clipboard.ContainsText() Then Return False
+            Return String.Equals(Clipboard.GetText().Replace(vbCr, ""), _
+                                 Join(G_clipboard, vbCrLf).Replace(vbCr, ""), StringComparison.Ordinal)
+        Catch ex As Exception
+            ' The clipboard may be held by another program.
+            Return False
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' Brings the displayed tree below treeRoot in line with newTree, a freshly loaded tree of
+    ''' the same root, in place: children are matched by their DN (Tag), kept nodes keep their
+    ''' expansion and selection and are updated and synced below, new containers are inserted as
+    ''' copies at newTree's position and containers that are gone are removed. The tree view
+    ''' handlers are suppressed meanwhile.
+    ''' </summary>
+    Public Sub sync_nodes(ByVal parentLex As lex, ByVal treeRoot As TreeNode, ByVal newTree As TreeNode)
+        Dim oldChildren As New Hashtable(ciComparer)
+        Dim oldChild, newChild As TreeNode
+        Dim i As Integer
+        Dim handlersSupressed As Boolean = parentLex.supressTrvHandler
+
+        parentLex.supressTrvHandler = True
+
+        treeRoot.Text = newTree.Text
+        treeRoot.Tag = newTree.Tag
+        treeRoot.ToolTipText = newTree.ToolTipText
+        treeRoot.ImageIndex = newTree.ImageIndex
+        treeRoot.SelectedImageIndex = newTree.SelectedImageIndex
+
+        For Each oldChild In treeRoot.Nodes
+            If Not oldChildren.ContainsKey(CStr(oldChild.Tag)) Then oldChildren.Add(CStr(oldChild.Tag), oldChild)
+        Next
+
+        ' Position i gets newTree's i-th child, moved or inserted; what is left after the loop
+        ' has no counterpart in newTree.
+        For i = 0 To newTree.Nodes.Count - 1
+            newChild = newTree.Nodes(i)
+            If oldChildren.ContainsKey(CStr(newChild.Tag)) Then
+                oldChild = oldChildren(CStr(newChild.Tag))
+                oldChildren.Remove(CStr(newChild.Tag))
+                If oldChild.Index <> i Then
+                    oldChild.Remove()
+                    treeRoot.Nodes.Insert(i, oldChild)
+                End If
+                sync_nodes(parentLex, oldChild, newChild)
+            Else
+                treeRoot.Nodes.Insert(i, CType(newChild.Clone(), TreeNode))
+            End If
+        Next
+        For i = treeRoot.Nodes.Count - 1 To newTree.Nodes.Count Step -1
+            treeRoot.Nodes(i).Remove()
+        Next
+
+        parentLex.supressTrvHandler = handlersSupressed
+    End Sub
+
 #End Region
 
 #Region "Resource Data"
@@ -1889,6 +2026,63 @@ Module mod_helper_types
         LDAPExtendedControl.Add("2.16.840.1.113730.3.4.9", "Virtual List View {Netscape}")
         LDAPExtendedControl.Add("2.16.840.1.113730.3.4.10", "Virtual List View Response {Netscape}")
 
+    End Sub
+
+    ''' <summary>
+    ''' Auth type name -> System.DirectoryServices.Protocols.AuthType value. The names are written
+    ''' with one leading capital, the form create_cli_connection gives the /auth value, so every
+    ''' method splash_usage lists is found.
+    ''' </summary>
+    Public Sub fill_LDAPAuthtypeValues()
+        C_AuthTypeValue = New SortedList
+        C_AuthTypeValue.Add("Anonymous", CInt(System.DirectoryServices.Protocols.AuthType.Anonymous))
+        C_AuthTypeValue.Add("Basic", CInt(System.DirectoryServices.Protocols.AuthType.Basic))
+        C_AuthTypeValue.Add("Negotiate", CInt(System.DirectoryServices.Protocols.AuthType.Negotiate))
+        C_AuthTypeValue.Add("Ntlm", CInt(System.DirectoryServices.Protocols.AuthType.Ntlm))
+        C_AuthTypeValue.Add("Digest", CInt(System.DirectoryServices.Protocols.AuthType.Digest))
+        C_AuthTypeValue.Add("Sicily", CInt(System.DirectoryServices.Protocols.AuthType.Sicily))
+        C_AuthTypeValue.Add("Dpa", CInt(System.DirectoryServices.Protocols.AuthType.Dpa))
+        C_AuthTypeValue.Add("Msn", CInt(System.DirectoryServices.Protocols.AuthType.Msn))
+        C_AuthTypeValue.Add("External", CInt(System.DirectoryServices.Protocols.AuthType.External))
+        C_AuthTypeValue.Add("Kerberos", CInt(System.DirectoryServices.Protocols.AuthType.Kerberos))
+    End Sub
+
+    ''' <summary>
+    ''' Value -> name, the reverse of C_AuthTypeValue, plus C_AuthTypeAutoDiscovery (9999, the
+    ''' connection's "try Negotiate, then Basic" marker).
+    ''' </summary>
+    Public Sub fill_LDAPAuthtypeStrings()
+        C_AuthTypeString = New SortedList
+        For Each authName As String In C_AuthTypeValue.Keys
+            C_AuthTypeString.Add(C_AuthTypeValue(authName), authName)
+        Next
+        C_AuthTypeString.Add(C_AuthTypeAutoDiscovery, "AutoDiscovery")
+    End Sub
+
+    ''' <summary>
+    ''' Naming attributes (lower case) that dlg_attributes proposes as the RDN of a new object when
+    ''' they are required by its classes; of several the one with the lowest number wins, so
+    ''' dcObject's dc goes before organization's o and a person is named by cn rather than uid.
+    ''' </summary>
+    Public Sub fill_specialRDNLabels()
+        C_specialRDNLabels = New Hashtable(ciComparer)
+        C_specialRDNLabels.Add("dc", 1)
+        C_specialRDNLabels.Add("c", 2)
+        C_specialRDNLabels.Add("o", 3)
+        C_specialRDNLabels.Add("ou", 4)
+        C_specialRDNLabels.Add("l", 5)
+        C_specialRDNLabels.Add("st", 6)
+        C_specialRDNLabels.Add("cn", 7)
+        C_specialRDNLabels.Add("uid", 8)
+    End Sub
+
+    ''' <summary>
+    ''' G_appPath is the program's folder with a trailing separator; the template folders
+    ''' (C_filterSubDir, ...) and pipe commands are appended to it directly.
+    ''' </summary>
+    Public Sub set_app_path()
+        G_appPath = Application.StartupPath
+        If Not G_appPath.EndsWith(System.IO.Path.DirectorySeparatorChar) Then G_appPath &= System.IO.Path.DirectorySeparatorChar
     End Sub
 #End Region
 

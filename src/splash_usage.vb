@@ -104,7 +104,7 @@ Public NotInheritable Class splash_usage
                              "             dpa          Distributed PAssword Authentication" & vbNewLine & _
                              "             external     API-based external authentication, requires additional" & vbNewLine & _
                              "                          auth drivers, for example in a token card solution" & vbNewLine & _
-                             "             berberos     GSSAPI Kerberos auth for non AD environments" & vbNewLine & _
+                             "             kerberos     GSSAPI Kerberos auth for non AD environments" & vbNewLine & _
                              "             msn          Proprietary MSN based authentication" & vbNewLine & _
                              "             negotiate    GSS-SPNEGO auth for AD environments. The auth process" & vbNewLine & _
                              "                          will negotiate Kerberos (for modern servers) or NTLM" & vbNewLine & _
