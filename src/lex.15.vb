@@ -42,7 +42,7 @@ Partial Public Class lex
     End Sub
 #End Region
 #Region "Favorites"
-    Public Sub mnu_fav_DropDownOpening(ByVal sender As Object, ByVal e As System.EventArgs)
+    Public Sub mnu_fav_DropDownOpening(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnu_fav.DropDownOpening, btn_lst_fav.DropDownOpening
         Dim k As Integer
         Dim k_start As Integer = 0
         Dim currentMenu As ToolStripMenuItem = Nothing
@@ -83,7 +83,7 @@ Partial Public Class lex
         End If
 
     End Sub
-    Private Sub mnu_fav_add_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnu_fav_add_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnu_fav_add.Click, ctx_lst_fav.Click
         Dim dlg As fav_create_dialog
         If trv.Focused Then
             dlg = New fav_create_dialog(Me, trv.SelectedNode.Tag, trv.SelectedNode.ImageIndex)
@@ -92,14 +92,14 @@ Partial Public Class lex
         End If
         dlg.Visible = True
     End Sub
-    Private Sub mnu_fav_sort_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnu_fav_sort_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnu_fav_sort.Click
         sort_all_favs(Me)
     End Sub
-    Private Sub mnu_fav_org_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnu_fav_org_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnu_fav_org.Click
         Dim dlg As New fav_organize_dialog(Me)
         dlg.Show()
     End Sub
-    Public Sub mnu_fav_item_Click(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs)
+    Public Sub mnu_fav_item_Click(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles mnu_fav.DropDownItemClicked, btn_lst_fav.DropDownItemClicked
         Dim clickedItem As ToolStripItem = CType(e.ClickedItem, ToolStripItem)
         ' Items without an image are ignored.
         If IsNothing(clickedItem.Image) Then
@@ -182,7 +182,7 @@ Partial Public Class lex
             cmp_window(lst.Items(lst.SelectedIndices(0)).Tag, lst.Items(lst.SelectedIndices(0)).ToolTipText)
         End If
     End Sub
-    Private Sub mnu_tools_openfilterfac_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnu_tools_openfilterfac_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnu_tools_openfilterfac.Click
         Dim dlg As New dlg_filterfac(Me, Me, True)
         dlg.Visible = True
     End Sub
@@ -198,7 +198,7 @@ Partial Public Class lex
         Dim dlg As New dlg_import(Me)
         dlg.Visible = True
     End Sub
-    Private Sub mnu_tools_filterfac_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnu_tools_filterfac_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnu_tools_usefilterfac.Click, ctx_att_filter.Click
         If att.SelectedItems.Count <> 1 Then
             Exit Sub
         End If
@@ -210,13 +210,13 @@ Partial Public Class lex
             dlg.Visible = True
         End If
     End Sub
-    Private Sub mnu_tools_pipefac_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnu_tools_pipefac_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnu_tools_pipefac.Click
         Dim dlg As New dlg_pipe(Me)
         dlg.Show()
     End Sub
 #End Region
 #Region "Pipes"
-    Public Sub mnu_pipe_DropDownOpening(ByVal sender As Object, ByVal e As System.EventArgs)
+    Public Sub mnu_pipe_DropDownOpening(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnu_tools_pipefac.DropDownOpening, ctx_trv_pipe.DropDownOpening, ctx_lst_pipe.DropDownOpening
         Dim currentMenu As ToolStripMenuItem = Nothing
         Dim k As Integer
         Dim currentDropDown As ToolStripDropDownButton = Nothing
@@ -228,7 +228,7 @@ Partial Public Class lex
             currentMenu.DropDownItems(k).Enabled = currentMenu.DropDownItems(k).Tag(0) = "MNU" OrElse enableAll
         Next
     End Sub
-    Public Sub mnu_pipe_item_Click(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs)
+    Public Sub mnu_pipe_item_Click(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles mnu_tools_pipefac.DropDownItemClicked, ctx_trv_pipe.DropDownItemClicked, ctx_lst_pipe.DropDownItemClicked
         Dim clickedItem As ToolStripItem = CType(e.ClickedItem, ToolStripItem)
         ' Items tagged "MNU" are submenus and launch nothing.
         If clickedItem.Tag(0) = "MNU" Then Exit Sub
@@ -356,13 +356,13 @@ Partial Public Class lex
     End Sub
 #End Region
 #Region "Help"
-    Private Sub mnu_help_index_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnu_help_index_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnu_help_index.Click
         mod_helper.online_help(Me, 0)
     End Sub
-    Private Sub mnu_help_search_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnu_help_search_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnu_help_search.Click
         mod_helper.online_help(Me, 1)
     End Sub
-    Private Sub mnu_help_onlinesupport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnu_help_onlinesupport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnu_help_onlinesupport.Click
         Dim site_support As String = "http://www.support.example/en/support.htm"
         Try
             mod_helper.run(site_support, "", True, False, Nothing)
@@ -371,10 +371,10 @@ Partial Public Class lex
             frm_msgbox.ShowDialog()
         End Try
     End Sub
-    Private Sub mnu_help_license_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnu_help_license_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnu_help_license.Click
         lfile(Me)
     End Sub
-    Private Sub mnu_help_updates_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnu_help_updates_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnu_help_updates.Click
         Dim fname As String = Nothing
         Dim newVersion As String = Nothing
         Me.Cursor = Cursors.WaitCursor
@@ -392,7 +392,7 @@ Partial Public Class lex
             frm_msgbox.ShowDialog()
         End If
     End Sub
-    Private Sub mnu_help_about_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnu_help_about_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnu_help_about.Click
         ' The splash form is reused as the about box, with the thank-you label hidden.
         splash.lbl_thankyou.Visible = False
         splash.parentLex = Me
