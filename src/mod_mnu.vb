@@ -935,4 +935,77 @@ Module mod_mnu
 
     End Sub
 
+    Private Declare Auto Function ExtractIconEx Lib "shell32.dll" (ByVal lpszFile As String, ByVal nIconIndex As Integer, ByVal phiconLarge() As IntPtr, ByVal phiconSmall() As IntPtr, ByVal nIcons As Integer) As Integer
+
+    ''' <summary>
+    ''' Returns icon iconIndex of an exe, dll or ico file: index 0 is the file's own icon, other
+    ''' indexes (as registry DefaultIcon values give them) are read through shell32. Throws when
+    ''' the file has no such icon; dlg_pipe_edit then takes its default image.
+    ''' </summary>
+    Public Function extract_icon(ByVal filePath As String, ByVal iconIndex As Integer) As Icon
+        Dim smallIcon(0) As IntPtr
+
+        If iconIndex = 0 Then Return Icon.ExtractAssociatedIcon(filePath)
+        If ExtractIconEx(filePath, iconIndex, Nothing, smallIcon, 1) < 1 OrElse smallIcon(0) = IntPtr.Zero Then
+            Throw New Exception("No icon " & iconIndex & " in " & filePath)
+        End If
+        Return Icon.FromHandle(smallIcon(0))
+    End Function
+
+    ''' <summary>
+    ''' Fills G_pipeIcons, the images of the pipe menus: image 0 is the pipe folder, image 1 the
+    ''' default pipe image, and every icon dlg_pipe_edit adds follows, its position being the pipe's
+    ''' Tag(3). The list is read from G_pipeIconFileName under G_storePath, the serialized image
+    ''' array save_pipe_icons writes; without that file it starts with the two fixed images.
+    ''' </summary>
+    Public Sub load_pipe_icons(ByVal parentLex As lex)
+        G_pipeIcons = New ImageList
+        G_pipeIcons.ColorDepth = ColorDepth.Depth32Bit
+        Try
+            Using fs As New IO.FileStream(G_storePath & G_pipeIconFileName, IO.FileMode.Open, IO.FileAccess.Read)
+                G_pipeIcons.Images.AddRange(New Runtime.Serialization.Formatters.Binary.BinaryFormatter().Deserialize(fs))
+            End Using
+        Catch ex As Exception
+            ' no (readable) icon file yet
+        End Try
+        If G_pipeIcons.Images.Count < 2 Then
+            G_pipeIcons.Images.Clear()
+            G_pipeIcons.Images.Add(parentLex.img_pipe.Images.Item(0))
+            G_pipeIcons.Images.Add(My.Resources.Obj_Config)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Stores G_pipeIcons for load_pipe_icons; the Pipe Factory calls it with the pipes it saves.
+    ''' </summary>
+    Public Sub save_pipe_icons()
+        Using fs As New IO.FileStream(G_storePath & G_pipeIconFileName, IO.FileMode.Create, IO.FileAccess.Write)
+            Call New Runtime.Serialization.Formatters.Binary.BinaryFormatter().Serialize(fs, G_pipeIcons.Images.Cast(Of Image).ToArray())
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Returns label, or label_2, label_3, ... when another child of parentNode (ownNode aside)
+    ''' already has it. Menu items are stored under their labels, so siblings must differ; under
+    ''' Option Compare Text the comparison ignores case, as the registry does.
+    ''' </summary>
+    Public Function unique_node_label(ByVal parentNode As TreeNode, ByVal label As String, ByVal ownNode As TreeNode) As String
+        Dim i As Integer = 2
+        Dim newLabel As String = label
+        Dim exist As Boolean = True
+
+        Do While exist
+            exist = False
+            For Each nodein As TreeNode In parentNode.Nodes
+                If Not nodein.Equals(ownNode) AndAlso nodein.Text = newLabel Then
+                    exist = True
+                    newLabel = label & "_" & CStr(i)
+                    i = i + 1
+                    Exit For
+                End If
+            Next
+        Loop
+        Return newLabel
+    End Function
+
 End Module
