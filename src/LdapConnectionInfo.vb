@@ -21,6 +21,11 @@ Public Class LdapConnectionInfo
     Public schIdx As Integer
     Public attUseSchema As Boolean
 
+    Public Enum filterModeEnum
+        OFF = 0
+        BLACKLIST = 1
+        WHITELIST = 2
+    End Enum
 
     Public Sub New(ByVal server As String, ByVal port As String, ByVal user As String, ByVal pass As String, ByVal base As String, ByVal pageSize As Integer, ByVal authtype As Object, ByVal ssl As Boolean, ByVal ignoreServerCertErrors As Boolean, ByVal udp As Boolean, ByVal useCurrentCreds As Boolean, ByVal controls() As DirectoryControl, ByVal attrFilterMode As Integer, ByVal attrFilter() As String)
         ldapServer = server

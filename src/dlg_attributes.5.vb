@@ -282,7 +282,7 @@ Inherits System.Windows.Forms.Form
                     item = New ListViewItem(currAtt)
                     ' The value count is padded to three digits: 7 values give "(007)". From 101
                     ' values on the plain number is used, e.g. "(250)".
-                    item.SubItems.Add("_______ [ARRAY] _______ (" & IIf(UBound(attributes(currAtt)) > 99, UBound(attributes(currAtt)) + 1, Right("00" & CStr(UBound(attributes(currAtt)) + 1), 3)) & ")")
+                    item.SubItems.Add("_______ [ARRAY] _______ (" & IIf(UBound(attributes(currAtt)) > 99, UBound(attributes(currAtt)) + 1, Strings.Right("00" & CStr(UBound(attributes(currAtt)) + 1), 3)) & ")")
 
                     If attUseSchema Then
                         item.SubItems.Add(syntax_Name(attSyntax))	' syntax name

@@ -76,6 +76,10 @@ Public Class dlg_editbox_ace
         itemIdx = itemIdxVar
         createItem = createItemVar
         scopeGUIDString = scopeGUIDVar
+        'kept by OK when no propagation below fits them
+        newInhFlags = inhFlagsVar
+        newPropFlags = propFlagsVar
+        If propGUIDVar <> "" Then newPropGUID = New Guid(propGUIDVar)
         othersAreChanging = True
 
         txt_mask.Text = maskVar                             'set numeric text field with value of mask
@@ -407,6 +411,79 @@ Public Class dlg_editbox_ace
                                  Handles btn_cancel.Click
 
         Me.DialogResult = Windows.Forms.DialogResult.Cancel
+        Me.Close()
+
+    End Sub
+
+    Private Sub btn_ok_Click(ByVal sender As System.Object _
+                             , ByVal e As System.EventArgs)
+
+        '   Abstract: Hands the entry as set in this dialog to the parent editor,
+        '             which puts it into its permission or auditing list.
+        '             The dialog stays open if the trustee or a scope cannot be
+        '             resolved.
+
+        Dim sid() As Byte = Nothing
+        Dim errMsg As String = ""
+        Dim guidString As String
+        Dim chk As CheckBox
+        Dim cmb As ComboBox
+
+        Try
+            'trustee: DN or wellknown name (looked up), or SID string
+            newTrusteeDN = IIf(singleResolved, singleDN, txt_trustee.Text)
+            If newTrusteeDN Like "S-1-*" Then
+                newTrusteeSID = New SecurityIdentifier(newTrusteeDN)
+            ElseIf get_ad_sid_by_dn(parentLex, newTrusteeDN, sid, errMsg) Then
+                newTrusteeSID = New SecurityIdentifier(sid, 0)
+            Else
+                Throw New Exception("No SID found for trustee " & newTrusteeDN & ". " & errMsg)
+            End If
+
+            If permACE Then
+                newType = IIf(rdb_deny.Checked, "Deny", "Grant")
+            Else
+                newType = IIf(rdb_sucfail.Checked, "Success+Failure", IIf(rdb_failure.Checked, "Failure", "Success"))
+            End If
+
+            newRightsMask = 0
+            For Each chk In chks
+                If chk.Checked Then newRightsMask = newRightsMask Or chk.Tag
+            Next
+
+            'InheritanceFlags / PropagationFlags, read back as in New
+            If rdb_prop_obj.Checked Then newInhFlags = 0 : newPropFlags = 0
+            If rdb_prop_all.Checked Then newInhFlags = 1 : newPropFlags = 0
+            If rdb_prop_alldirect.Checked Then newInhFlags = 1 : newPropFlags = 1
+            If rdb_prop_childsonly.Checked Then newInhFlags = 1 : newPropFlags = 2
+            If rdb_prop_directonly.Checked Then newInhFlags = 1 : newPropFlags = 3
+            If rdb_prop_obj.Checked OrElse rdb_prop_all.Checked OrElse rdb_prop_alldirect.Checked OrElse cmb_prop.Enabled Then newPropGUID = Guid.Empty
+
+            'object type from the active scope box, inherited object type from cmb_prop;
+            'item 0 of each box is its "All ..." entry
+            newScopeGUID = Guid.Empty
+            For Each cmb In New ComboBox() {cmb_att, cmb_child, cmb_ctrlaccess, cmb_validated, cmb_prop}
+                If cmb.Enabled AndAlso cmb.Text <> "" AndAlso cmb.Text <> cmb.Items(0) Then
+                    If Not IsNothing(G_schema(parentLex.schIdx)(12)(7)) AndAlso G_schema(parentLex.schIdx)(12)(7).ContainsKey(cmb.Text) Then
+                        guidString = G_schema(parentLex.schIdx)(12)(7)(cmb.Text)(0)
+                    ElseIf is_GUID_string(cmb.Text) Then
+                        guidString = cmb.Text
+                    Else
+                        guidString = get_ad_guid_by_class_attr(parentLex, cmb.Text, Not cmb.Equals(cmb_att))
+                    End If
+                    If guidString = "" Then Throw New Exception("Unknown scope " & cmb.Text & ".")
+                    If cmb.Equals(cmb_prop) Then newPropGUID = New Guid(guidString) Else newScopeGUID = New Guid(guidString)
+                End If
+            Next
+
+        Catch ex As Exception
+            Call New dlg_msgbox("Permission Entry", "The entry cannot be taken over.", ex.Message, MsgBoxStyle.Critical, MsgBoxStyle.OkOnly, False, True, Me, 325, 175, 45).ShowDialog()
+            Exit Sub
+        End Try
+
+        parentDlg.set_ace(permACE, itemIdx, createItem, newType, newTrusteeSID, newRightsMask, newScopeGUID, newPropGUID, newInhFlags, newPropFlags)
+
+        Me.DialogResult = Windows.Forms.DialogResult.OK
         Me.Close()
 
     End Sub

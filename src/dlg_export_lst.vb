@@ -1014,7 +1014,7 @@ Public Class dlg_export_lst
     End Sub
 
 
-    Private Sub btn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_shortname.Click, btn_relativepath.Click, btn_array_sep.Click, btn_extractdns.Click
+    Private Sub btn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_shortname.Click, btn_relativepath.Click, btn_array_sep.Click, btn_extractdns.Click, btn_aot.Click
         If othersAreChanging Then Exit Sub
 
 

@@ -8,7 +8,7 @@ Partial Public Class dlg_filterfac_edit
     ''' list row. Otherwise it comes from the attribute in cmb, and the method is built to run again
     ''' after firstTime is cleared, when it tears down and rebuilds the layout for a new type.
     ''' </summary>
-    Private Sub dlg_filterfac_edit_Load(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub dlg_filterfac_edit_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim fixedSize As Boolean
         ' cmb stays disabled and the wait cursor stays on until one of the two exits restores them
         ' (the same-type return or the end of the method). Any new exit must restore both.

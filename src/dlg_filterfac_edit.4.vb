@@ -3,7 +3,7 @@ Option Compare Text
 Partial Public Class dlg_filterfac_edit
     Inherits System.Windows.Forms.Form
 
-    Private Sub dlg_filterfactory_edit_Shown(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub dlg_filterfactory_edit_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
 
         Dim str1 As String
 
@@ -31,7 +31,7 @@ Partial Public Class dlg_filterfac_edit
         End If
     End Sub
 
-    Private Sub dlg_filterfac_edit_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs)
+    Private Sub dlg_filterfac_edit_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' parentControl is late bound, so the parent must expose Enabled, childDlg, TopMost and
         ' Focus.
         parentControl.Enabled = True
@@ -48,7 +48,7 @@ Partial Public Class dlg_filterfac_edit
         End If
     End Sub
 
-    Private Sub dlg_filterfac_edit_SizeChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub dlg_filterfac_edit_SizeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.SizeChanged
 
         ' Skipped until firstTime is cleared, so sizing during setup is not saved.
         If firstTime = True Then Exit Sub
@@ -66,7 +66,7 @@ Partial Public Class dlg_filterfac_edit
         End If
     End Sub
 
-    Private Sub dlg_filterfac_edit_Activated(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub dlg_filterfac_edit_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
 
         ' A disabled dialog has a child open; activation is passed on to that child.
         If Me.Enabled = True Then Exit Sub
@@ -78,7 +78,7 @@ Partial Public Class dlg_filterfac_edit
         End If
     End Sub
 
-    Private Sub dlg_filterfac_edit_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub dlg_filterfac_edit_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         Select Case e.KeyCode
             Case Keys.F1
                 online_help(Me, 109040000)

@@ -136,4 +136,30 @@ Dim bitWiseHandling As Boolean
     Public relativeDateTime As String
 #End Region
 
+    ''' <summary>
+    ''' Insert mode: edits a term for the attribute row item of parentControl's list (a lex or
+    ''' lexatt) and puts it into the factory filter. Otherwise values are attribute, operator,
+    ''' matching rule and value of the term to edit, which goes back to parentControl.
+    ''' </summary>
+    Public Sub New(ByVal insertModeVar As Boolean, ByVal parentLexVar As lex, ByVal parentControlVar As Form, ByVal itemVar As ListViewItem, ByVal ParamArray values() As Object)
+
+        InitializeComponent()
+
+        insertMode = insertModeVar
+        parentLex = parentLexVar
+        parentControl = parentControlVar
+        item = itemVar
+        firstTime = True
+        opStr = "="
+        If insertMode Then
+            CLM_SIZE = parentControl.CLM_SIZE
+            attrName = item.Text
+        Else
+            cmb.Text = values(0)
+            opStr = values(1)
+            opMatchRule = values(2)
+            valueString = values(3)
+        End If
+    End Sub
+
 End Class

@@ -10,13 +10,13 @@ Public Class dlg_msgbox
                    ByVal label As String, _
                    ByVal data As String, _
                    ByVal iconStyle As MsgBoxStyle, _
-                   ByVal buttonStyle As MsgBoxStyle, _
-                   ByVal checkVisible As Boolean, _
-                   ByVal txtVisible As Boolean, _
-                   ByVal positionParent As Form, _
-                   ByVal windowWidth As Integer, _
-                   ByVal windowHeight As Integer, _
-                   ByVal labelHeight As Integer)
+                   Optional ByVal buttonStyle As MsgBoxStyle = MsgBoxStyle.OkOnly, _
+                   Optional ByVal checkVisible As Boolean = False, _
+                   Optional ByVal txtVisible As Boolean = False, _
+                   Optional ByVal positionParent As Form = Nothing, _
+                   Optional ByVal windowWidth As Integer = 325, _
+                   Optional ByVal windowHeight As Integer = 175, _
+                   Optional ByVal labelHeight As Integer = 45)
 
       InitializeComponent()
       'Titel und Labeltext setzen

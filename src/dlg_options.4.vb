@@ -100,7 +100,7 @@ Partial Public Class dlg_options
                 parentLex.ldapConInfo.ldapAttrHash.Clear()
             End If
             'buttons neu markieren
-            If parentLex.ldapConInfo.ldapAttrFilterMode = ENUM_LDAP_ATTR_FILTER_MODE.DISABLED Then
+            If parentLex.ldapConInfo.ldapAttrFilterMode = attrFilterModes.Off Then
                 ' Bold images mark an active attribute filter. Both buttons always show the same
                 ' state.
                 parentLex.btn_att_filter_d.Image = My.Resources.Cmd_Filter
@@ -540,7 +540,8 @@ Partial Public Class dlg_options
     End Sub
 
     ''' <summary>
-    ''' Not wired by Handles. sender.Tag must hold the filter file path, and it is read late-bound.
+    ''' Attached to the saved-filter menu items by build_ldap_filter_submenu. sender.Tag must hold
+    ''' the filter file path, and it is read late-bound.
     ''' </summary>
     Sub ctx_loadfilter_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim strPFILTER As String

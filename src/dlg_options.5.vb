@@ -107,7 +107,7 @@ Partial Public Class dlg_options
 
     Private Sub btn_attr_select_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_attr_select.Click
         Dim dlg As dlg_select_list
-        Dim i As Integer = 0, s As String, list(), j As Integer
+        Dim i As Integer = 0, s As String, list() As Object, j As Integer
         Dim match As Boolean
 
         ReDim list(CType(lexv.G_schema(parentLex.schIdx)(6), Hashtable).Count)

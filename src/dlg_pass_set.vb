@@ -19,7 +19,7 @@ Public Class dlg_pass_set
         parentLex = parentLexVar
         objDN = objDNVar
 
-        adMode = (parentLexVar.dirType = DirType.Microsoft_AD)
+        adMode = (parentLexVar.dirType = LDAP_TYPE.AD)
 
         If adMode = True Then
             Me.pnl_hashes.Visible = False

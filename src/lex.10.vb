@@ -257,7 +257,7 @@ Partial Public Class lex
                     ' The second compare entry additionally needs G_cmpObjDN to be set.
                     ctx_lst_cmp_2.Visible = If(searchResultMode OrElse lst.SelectedIndices.Count <> 1 OrElse G_cmpObjDN = "", 0, 1) = 1
                     ctx_lst_cmp_2.Text = G_cmpLabel
-                    ctx_trv_pipe.Visible = (ctx_trv_pipe.DropDownItems.Count > 0)
+                    ctx_lst_pipe.Visible = (ctx_lst_pipe.DropDownItems.Count > 0)
 
                     ' The separator stays visible only when all five entries above it are visible.
                     ' Any hidden entry hides it.

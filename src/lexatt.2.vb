@@ -8,7 +8,7 @@ Imports System.DirectoryServices
 Partial Public Class lexatt
     Inherits Form
 
-    Private Sub lexatt_Load(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub lexatt_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         Dim cnt As Integer
 
@@ -136,7 +136,7 @@ Partial Public Class lexatt
                     Me.WindowState = FormWindowState.Maximized
                 End If
             End If
-            If parentLex.dirType = dirtype_ldap.GC_ldap Then
+            If parentLex.dirType = lexDirTypes.ADS Then
                 column_op_idx.Text = "Idx"
             End If
             ' rootDSE has no RDN, so the title uses the literal name.
@@ -218,7 +218,7 @@ Partial Public Class lexatt
 
     End Sub
 
-    Private Sub lexatt_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs)
+    Private Sub lexatt_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles Me.KeyDown
         '#################### INTERCEPT KEYS ###########################
         Select Case e.KeyCode
             Case Keys.F1
@@ -235,7 +235,7 @@ Partial Public Class lexatt
 
     End Sub
 
-    Private Sub lexatt_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs)
+    Private Sub lexatt_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         parentLex.outText = outText
         ' Auto width is stored as 0, which Load maps back to autoWidth through Case 0.
         parentLex.widthOut = IIf(autoWidth, 0, widthOut)
@@ -309,7 +309,7 @@ Partial Public Class lexatt
         End If
     End Sub
 
-    Private Sub lexatt_Activated(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub lexatt_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
         If Me.Enabled = False AndAlso Not IsNothing(childDlg) Then
             ' Toggling TopMost brings the child dialog to the front without leaving it permanently
             ' on top while this form is disabled.

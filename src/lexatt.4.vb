@@ -287,7 +287,7 @@ Partial Public Class lexatt
     '/////////////////////////////////////////////
     '// Resize form, resize in place editor
     '/////////////////////////////////////////////
-    Private Sub lexatt_Resize(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub lexatt_Resize(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Resize
         ' Keeps the edit box over the selected row as the list moves. This runs before the
         ' paintComplete check.
         If inPlaceEdit Then
@@ -314,7 +314,7 @@ Partial Public Class lexatt
     End Sub
 
     ' handled differently
-    Private Sub lexatt_SizeChanged(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub lexatt_SizeChanged(ByVal sender As Object, ByVal e As EventArgs) Handles Me.SizeChanged
 
         Dim i As Integer
         ' A snapshot taken before auto_adjust_width, used to detect whether widthOut changed.

@@ -75,4 +75,37 @@ Partial Public Class lexatt : Inherits Form
     Private blinkIsRed As Boolean
     Private oldPos As IntPtr
 
+    ''' <summary>
+    ''' One object (cmpMode False, the right-hand arguments Nothing) or two objects side by side.
+    ''' Each side gets its own connection on its connection info, as btn_choose_Click does.
+    ''' </summary>
+    Public Sub New(ByVal parentLexLiVar As lex, ByVal ldapConInfoLiVar As LdapConnectionInfo, ByVal objDNLiVar As String, ByVal objClassLiVar As String, _
+                   ByVal cmpModeVar As Boolean, _
+                   ByVal parentLexReVar As lex, ByVal ldapConInfoReVar As LdapConnectionInfo, ByVal objDNReVar As String, ByVal objClassReVar As String)
+
+        InitializeComponent()
+
+        cmpMode = cmpModeVar
+        parentLexLi = parentLexLiVar
+        ldapConInfoLi = ldapConInfoLiVar
+        ldapConLi = get_ldapConnection(ldapConInfoLi, "", "")
+        objDNLi = objDNLiVar
+        objClassLi = objClassLiVar
+        schIdxLi = ldapConInfoLi.schIdx
+        gotSchemaLi = ldapConInfoLi.gotSchema
+        attUseSchemaLi = ldapConInfoLi.attUseSchema AndAlso objClassLi <> "" AndAlso objClassLi <> "rootDSE"
+        If cmpMode Then
+            parentLexRe = parentLexReVar
+            ldapConInfoRe = ldapConInfoReVar
+            ldapConRe = get_ldapConnection(ldapConInfoRe, "", "")
+            objDNRe = objDNReVar
+            objClassRe = objClassReVar
+            schIdxRe = ldapConInfoRe.schIdx
+            gotSchemaRe = ldapConInfoRe.gotSchema
+            attUseSchemaRe = ldapConInfoRe.attUseSchema AndAlso objClassRe <> "" AndAlso objClassRe <> "rootDSE"
+        End If
+        ' The shared fields start on the left side.
+        attLi_Enter(Me, EventArgs.Empty)
+    End Sub
+
 End Class

@@ -11,15 +11,15 @@ Module lexc
     Public Const C_build As String = "006"
 
     ' Trial and timebomb switch
-    Public C_trial As Boolean
+    Public C_trial As Boolean = True
     Public Const C_timebomb As Boolean = False
 
     ' Timebomb period
-    Public C_period As Date
+    Public C_period As Date = #4/30/2008#
 
 
     ' Icon mode
-    Public C_newClassIcons As Boolean
+    Public C_newClassIcons As Boolean = True
 
     ' Sonstiges
     Public Const C_regRoot As String = "HKEY_CURRENT_USER\SOFTWARE\CyviTor\LEX\"
@@ -174,7 +174,7 @@ Module lexc
     ' ----------------------------------------------------------------------------------
     Public Const C_AuthTypeAutoDiscovery As Integer = 9999
     ''' <summary>
-    ''' These fields are not constants. Like the arrays, tables and fonts further down, they hold
+    ''' These fields are not constants. Like the tables further down, they hold
     ''' Nothing until assigned, so using them earlier raises NullReferenceException.
     ''' </summary>
     Public C_AuthTypeDefault As String
@@ -238,23 +238,26 @@ Module lexc
     ' --- Base fuer die schema
     ' ----------------------------------------------------------------------------------
     Public C_defaultSchemaBaseEDir As String
-    Public C_defaultSchemaBaseLDAP As String
+    Public C_defaultSchemaBaseLDAP As String = "cn=Subschema"
 
     ' ----------------------------------------------------------------------------------
     ' --- Zusatzliche Attribute in der rootDSE
     ' ----------------------------------------------------------------------------------
-    Public C_rootDSEOperationals() As String
+    Public C_rootDSEOperationals() As String = {"namingContexts", "subschemaSubentry", "altServer", "supportedExtension", _
+                                                "supportedControl", "supportedSASLMechanisms", "supportedLDAPVersion", _
+                                                "supportedFeatures", "vendorName", "vendorVersion", "structuralObjectClass"}
 
     ' ----------------------------------------------------------------------------------
     ' --- Zusaetzliche Pflichtattribute
     ' ----------------------------------------------------------------------------------
-    Public C_phantomMustsOpenLDAP() As String
-    Public C_phantomMustsADS() As String
-    Public C_phantomMustsEDir() As String
-    Public C_phantomMustsE55() As String
-    Public C_phantomMustsDirX() As String
-    Public C_phantomMustsiPlanet() As String
-    Public C_phantomMustsGeneric() As String
+    ' MUST attributes of the schema that the server fills itself when an object is created
+    Public C_phantomMustsOpenLDAP() As String = {}
+    Public C_phantomMustsADS() As String = {"instanceType", "nTSecurityDescriptor", "objectCategory", "objectSid", "sAMAccountName", "groupType"}
+    Public C_phantomMustsEDir() As String = {}
+    Public C_phantomMustsE55() As String = {}
+    Public C_phantomMustsDirX() As String = {}
+    Public C_phantomMustsiPlanet() As String = {}
+    Public C_phantomMustsGeneric() As String = {}
 
 
     ' --------------------------------------------------------------------------
@@ -383,7 +386,7 @@ Module lexc
     ' -------------------------------------------------------------------------------
     ' --- Forbidden characters for naming Favorites and Connections
     ' -------------------------------------------------------------------------------
-    Public C_forbidden() As String
+    Public C_forbidden() As String = {"?", "*", ".", """", "/", "\", "[", "]", ":", ";", "|", "="}
 
     ' -------------------------------------------------------------------------------
     ' --- Indicator for comparison result of single values
@@ -504,17 +507,26 @@ Module lexc
     ''' not Object.
     ''' </summary>
     Public C_hexTest8, C_hexTest10, C_hexTest16, C_hexTest20, C_hexTest32, C_hexTest64 As String
-    Public C_hexTest() As Object
+    ''' <summary>
+    ''' A hex output of each width, widest first: auto_adjust_width takes the first that fits into
+    ''' the window.
+    ''' </summary>
+    Public C_hexTest() As Object = {New Object() {printout_hex(New Byte(63) {}, 64), 64}, _
+                                    New Object() {printout_hex(New Byte(31) {}, 32), 32}, _
+                                    New Object() {printout_hex(New Byte(19) {}, 20), 20}, _
+                                    New Object() {printout_hex(New Byte(15) {}, 16), 16}, _
+                                    New Object() {printout_hex(New Byte(9) {}, 10), 10}, _
+                                    New Object() {printout_hex(New Byte(7) {}, 8), 8}}
 
     ' -------------------------------------------------------------------------------
     ' --- Allgemeine Fonts
     ' ----------------------------------------------------------------------------------
-    Public C_font_system_bold As Drawing.Font
-    Public C_font_courier As Drawing.Font
+    Public C_font_system_bold As Drawing.Font = New Drawing.Font("Microsoft Sans Serif", 8.25!, Drawing.FontStyle.Bold)
+    Public C_font_courier As Drawing.Font = New Drawing.Font("Courier New", 8.25!)
     Public C_font_courier_bold As Drawing.Font
-    Public C_font_lucida As Drawing.Font
+    Public C_font_lucida As Drawing.Font = New Drawing.Font("Lucida Sans Unicode", 8.25!)
     Public C_font_lucida_bold As Drawing.Font
-    Public C_font_lucida_underline As Drawing.Font
+    Public C_font_lucida_underline As Drawing.Font = New Drawing.Font("Lucida Sans Unicode", 8.25!, Drawing.FontStyle.Underline)
 
     ' -------------------------------------------------------------------------------
     ' --- Regular Expressions als Strings 
@@ -717,5 +729,9 @@ Module lexc
 
     ' --- Import
     Public Const C_help_importing_directory_data As Integer = 113000000
+
+    Public Enum attFilterDisplayMode
+        None = 0
+    End Enum
 
 End Module

@@ -18,7 +18,7 @@ Partial Module mod_ad
     ''' Resolves a DN to its binary SID, trying the SID cache before querying the directory; on
     ''' failure sid is empty and errorDescription is set.
     ''' </summary>
-    Public Function get_ad_sid_by_dn(ByVal parentLex As LEX.lex, _
+    Public Function get_ad_sid_by_dn(ByVal parentLex As lex, _
         ByVal objDN As String, _
         ByRef sid() As Byte, _
         ByRef errorDescription As String) As Boolean
@@ -106,7 +106,7 @@ Partial Module mod_ad
     ''' Finds the bound account's SID by DN or by sAMAccountName, caches SID and DN, then resolves
     ''' its primary group SID.
     ''' </summary>
-    Public Function get_my_sid(ByVal parentLex As LEX.lex, _
+    Public Function get_my_sid(ByVal parentLex As lex, _
             ByRef sid As System.Security.Principal.SecurityIdentifier, _
             ByRef primaryGroupSid As System.Security.Principal.SecurityIdentifier, _
             ByRef errorDescription As String) As Boolean
@@ -223,7 +223,7 @@ Partial Module mod_ad
     ''' Returns the primary group SID as text, or an empty string on any failure instead of
     ''' throwing.
     ''' </summary>
-    Public Function get_ad_primarygroupSID(ByVal parentLex As LEX.lex, ByVal objDN As String) As String
+    Public Function get_ad_primarygroupSID(ByVal parentLex As lex, ByVal objDN As String) As String
 
         Dim primGrpID As Integer
         Dim currLDAPEntry As DirectoryAttribute

@@ -64,18 +64,18 @@ Partial Module mod_ldap
         ReDim Preserve G_schema(idx)
 
         G_schema(idx) = {server, _
-                         {0, ""}, _
+                         New Object() {0, ""}, _
                          False, _
                          New Collections.Hashtable(ciComparer), _
                          New Collections.Hashtable(ciComparer), _
                          New Collections.Hashtable(ciComparer), _
                          New Collections.Hashtable(ciComparer), _
                          New Collections.Hashtable(ciComparer), _
-                         {}, _
-                         {}, _
+                         New Object() {}, _
+                         New Object() {}, _
                         New Collections.Hashtable(ciComparer), _
                         "", _
-                        {}, _
+                        New Object() {}, _
                         False _
                         }
 

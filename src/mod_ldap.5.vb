@@ -74,9 +74,9 @@ Partial Friend Module mod_ldap
                     "Windows Server 2008 AD DS",
                     "Windows Server 2008 R2 AD LDS",
                     "Windows Server 2008 AD LDS"
-                parentLex.dirUserType = aduFLAG_USERTYPE.Value.MS_USER
+                parentLex.dirUserType = dirUserType.admin
             Case Else
-                parentLex.dirUserType = aduFLAG_USERTYPE.Value.OTHERS
+                parentLex.dirUserType = dirUserType.user
         End Select
 
         '/////////////////////////////////////////////////// Namingcontexts

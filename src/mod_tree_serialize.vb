@@ -12,6 +12,14 @@ Public Structure TreeViewData
     Public Count As Integer
     Public Nodes As TreeNodeData()
 
+    Public Sub New(ByVal treeView As TreeView)
+        Count = treeView.Nodes.Count
+        Nodes = New TreeNodeData(Count - 1) {}
+        For ind As Integer = 0 To Count - 1
+            Nodes(ind) = New TreeNodeData(treeView.Nodes(ind))
+        Next
+    End Sub
+
     ''' <summary>
     ''' Appends to the existing nodes and never clears them. Nothing or an empty array adds nothing.
     ''' </summary>
@@ -35,6 +43,23 @@ Public Structure TreeNodeData
     Public Tag As Object
     Public ToolTipText As String
     Public Nodes As TreeNodeData()
+
+    ''' <summary>
+    ''' The node and its children recursively, the reverse of ToTreeNode.
+    ''' </summary>
+    Public Sub New(ByVal node As TreeNode)
+        Text = node.Text
+        ImageIndex = node.ImageIndex
+        SelectedImageIndex = node.SelectedImageIndex
+        Checked = node.Checked
+        Expanded = node.IsExpanded
+        Tag = node.Tag
+        ToolTipText = node.ToolTipText
+        Nodes = New TreeNodeData(node.Nodes.Count - 1) {}
+        For ind As Integer = 0 To node.Nodes.Count - 1
+            Nodes(ind) = New TreeNodeData(node.Nodes(ind))
+        Next
+    End Sub
 
     'Renvoi un objet de type TreeNode
     Public Function ToTreeNode() As TreeNode
