@@ -2,7 +2,7 @@ Option Compare Text
 Partial Public Class lex
 
 #Region "Reload View"
-    Public Sub mnu_view_reload_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Public Sub mnu_view_reload_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnu_view_reload.Click
         If lst.Focused Then
             ' get lst focused object (for reselection later)
             If lst.SelectedIndices.Count = 1 Then
@@ -34,7 +34,7 @@ Partial Public Class lex
             End If
         End If
     End Sub
-    Private Sub mnu_view_reload_entiretree_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnu_view_reload_entiretree_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnu_view_reload_entiretree.Click, btn_trv_recache.Click
         ' refresh entire tree
         If Me.isFullyCached Then
             fill_cache(True, True)
@@ -133,7 +133,7 @@ Partial Public Class lex
     End Sub
 #End Region
 #Region "Tools"
-    Private Sub mnu_tools_DropDownOpening(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub mnu_tools_DropDownOpening(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnu_tools.DropDownOpening
         ' strip events do not raise a dropdown opening event.. so we will use the parent dropdown event to take care of it!
         mnu_tools_usefilterfac.Enabled = att.Focused
         ' compare
@@ -150,7 +150,7 @@ Partial Public Class lex
         mnu_tools_openfilterfac.Enabled = True
         mnu_tools_pipefac.Enabled = True
     End Sub
-    Private Sub mnu_tools_cmp_1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnu_tools_cmp_1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnu_tools_cmp_1.Click, ctx_lst_cmp_1.Click
         ' dlg setup
         If attShowTrvItem Then
             G_cmpObjDN = trv.SelectedNode.Tag
@@ -173,7 +173,7 @@ Partial Public Class lex
         End If
         G_cmpLabel = "Compare With """ & tmp & """"
     End Sub
-    Private Sub mnu_tools_cmp2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnu_tools_cmp2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnu_tools_cmp_2.Click, ctx_lst_cmp_2.Click
         If attShowTrvItem Then
             cmp_window(trv.SelectedNode.Tag, trv.SelectedNode.ToolTipText)
         Else
@@ -186,15 +186,15 @@ Partial Public Class lex
         Dim dlg As New dlg_filterfac(Me, Me, True)
         dlg.Visible = True
     End Sub
-    Private Sub mnu_tools_export_lst_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnu_tools_export_lst_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnu_tools_export_lst.Click, ctx_lst_export.Click
         Dim dlg As New dlg_export_lst(Me)
         dlg.Visible = True
     End Sub
-    Private Sub mnu_tools_export_att_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnu_tools_export_att_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnu_tools_export_att.Click, ctx_att_export.Click
         Dim dlg As New dlg_export_att(Me)
         dlg.Visible = True
     End Sub
-    Private Sub mnu_tools_import_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnu_tools_import_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnu_tools_import.Click, ctx_trv_import.Click
         Dim dlg As New dlg_import(Me)
         dlg.Visible = True
     End Sub
@@ -306,7 +306,7 @@ Partial Public Class lex
     End Function
 #End Region
 #Region "Addons"
-    Private Sub mnu_addons_DropDownOpening(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub mnu_addons_DropDownOpening(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnu_addons.DropDownOpening
         ' a) find out whether TokenGroups SID Translation could be useful - if we have a tokengroup sid attribute visible
         Dim hasTokenGroupSid As Boolean = False
         If att_exploded Then
@@ -324,31 +324,31 @@ Partial Public Class lex
         ' passes the check above.
         mnu_tools_currentsidresolve.Enabled = hasTokenGroupSid
     End Sub
-    Private Sub mnu_tools_resolve_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnu_tools_resolve_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnu_tools_currentsidresolve.Click, ctx_att_sidresolve.Click
         ' Does nothing unless the attribute view is expanded, matching the menu check.
         If att_exploded Then
             resolve_sids_guids(Me, att, outFriendlyNames, outNovDNs, CLM_SIZE)
         End If
     End Sub
-    Private Sub mnu_tools_convert_int_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnu_tools_convert_int_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnu_tools_convert_int.Click
         Dim dlg As New dlg_editbox(Me, Nothing, Nothing, "converter_int", Nothing, attObjClass, CLM_SIZE, False, True, True)
         dlg.Visible = True
     End Sub
-    Private Sub mnu_tools_convert_hex_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnu_tools_convert_hex_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnu_tools_convert_hex.Click
         Dim dlg As New dlg_editbox(Me, Nothing, Nothing, "converter_hex", Nothing, attObjClass, CLM_SIZE, False, True, True)
         dlg.Visible = True
     End Sub
-    Private Sub mnu_tools_convert_guids_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnu_tools_convert_guids_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnu_tools_convert_guids.Click
         Dim dlg As New dlg_editbox(Me, Nothing, Nothing, "converter_guid", Nothing, attObjClass, CLM_SIZE, False, True, True)
         dlg.Visible = True
     End Sub
-    Private Sub mnu_tools_convert_sids_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnu_tools_convert_sids_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnu_tools_convert_sids.Click
         Dim dlg As New dlg_editbox(Me, Nothing, Nothing, "converter_sid", Nothing, attObjClass, CLM_SIZE, False, True, True)
         dlg.Visible = True
     End Sub
 #End Region
 #Region "Options"
-    Private Sub mnu_tool_options_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnu_tool_options_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnu_tools_options.Click
         Dim dlg As New dlg_options(Me)
         ' Options always open on the first tab.
         dlg.tbc.SelectedIndex = 0

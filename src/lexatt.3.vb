@@ -106,6 +106,45 @@ Partial Public Class lexatt
         End If
     End Sub
 
+    ' Purpose  : Compare the object of this window with another object the user selects
+    ' Receive  :
+    ' Return   : Nothing
+    Private Sub btn_compare_Click(ByVal sender As System.Object, _
+                                  ByVal e As System.EventArgs) Handles btn_compare.Click
+        Dim dlg_exp As lex
+        If inPlaceEdit Then close_inplace_edit(Me, True)
+
+        ' This window's object becomes the left side, as mnu_tools_cmp_1_Click marks it.
+        G_cmpObjDN = objDNLi
+        G_cmpObjClass = objClassLi
+        G_cmpConInfo = New LdapConnectionInfo(ldapConInfoLi)
+        G_cmpLex = parentLexLi
+        Dim tmp As Object = get_rdn_pure(G_cmpObjDN)
+        If Len(tmp) > 12 Then
+            tmp = Microsoft.VisualBasic.Left(tmp, 10) & "..."
+        End If
+        G_cmpLabel = "Compare With """ & tmp & """"
+
+        ' The other object is picked as in btn_choose_Click.
+        dlg_exp = New lex(parentLexLi, False, True, Me, Nothing)
+        dlg_exp.specialHeaderBase.Text = "Select the object to compare"
+        dlg_exp.specialHeaderText.Text = ""
+        dlg_exp.lst.MultiSelect = False
+        dlg_exp.ouTree = parentLexLi.ouTree.Clone
+        dlg_exp.ldapFirstObj = objDNLi
+        If Not dlg_exp.explore(parentLexLi.ldapConInfo, "(objectClass=*)", parentLexLi.ldapLinkedAttrHandling) Then Exit Sub
+
+        Enabled = False
+        childDlg = dlg_exp
+        ' The picker holds the connection of the picked object, so it opens the compare window
+        ' like the Compare menu of the window the second object was selected in.
+        If dlg_exp.ShowDialog = DialogResult.OK Then
+            dlg_exp.cmp_window(dlg_exp.selectedObjectDN(0), dlg_exp.selectedObjectClass(0))
+        End If
+        Me.Enabled = True
+        childDlg = Nothing
+    End Sub
+
     '*** Steuerfläche unten *************************************************
     ' Purpose  : Handle viewing the attributes close button
     ' Receive  :
