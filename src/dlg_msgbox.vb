@@ -105,7 +105,8 @@ Public Class dlg_msgbox
       Handles btn_left.Click
 
       ' Option Compare Text makes these matches case-insensitive, and they must match the texts
-      ' set in the constructor.
+      ' set in the constructor. closeIt is set first: setting DialogResult may close the form at once.
+      closeIt = True
       Select Case btn_left.Text
         Case "Yes"
           Me.DialogResult = DialogResult.Yes
@@ -116,7 +117,6 @@ Public Class dlg_msgbox
         Case "Ignore"
           Me.DialogResult = DialogResult.Ignore
       End Select
-      closeIt = True
       Me.Close()
     End Sub
 
@@ -124,6 +124,7 @@ Public Class dlg_msgbox
     Handles btn_right.Click
       ' The designer gives this button DialogResult.Cancel, which the click applies first; this
       ' Select then replaces it.
+      closeIt = True
       Select Case btn_right.Text
         Case "Cancel"
           Me.DialogResult = DialogResult.Cancel
@@ -134,7 +135,6 @@ Public Class dlg_msgbox
         Case "No", "Ignore All"
           Me.DialogResult = DialogResult.No
       End Select
-      closeIt = True
       Me.Close()
 
     End Sub
@@ -156,8 +156,8 @@ Public Class dlg_msgbox
     End Sub
 
     Private Sub btn_abort_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_abort.Click
-      Me.DialogResult = DialogResult.Abort
       closeIt = True
+      Me.DialogResult = DialogResult.Abort
       Me.Close()
     End Sub
 
