@@ -230,7 +230,7 @@ Partial Public Class lex
     ''' </summary>
     Public containerClasses As Hashtable
     Public namingContextes As Hashtable
-    Public pseudoContainers As Hashtable
+    Public pseudoContainers As New Hashtable(ciComparer)
     Public gotSchema As Boolean
     Public translateLDAPSyntaxes As Boolean
     Public timeStringSyntax As Integer
@@ -253,8 +253,8 @@ Partial Public Class lex
     ''' already present and ArgumentNullException when the key is Nothing, while assigning through
     ''' the indexer replaces the existing value.
     ''' </summary>
-    Public mruList As SortedList
-    Public moveList As Hashtable
+    Public mruList As New SortedList
+    Public moveList As New Hashtable
     Public moveIdx As Integer
     Public moveMax As Integer
     Public favLabel As String
@@ -324,7 +324,7 @@ Partial Public Class lex
     Public searchDlgToClose As Form
 
     'List (main) shared variables
-    Public lstCache As ArrayList
+    Public lstCache As New ArrayList
     Public lstAttributes As String
     Public lstAttrColumnsStr As String()
     ''' <summary>
@@ -356,19 +356,19 @@ Partial Public Class lex
     ''' Each of these lookup tables follows the same Hashtable rules as containerClasses. A missing
     ''' key yields Nothing, not an exception.
     ''' </summary>
-    Public lst_attr_DN As Hashtable
-    Public lst_attr_Octet As Hashtable
-    Public lst_attr_Time As Hashtable
-    Public lst_attr_Int As Hashtable
-    Public lst_attr_MSDT As Hashtable
-    Public lst_attr_MSInterval As Hashtable
-    Public lst_attr_NovTimer As Hashtable
-    Public lst_attr_MSSids As Hashtable
-    Public lst_attr_GUIDs As Hashtable
+    Public lst_attr_DN As New Hashtable(ciComparer)
+    Public lst_attr_Octet As New Hashtable(ciComparer)
+    Public lst_attr_Time As New Hashtable(ciComparer)
+    Public lst_attr_Int As New Hashtable(ciComparer)
+    Public lst_attr_MSDT As New Hashtable(ciComparer)
+    Public lst_attr_MSInterval As New Hashtable(ciComparer)
+    Public lst_attr_NovTimer As New Hashtable(ciComparer)
+    Public lst_attr_MSSids As New Hashtable(ciComparer)
+    Public lst_attr_GUIDs As New Hashtable(ciComparer)
     ''' <summary>
     ''' lst_standard_columns follows the same SortedList rules as mruList.
     ''' </summary>
-    Public lst_standard_columns As SortedList
+    Public lst_standard_columns As New SortedList
 
     'Attribute (Right lower) shared variables
     Public outHex As Boolean
@@ -399,7 +399,7 @@ Partial Public Class lex
     Public CLM_SIZE As Integer 'Font-Height + margin
 
     'Attribute Expansion
-    Public attExpandedLines As Hashtable
+    Public attExpandedLines As New Hashtable(ciComparer)
 
     'some worker status variables
     Public attWorking As Boolean

@@ -236,6 +236,47 @@ Module mod_loadsave
         End Try
     End Sub
     ''' <summary>
+    ''' Builds one menu item per saved filter file (*.txt) below the filter folder plus subDir, and a
+    ''' submenu for every subfolder that holds some. The file path goes into Tag, and the click
+    ''' handler of the calling form (dialogNum 1 to 5, see show_ldap_filter_pulldown) reads it from
+    ''' there. Errors reach the caller.
+    ''' </summary>
+    Sub build_ldap_filter_submenu(ByVal subDir As String, ByVal dialogNum As Integer, ByVal parentDlg As Form, ByRef items As ToolStripMenuItem())
+        Dim filterDir As New DirectoryInfo(G_storePath & C_filterSubDir & subDir)
+        Dim subItems() As ToolStripMenuItem = Nothing
+        Dim newItem As ToolStripMenuItem
+
+        items = New ToolStripMenuItem() {}
+        ' Subfolders first, each as a submenu; empty ones are left out.
+        For Each subFolder As DirectoryInfo In filterDir.GetDirectories()
+            build_ldap_filter_submenu(subDir & "\" & subFolder.Name, dialogNum, parentDlg, subItems)
+            If subItems.Length > 0 Then
+                newItem = New ToolStripMenuItem(subFolder.Name)
+                newItem.DropDownItems.AddRange(subItems)
+                ReDim Preserve items(items.Length)
+                items(items.Length - 1) = newItem
+            End If
+        Next
+        For Each filterFile As FileInfo In filterDir.GetFiles("*.txt")
+            newItem = New ToolStripMenuItem(Replace(filterFile.Name, ".txt", ""))
+            newItem.Tag = filterFile.FullName
+            Select Case dialogNum
+                Case 1
+                    AddHandler newItem.Click, AddressOf CType(parentDlg, dlg_connect).ctx_loadfilter_Click
+                Case 2
+                    AddHandler newItem.Click, AddressOf CType(parentDlg, dlg_options).ctx_loadfilter_Click
+                Case 3
+                    AddHandler newItem.Click, AddressOf CType(parentDlg, dlg_search).ctx_loadfilter_Click
+                Case 4
+                    AddHandler newItem.Click, AddressOf CType(parentDlg, dlg_filterfac).ctx_loadfilter_Click
+                Case 5
+                    AddHandler newItem.Click, AddressOf CType(parentDlg, lex).btn_lst_filter_Click
+            End Select
+            ReDim Preserve items(items.Length)
+            items(items.Length - 1) = newItem
+        Next
+    End Sub
+    ''' <summary>
     ''' clmsListSet changes only after a successful write. On cancel or error it keeps the caller's
     ''' value.
     ''' </summary>
