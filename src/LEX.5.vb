@@ -471,7 +471,7 @@ Partial Public Class lex
             ' VirtualListSize is reset before the cache is cleared, so the virtual list no longer
             ' asks for rows from the old cache.
             lst.VirtualListSize = 0
-            lst.Items.Clear()
+            If lst.Items.Count > 0 Then lst.Items.Clear()
             lstCache.Clear()
 
             att.Items.Clear()

@@ -457,7 +457,7 @@ Public Class get_lst_worker
         ' The list is virtual, so only its size is set here. Index i in lst.Items corresponds to
         ' lstCache(i) in sorted order.
         If parentLex.lst.VirtualListSize > 0 Then parentLex.lst.EnsureVisible(0)
-        parentLex.lst.Items.Clear()
+        If parentLex.lst.Items.Count > 0 Then parentLex.lst.Items.Clear()
         parentLex.lst.VirtualListSize = parentLex.lstCache.Count
         parentLex.lst.EndUpdate()
         If C_trial Then

@@ -121,7 +121,7 @@ Partial Public Class lex
             lstKeyJumpStart = 0
         End If
 
-        lst.Items.Clear()
+        If lst.Items.Count > 0 Then lst.Items.Clear()
         If lst.SelectedIndices.Count = 1 Then lst.Items(lst.SelectedIndices(0)).EnsureVisible()
         lst.EndUpdate()
         lbl_status2.Text = ""

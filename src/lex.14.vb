@@ -394,7 +394,7 @@ Partial Public Class lex
         ' Emptied before lstCache is re-sorted, then sized back, so item indices match cache
         ' positions again.
         lst.VirtualListSize = 0
-        lst.Items.Clear()
+        If lst.Items.Count > 0 Then lst.Items.Clear()
 
         lst.BeginUpdate()
         ' Re-sorted on the current column because the displayed text just changed.
@@ -466,7 +466,7 @@ Partial Public Class lex
             Next
 
             lst.VirtualListSize = 0
-            lst.Items.Clear()
+            If lst.Items.Count > 0 Then lst.Items.Clear()
 
             lst.BeginUpdate()
             lstCache.Sort(0, lstCache.Count, New LstSortWrapper.SortComparer(True, lstSortColumn, Me))

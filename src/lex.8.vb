@@ -188,7 +188,7 @@ Partial Public Class lex
             sync_nodes(Me, trv.Nodes(0), ouTree)
         Else
             trv.Nodes.Clear()
-            lst.Items.Clear()
+            If lst.Items.Count > 0 Then lst.Items.Clear()
 
             trv.Nodes.Add(ouTree)
             trv.CollapseAll()

@@ -120,7 +120,7 @@ Partial Public Class lex
         ' lst_RetrieveVirtualItem from being asked for indexes the cache no longer holds.
         lst.VirtualListSize = 0
         lstCache.Clear()
-        lst.Items.Clear()
+        If lst.Items.Count > 0 Then lst.Items.Clear()
         Dim requestWorker As New get_lst_worker(Me, CStr(trv.SelectedNode.Tag))
         requestWorker.workerThread.RunWorkerAsync()
     End Sub

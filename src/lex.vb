@@ -228,7 +228,7 @@ Partial Public Class lex
     ''' Nothing key, while writing through the indexer overwrites the existing value. Reading an
     ''' absent key returns Nothing instead of throwing, so callers have to test for Nothing.
     ''' </summary>
-    Public containerClasses As Hashtable
+    Public containerClasses As New Hashtable(ciComparer)
     Public namingContextes As Hashtable
     Public pseudoContainers As New Hashtable(ciComparer)
     Public gotSchema As Boolean

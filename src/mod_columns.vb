@@ -134,7 +134,7 @@ Module mod_columns
         If parentLex.att.Focused Then parentLex.focusNewList = False
         ' The virtual size is zeroed before clearing the items.
         parentLex.lst.VirtualListSize = 0
-        parentLex.lst.Items.Clear()
+        If parentLex.lst.Items.Count > 0 Then parentLex.lst.Items.Clear()
         parentLex.lstHighWater += 1
 
         parentLex.myColumnsLstChanging = True
