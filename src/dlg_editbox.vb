@@ -96,7 +96,7 @@ Public Class dlg_editbox
         End If
         Icon = parentLex.Icon
 
-        Dim widths() As Integer = {60, 55, 220, 130, 40, 40, 40, 40, 45, 45, 50, 220}
+        Dim widths() As Integer = {60, 65, 220, 130, 40, 40, 40, 40, 45, 45, 50, 220}
         Dim names() As String = {"Type", "Inherited", "Trustee", "Object", "Full", "Read", "Write", "List", "Create", "Delete", "Special", "Applies to"}
         For i As Integer = 0 To names.Length - 1
             lst_perm.Columns.Add(names(i), widths(i))

@@ -234,7 +234,7 @@ Partial Public Class lex
     Public gotSchema As Boolean
     Public translateLDAPSyntaxes As Boolean
     Public timeStringSyntax As Integer
-    Public adGC As String
+    Public adGC As String = ""
     ''' <summary>
     ''' This connection is held apart from ldapCon, so it needs its own disposal when it is replaced
     ''' or no longer needed. Disposing ldapCon does not release it unless both fields hold the same
