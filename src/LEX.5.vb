@@ -222,6 +222,7 @@ Partial Public Class lex
                 copy_mnu_to_btns(Me, 1, btn_lst_fav.DropDownItems, Nothing)
             Else
                 'standard mode
+                Me.nextParent = Me
                 outDeepTree = False
                 Me.btn_cancel.Visible = False
                 Me.btn_ok.Visible = False

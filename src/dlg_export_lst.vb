@@ -1711,7 +1711,7 @@ Public Class dlg_export_lst
         Try
             If G_export_relativepaths Then
                 ' Extractname beim letzen backslash abe
-                outputMainFileName = Strings.Left(outputMainFileName, InStrRev(outputMainFileName, "\", , CompareMethod.Text) - 1)
+                outputMainFileName = Strings.Left(outputMainFileName, InStrRev(Replace(outputMainFileName, "/", "\"), "\", , CompareMethod.Text) - 1)
                 ' Replace with CompareMethod.Text ignores case when matching the folder part.
                 link = "." & Replace(outputFileName, outputMainFileName, "", , , CompareMethod.Text)
             End If

@@ -273,7 +273,7 @@ Public Class get_dirtype_worker
             linkedAttrDefault = mod_ldap.linked_attribute_handling_default(dirType)
 
             mod_helper.update_profile(profileName, G_storePath, 13, CStr(dirType))
-            mod_helper.update_profile(profileName, G_storePath, 17, CStr(linkedAttrDefault))
+            mod_helper.update_profile(profileName, G_storePath, 17, IIf(linkedAttrDefault, "1", "0"))
         End If
 
         For Each thisItem In parentProf.Items

@@ -550,7 +550,7 @@ finishLoad:
         ' With the status bar off, status, progress and visibility calls do nothing. set_lst_max
         ' and the cursor setter still apply.
         If Not parentLex.statusBar Then Exit Sub
-        If parentLex.lbl_status2.InvokeRequired Then
+        If parentLex.InvokeRequired Then
             Dim myDelegate As New mod_helper.delegate_string(AddressOf Me.set_lst_status)
             parentLex.Invoke(myDelegate, New Object() {strVar})
         Else
@@ -561,7 +561,7 @@ finishLoad:
 
     Private Sub set_lst_progress(ByVal intvar As Integer)
         If Not parentLex.statusBar Then Exit Sub
-        If parentLex.pgb_status2.InvokeRequired Then
+        If parentLex.InvokeRequired Then
             Dim myDelegate As New delegate_integer(AddressOf Me.set_lst_progress)
             parentLex.Invoke(myDelegate, New Object() {intvar})
         Else
@@ -570,7 +570,7 @@ finishLoad:
     End Sub
 
     Private Sub set_lst_max(ByVal intvar As Integer)
-        If parentLex.pgb_status2.InvokeRequired Then
+        If parentLex.InvokeRequired Then
             Dim myDelegate As New delegate_integer(AddressOf Me.set_lst_max)
             parentLex.Invoke(myDelegate, New Object() {intvar})
         Else
@@ -580,7 +580,7 @@ finishLoad:
 
     Private Sub set_pgb_visible(ByVal bool As Boolean)
         If Not parentLex.statusBar Then Exit Sub
-        If parentLex.pgb_status2.InvokeRequired Then
+        If parentLex.InvokeRequired Then
             Dim myDelegate As New delegate_boolean(AddressOf Me.set_pgb_visible)
             parentLex.Invoke(myDelegate, New Object() {bool})
         Else

@@ -1272,7 +1272,7 @@ exit_sub:
     Private Sub set_cache_progress(ByVal intvar As Integer)
 
         'cache progr. bar'
-        If parentLex.pgb_status1.InvokeRequired Then
+        If parentLex.InvokeRequired Then
             Dim parX As New mod_helper.delegate_integer(AddressOf set_cache_progress)
             Dim args() As Object = {intvar}
             parentLex.Invoke(parX, args)
@@ -1285,7 +1285,7 @@ exit_sub:
     Private Sub set_cache_pgb_maxsize(ByVal intvar As Integer)
 
         'cache progr. bar'
-        If parentLex.pgb_status1.InvokeRequired Then
+        If parentLex.InvokeRequired Then
             Dim parX As New mod_helper.delegate_integer(AddressOf set_cache_pgb_maxsize)
             Dim args() As Object = {intvar}
             parentLex.Invoke(parX, args)

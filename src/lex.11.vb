@@ -713,6 +713,7 @@ Partial Public Class lex
 
     If Not cliForce Then ' administrative LEX lockdown?
       Dim lx As New lex(nextParent, False, False, Nothing, Nothing)
+      lx.disconnected = True
       lx.connect()
     Else
       Dim nonconnect As New dlg_msgbox("LEX Connections", "New connections are administratively forbidden", "", MsgBoxStyle.Exclamation, MsgBoxStyle.OkOnly, False, True, Me, 325, 110, 60)

@@ -524,7 +524,7 @@ Partial Public Class lex
         ' so this method does not re-enter itself while it strips the "TRIAL" items.
         lstSelectionHandlerActive = False
 
-        For Each i In lst.SelectedIndices
+        For Each i In New ArrayList(lst.SelectedIndices)
             If lst.Items(i).Tag = "TRIAL" Then
                 lst.Items(i).Selected = False
                 hasTrialItem = True

@@ -184,7 +184,7 @@ Partial Public Class lex
     ''' String fields start as Nothing. In VB, Nothing compares equal to "" with =, but calling a
     ''' member such as Length or Trim on it throws NullReferenceException.
     ''' </summary>
-    Public currentProf As String
+    Public currentProf As String = ""
     Public firstProf As String
     Public passSet As Boolean
     'CLI-Options
@@ -343,7 +343,7 @@ Partial Public Class lex
     Public focusObj As String
     Public focusNewList As Boolean
     Public addMRU As Boolean
-    Public lstOldDn As String
+    Public lstOldDn As String = ""
 
     Public lstEmptyClicked As Boolean
     Public lstEmptyOldItem As ListViewItem
@@ -351,7 +351,7 @@ Partial Public Class lex
     Public createObjClass As String
     Private lstKeyJump As String
     Public lstKeyJumpStart As Integer
-    Private lstSelectionHandlerActive As Boolean
+    Private lstSelectionHandlerActive As Boolean = True
     ''' <summary>
     ''' Each of these lookup tables follows the same Hashtable rules as containerClasses. A missing
     ''' key yields Nothing, not an exception.

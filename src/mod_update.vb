@@ -21,6 +21,7 @@ Module mod_update
 
       url = ""
       If checkDate Then
+         If Not lexv.G_checkUpdates Then Return False
          Select Case lexv.G_checkUpdateFrequency
             Case 0
                If Fix(Now().Subtract(lexv.G_checkUpdateLast).TotalDays) < 1 Then

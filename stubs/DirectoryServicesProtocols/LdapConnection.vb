@@ -235,6 +235,7 @@ Namespace System.DirectoryServices.Protocols
         Private Sub close_novell()
             If novell Is Nothing Then Return
             Try
+                stop_tls_reader(novell)
                 novell.Disconnect()
             Catch
             End Try
@@ -256,11 +257,26 @@ Namespace System.DirectoryServices.Protocols
             SyncLock open
                 For Each con As N.LdapConnection In open
                     Try
+                        stop_tls_reader(con)
                         con.Disconnect()
                     Catch
                     End Try
                 Next
             End SyncLock
+        End Sub
+
+        ' Novell's Disconnect closes a TLS stream while its reader thread still reads from it; Mono's
+        ' SslStream then throws an AggregateException, which the reader (it catches IOException and
+        ' ThreadAbortException) lets through, and that ends the process. So the reader is stopped first.
+        Private Shared Sub stop_tls_reader(con As N.LdapConnection)
+            If Not con.SecureSocketLayer Then Return
+            Const flags As Reflection.BindingFlags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
+            Dim inner As Object = GetType(N.LdapConnection).GetField("conn", flags).GetValue(con)
+            If inner Is Nothing Then Return
+            Dim reader As Threading.Thread = TryCast(inner.GetType().GetField("reader", flags).GetValue(inner), Threading.Thread)
+            If reader Is Nothing OrElse reader Is Threading.Thread.CurrentThread Then Return
+            reader.Abort()
+            reader.Join(2000)
         End Sub
 
         Public Sub Dispose() Implements IDisposable.Dispose
