@@ -33,13 +33,31 @@ Public Module LexSession
             ready.WaitOne()
         End If
         Dim failure As Exception = Nothing
-        pumpForm.Invoke(New MethodInvoker(Sub()
-                                          Try
-                                              body()
-                                          Catch ex As Exception
-                                              failure = ex
-                                          End Try
-                                      End Sub))
+        Dim done As New ManualResetEvent(False)
+        pumpForm.BeginInvoke(New MethodInvoker(Sub()
+                                                   Try
+                                                       body()
+                                                   Catch ex As Exception
+                                                       failure = ex
+                                                   Finally
+                                                       done.Set()
+                                                   End Try
+                                               End Sub))
+        If Not done.WaitOne(120000) Then
+            ' A modal dialog nobody answers: its message loop still runs posted calls, so close it
+            ' from there and fail with its text instead of hanging the run.
+            Dim texts As String = ""
+            pumpForm.Invoke(New MethodInvoker(Sub()
+                                                  For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                                                      If f.Modal Then
+                                                          texts &= f.Text & ": " & AllText(f) & vbNewLine
+                                                          f.Close()
+                                                      End If
+                                                  Next
+                                              End Sub))
+            done.WaitOne(30000)
+            Throw New TimeoutException("the test did not finish; open dialogs: " & texts)
+        End If
         If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
     End Sub
 
@@ -65,15 +83,32 @@ Public Module LexSession
     ''' </summary>
     Public Function OpenLex(ByVal ParamArray nameValues() As String) As Global.LEX.lex
         InitOnce()
+        NewProgramRun()
         Dim cli As New Hashtable
         For i As Integer = 0 To nameValues.Length - 1 Step 2
             cli.Add(nameValues(i), nameValues(i + 1))
         Next
         Dim w As New Global.LEX.lex(Nothing, False, False, Nothing, cli)
+        ' As lexstart_load: the window starts marked as disconnected.
+        w.disconnected = True
         w.Show()
         w.connect()
         Return w
     End Function
+
+    ''' <summary>
+    ''' Makes the next window the first of a program run again: CloseAll disposes windows without
+    ''' counting G_lexNum down, and load_settings (run by a first window) adds to these lists.
+    ''' </summary>
+    Public Sub NewProgramRun()
+        Global.LEX.lexv.G_lexNum = 0
+        For Each list As Hashtable In {Global.LEX.lexv.G_MSDateTimeAttributesList, Global.LEX.lexv.G_MSIntervalAttributesList,
+                                       Global.LEX.lexv.G_BinaryOptionAttributesList, Global.LEX.lexv.G_BitmapAttributesList,
+                                       Global.LEX.lexv.G_GUIDAttributesList, Global.LEX.lexv.G_PasswordTextAttributesList,
+                                       Global.LEX.lexv.G_PasswordBinaryAttributesList, Global.LEX.lexv.G_AttShortDNsList}
+            list.Clear()
+        Next
+    End Sub
 
     ''' <summary>An admin connection to the OpenLDAP test server, waited for until the list is filled.</summary>
     Public Function OpenAdmin(ByVal ParamArray extra() As String) As Global.LEX.lex
