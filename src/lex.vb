@@ -211,7 +211,7 @@ Partial Public Class lex
     Public ldapFilterPure As String
     Public ldapCert As X509Certificate2
     Public ldapBaseObjectClass As String
-    Public ldapFirstObj As String
+    Public ldapFirstObj As String = ""
     Public ldapLinkedAttrHandling As Boolean
     Public schIdx As Integer
     Public dirType As Integer
