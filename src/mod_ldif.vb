@@ -788,7 +788,7 @@ Module mod_ldif
                     Case "<"
                         ' Read value from file reference (Return as binary value)
                         Try
-                            fileName = Replace(valueString.Substring(1).Trim.ToLower, "file://", "", 1, -1, vbTextCompare).Trim
+                            fileName = Replace(valueString.Substring(1).Trim, "file://", "", 1, -1, vbTextCompare).Trim
                             fileName = My.Computer.FileSystem.CombinePath(ldifDirectory, fileName)
                             fStream = New IO.FileStream(fileName, IO.FileMode.Open, IO.FileAccess.Read)
                             fileData = {}
@@ -896,7 +896,7 @@ Module mod_ldif
                 Case "<"
                     ' Read value from file reference (Return as binary value)
                     Try
-                        fileName = Replace(valueString.Substring(1).Trim.ToLower, "file://", "", 1, -1, vbTextCompare).Trim
+                        fileName = Replace(valueString.Substring(1).Trim, "file://", "", 1, -1, vbTextCompare).Trim
                         fileName = My.Computer.FileSystem.CombinePath(ldifDirectory, fileName)
                         fStream = New IO.FileStream(fileName, IO.FileMode.Open, IO.FileAccess.Read)
                         fileData = {}

@@ -10,7 +10,28 @@ Public Class ExportImportTests
 
     Public Sub New()
         Directory.CreateDirectory(dir)
-        ' The export settings LEX keeps between runs, at their defaults.
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Directory.Delete(dir, True)
+    End Sub
+
+    ' --- shared steps of these tests -----------------------------------------------------------
+
+    ''' <summary>
+    ''' The program's first window, connected as admin (CloseAll skips the closing that counts the
+    ''' windows down), with the export settings LEX keeps between runs at their defaults. The first
+    ''' window loads the settings, which fill these tables once per program run.
+    ''' </summary>
+    Private Shared Function Open(ByVal ParamArray extra() As String) As Global.LEX.lex
+        Global.LEX.lexv.G_lexNum = 0
+        For Each table As Hashtable In {Global.LEX.lexv.G_MSDateTimeAttributesList, Global.LEX.lexv.G_MSIntervalAttributesList,
+                                        Global.LEX.lexv.G_BinaryOptionAttributesList, Global.LEX.lexv.G_BitmapAttributesList,
+                                        Global.LEX.lexv.G_GUIDAttributesList, Global.LEX.lexv.G_PasswordTextAttributesList,
+                                        Global.LEX.lexv.G_PasswordBinaryAttributesList, Global.LEX.lexv.G_AttShortDNsList}
+            table.Clear()
+        Next
+        Dim w = OpenAdmin(extra)
         Global.LEX.lexv.G_export_append = False
         Global.LEX.lexv.G_export_header = True
         Global.LEX.lexv.G_export_hex = False
@@ -20,13 +41,8 @@ Public Class ExportImportTests
         Global.LEX.lexv.G_export_shortname = True
         Global.LEX.lexv.G_export_relativepaths = True
         Global.LEX.lexv.G_export_arraysep = False
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Directory.Delete(dir, True)
-    End Sub
-
-    ' --- shared steps of these tests -----------------------------------------------------------
+        Return w
+    End Function
 
     ''' <summary>Selects the tree node below the root called name, as a click does, and waits for the list.</summary>
     Private Shared Sub SelectNode(ByVal w As Global.LEX.lex, ByVal name As String)
@@ -41,13 +57,12 @@ Public Class ExportImportTests
         Return w.lstCache.Cast(Of Global.LEX.LstSortWrapper)().Select(Function(c) CStr(c.sortItem.Tag)).Where(Function(dn) dn <> "TRIAL").ToList()
     End Function
 
-    ''' <summary>Lists the container again until the entry dn is not hidden by the trial mark.</summary>
+    ''' <summary>Lists the container again (as F5 in the list does) until the trial mark does not hide dn.</summary>
     Private Shared Sub ShowEntry(ByVal w As Global.LEX.lex, ByVal node As String, ByVal dn As String)
         SelectNode(w, node)
         Do Until Shown(w).Contains(dn)
-            w.trv.SelectedNode = w.trv.Nodes(0)
+            w.show_new_lst()
             WaitFor(Function() w.lbl_lst.Text.StartsWith("Objects (") AndAlso Not w.lbl_status2.Visible)
-            SelectNode(w, node)
         Loop
     End Sub
 
@@ -86,6 +101,7 @@ Public Class ExportImportTests
         Assert.True(dlg.IsDisposed, "the export dialog stays open")
     End Sub
 
+    ''' <summary>The cell texts of a row of the Excel stand-in's file, empty cells included.</summary>
     Private Shared Function Cells(ByVal row As XElement) As List(Of String)
         Dim ss As XNamespace = "urn:schemas-microsoft-com:office:spreadsheet"
         Dim result As New List(Of String)
@@ -99,13 +115,12 @@ Public Class ExportImportTests
         Return result
     End Function
 
-    Private Shared Sub Ldap(ByVal tool As String, ByVal args As String)
-        Dim psi As New ProcessStartInfo(tool, "-x -c -H ldap://" & LdapServer & " -D " & Admin & " -w " & AdminPass & " " & args)
+    ''' <summary>Deletes the entries a test made (ldapdelete as admin; missing ones are skipped).</summary>
+    Private Shared Sub LdapDelete(ByVal ParamArray dns() As String)
+        Dim psi As New ProcessStartInfo("ldapdelete", "-x -c -H ldap://" & LdapServer & " -D " & Admin & " -w " & AdminPass & " """ & String.Join(""" """, dns) & """")
         psi.UseShellExecute = False
-        psi.RedirectStandardOutput = True
         psi.RedirectStandardError = True
         Using p As Process = Process.Start(psi)
-            p.StandardOutput.ReadToEnd()
             p.StandardError.ReadToEnd()
             p.WaitForExit()
         End Using
@@ -137,7 +152,7 @@ Public Class ExportImportTests
             {"uid=bob,ou=people,dc=lex,dc=test", {"bob", "inetOrgPerson", "Bob Brown", "bob@lex.test"}},
             {"cn=Jürgen Größe,ou=people,dc=lex,dc=test", {"Jürgen Größe", "inetOrgPerson", "Jürgen Größe", ""}}}
         OnUi(Sub()
-                 Dim w = OpenAdmin("col", "~~objectType~~,cn,mail")
+                 Dim w = Open("col", "~~objectType~~,cn,mail")
                  Try
                      SelectNode(w, "people")
                      Dim rows = Shown(w)
@@ -190,7 +205,7 @@ Public Class ExportImportTests
     <Fact>
     Public Sub Object_list_columns_chosen_for_data_files_get_one_file_per_entry_linked_from_the_ldif()
         OnUi(Sub()
-                 Dim w = OpenAdmin("col", "~~objectType~~,cn,jpegPhoto")
+                 Dim w = Open("col", "~~objectType~~,cn,jpegPhoto")
                  Try
                      ShowEntry(w, "people", "uid=alice,ou=people,dc=lex,dc=test")
                      w.mnu_tools_export_lst.PerformClick()
@@ -226,11 +241,12 @@ Public Class ExportImportTests
     <Fact>
     Public Sub Attribute_export_writes_the_selected_entrys_values_binary_ones_as_hex()
         OnUi(Sub()
-                 Dim w = OpenAdmin()
+                 Dim w = Open()
                  Try
                      ShowEntry(w, "people", "uid=alice,ou=people,dc=lex,dc=test")
                      Dim i As Integer = w.lstCache.Cast(Of Global.LEX.LstSortWrapper)().ToList().FindIndex(Function(c) CStr(c.sortItem.Tag).StartsWith("uid=alice,"))
                      w.lst.Focus()
+                     w.lst.SelectedIndices.Clear()
                      w.lst.Items(i).Selected = True
                      WaitFor(Function() w.attObj = "uid=alice,ou=people,dc=lex,dc=test" AndAlso Not w.attWorking AndAlso w.att.Items.Count > 0)
                      w.att.Items.Cast(Of ListViewItem)().First(Function(it) it.Text = "jpegPhoto").Selected = True
@@ -251,7 +267,7 @@ Public Class ExportImportTests
                      Assert.True(seen.Count = 1, String.Join(" / ", seen))
                      Dim all = File.ReadAllText(Path.Combine(dir, "all.txt"))
                      Assert.StartsWith("uid=alice,ou=people,dc=lex,dc=test", all)
-                     Assert.Contains("mail" & Environment.NewLine, all)
+                     Assert.Contains(vbCrLf & "mail" & vbCrLf, all)
                      Assert.Contains("alice@lex.test", all)
                      Assert.Contains("FF D8 FF E0 00 10 4A 46 49 46 00 01 01 00 FF D9", all)
                  Finally
@@ -264,7 +280,8 @@ Public Class ExportImportTests
 
     <Fact>
     Public Sub Ldif_import_adds_modifies_deletes_and_renames_entries()
-        File.WriteAllText(Path.Combine(dir, "desc.txt"), "read from a file")
+        Directory.CreateDirectory(Path.Combine(dir, "Values"))
+        File.WriteAllText(Path.Combine(dir, "Values", "desc.txt"), "read from a file")
         File.WriteAllText(Path.Combine(dir, "changes.ldif"), String.Join(vbLf, {
             "version: 1",
             "",
@@ -274,7 +291,7 @@ Public Class ExportImportTests
             "objectClass: inetOrgPerson",
             "cn: lex-imp-a",
             "sn: A",
-            "description:< file://desc.txt",
+            "description:< file://./Values/desc.txt",
             "",
             "dn: cn=lex-imp-b,ou=groups,dc=lex,dc=test",
             "changetype: add",
@@ -299,17 +316,17 @@ Public Class ExportImportTests
             "newrdn: cn=lex-imp-c",
             "deleteoldrdn: 1",
             ""}))
-        OnUi(Sub()
-                 Dim w = OpenAdmin()
-                 Try
-                     Dim output = Import(w, Path.Combine(dir, "changes.ldif"), False)
-                     Assert.Contains("add:2; delete:1; modify:1; moddn:1", output)
-                     Assert.Contains("LDAP protocol errors:0; LDIF syntax errors:0; LDIF syntax warnings:0", output)
-                 Finally
-                     CloseAll()
-                 End Try
-             End Sub)
         Try
+            OnUi(Sub()
+                     Dim w = Open()
+                     Try
+                         Dim output = Import(w, Path.Combine(dir, "changes.ldif"), False)
+                         Assert.Contains("add:2; delete:1; modify:1; moddn:1", output)
+                         Assert.Contains("LDAP protocol errors:0; LDIF syntax errors:0; LDIF syntax warnings:0", output)
+                     Finally
+                         CloseAll()
+                     End Try
+                 End Sub)
             Dim found = LdapSearch("ou=groups," & Base, "(cn=lex-imp-*)", "cn", "sn", "mail", "description")
             Assert.Equal("dn: cn=lex-imp-c,ou=groups,dc=lex,dc=test", found.Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).Where(Function(l) l.StartsWith("dn:")).Single())
             Assert.Contains("sn: A2", found)
@@ -317,7 +334,7 @@ Public Class ExportImportTests
             Assert.Contains("description: read from a file", found)
             Assert.DoesNotContain("cn: lex-imp-a", found)
         Finally
-            Ldap("ldapdelete", "cn=lex-imp-a,ou=groups,dc=lex,dc=test cn=lex-imp-b,ou=groups,dc=lex,dc=test cn=lex-imp-c,ou=groups,dc=lex,dc=test")
+            LdapDelete("cn=lex-imp-a,ou=groups,dc=lex,dc=test", "cn=lex-imp-b,ou=groups,dc=lex,dc=test", "cn=lex-imp-c,ou=groups,dc=lex,dc=test")
         End Try
     End Sub
 
@@ -345,7 +362,7 @@ Public Class ExportImportTests
             ""}))
         Try
             OnUi(Sub()
-                     Dim w = OpenAdmin()
+                     Dim w = Open()
                      Try
                          ' Lax (the default): each bad line is reported and the import goes on.
                          Dim output = Import(w, Path.Combine(dir, "bad.ldif"), False)
@@ -355,7 +372,7 @@ Public Class ExportImportTests
                          Assert.Contains("add:2; delete:0; modify:0; moddn:0", output)
                          Assert.Contains("LDAP protocol errors:1; LDIF syntax errors:2", output)
                          Assert.Equal(2, LdapSearch("ou=groups," & Base, "(cn=lex-bad-*)", "cn").Split({"dn: "}, StringSplitOptions.RemoveEmptyEntries).Length)
-                         Ldap("ldapdelete", "cn=lex-bad-a,ou=groups,dc=lex,dc=test cn=lex-bad-c,ou=groups,dc=lex,dc=test")
+                         LdapDelete("cn=lex-bad-a,ou=groups,dc=lex,dc=test", "cn=lex-bad-c,ou=groups,dc=lex,dc=test")
 
                          ' Strict ("Stop import if errors occur"): the first bad line ends the import.
                          output = Import(w, Path.Combine(dir, "bad.ldif"), True)
@@ -368,7 +385,7 @@ Public Class ExportImportTests
                      End Try
                  End Sub)
         Finally
-            Ldap("ldapdelete", "cn=lex-bad-a,ou=groups,dc=lex,dc=test cn=lex-bad-c,ou=groups,dc=lex,dc=test")
+            LdapDelete("cn=lex-bad-a,ou=groups,dc=lex,dc=test", "cn=lex-bad-c,ou=groups,dc=lex,dc=test")
         End Try
     End Sub
 

@@ -6,14 +6,16 @@ Public Class StartTests
 
     <Fact>
     Public Sub Start_form_is_lexstart_and_program_ends_after_the_last_form()
-        Dim app As Object = Activator.CreateInstance(GetType(Global.LEX.lexstart).Assembly.GetType("LEX.My.MyApplication", True), True)
-        Dim flags As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public
-        Assert.Equal(Microsoft.VisualBasic.ApplicationServices.ShutdownMode.AfterAllFormsClose,
-                     CType(app.GetType().GetProperty("ShutdownStyle", flags).GetValue(app, Nothing), Microsoft.VisualBasic.ApplicationServices.ShutdownMode))
-        app.GetType().GetMethod("OnCreateMainForm", flags).Invoke(app, Nothing)
-        Dim mainForm As Form = CType(app.GetType().GetProperty("MainForm", flags).GetValue(app, Nothing), Form)
-        Assert.IsType(Of Global.LEX.lexstart)(mainForm)
-        mainForm.Dispose()
+        OnUi(Sub()
+            Dim app As Object = Activator.CreateInstance(GetType(Global.LEX.lexstart).Assembly.GetType("LEX.My.MyApplication", True), True)
+            Dim flags As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public
+            Assert.Equal(Microsoft.VisualBasic.ApplicationServices.ShutdownMode.AfterAllFormsClose,
+                         CType(app.GetType().GetProperty("ShutdownStyle", flags).GetValue(app, Nothing), Microsoft.VisualBasic.ApplicationServices.ShutdownMode))
+            app.GetType().GetMethod("OnCreateMainForm", flags).Invoke(app, Nothing)
+            Dim mainForm As Form = CType(app.GetType().GetProperty("MainForm", flags).GetValue(app, Nothing), Form)
+            Assert.IsType(Of Global.LEX.lexstart)(mainForm)
+            mainForm.Dispose()
+        End Sub)
     End Sub
 
     <Fact>
