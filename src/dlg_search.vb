@@ -15,6 +15,10 @@ Public Class dlg_search
     ''' resolved form.
     ''' </summary>
     Public realtiveFilter As String = ""
+    ''' <summary>
+    ''' The result window of the last search, kept until it shows.
+    ''' </summary>
+    Private searchLex As lex
 
     Public Sub New(ByVal parentLexVar As lex, ByVal baseDN As String, ByVal baseObjectClass As String, ByVal isTreeRoot As Boolean)
         InitializeComponent()
@@ -45,6 +49,21 @@ Public Class dlg_search
     Private Sub dlg_search_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         ' A later search result must not close a dialog that is gone.
         If parentLex.searchDlgToClose Is Me Then parentLex.searchDlgToClose = Nothing
+        close_failed_search()
+    End Sub
+
+    ''' <summary>
+    ''' A result window whose list load ended without showing it (the server refused the search)
+    ''' is closed, so no unseen window stays open. isFirstLstLoad is cleared when a load ends.
+    ''' </summary>
+    Private Sub close_failed_search()
+        If Not IsNothing(searchLex) AndAlso Not searchLex.IsDisposed AndAlso Not searchLex.Visible AndAlso Not searchLex.isFirstLstLoad Then
+            searchLex.Close()
+            If parentLex.lbl_status1.Text = "Searching objects..." Then
+                parentLex.lbl_status1.Text = ""
+                parentLex.lbl_status1.Visible = False
+            End If
+        End If
     End Sub
 
     Private Sub dlg_search_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
@@ -142,7 +161,6 @@ Public Class dlg_search
     ''' </summary>
     Private Sub btn_search_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_search.Click
         Dim conInfo As New LdapConnectionInfo(parentLex.ldapConInfo)
-        Dim searchLex As lex
 
         If realtiveFilter.Trim = "" Then txt_filter.Text = "(objectClass=*)"
         If chk_gc.Checked Then
@@ -153,6 +171,7 @@ Public Class dlg_search
             conInfo.ldapBase = txt_base.Text.Trim
         End If
 
+        close_failed_search()
         Me.Cursor = Cursors.WaitCursor
         parentLex.searchDlgToClose = Me
         parentLex.lbl_status1.Text = "Searching objects..."

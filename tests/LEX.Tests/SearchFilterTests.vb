@@ -43,17 +43,17 @@ Public Class SearchFilterTests
 
                      Dim people = Search(w, "ou=people," & Base, "(objectClass=inetOrgPerson)")
                      Assert.Equal(4, people.lstCache.Count)
-                     Assert.Contains("uid=carol,ou=sales,ou=people,dc=lex,dc=test", Dns(people))
 
                      Dim none = Search(w, Base, "(cn=nosuchentry)")
                      Assert.Equal(0, none.lstCache.Count)
 
-                     ' double-click on a hit shows it in the main window
-                     Dim i = Dns(people).IndexOf("uid=carol,ou=sales,ou=people,dc=lex,dc=test")
+                     ' double-click on a hit (one without the trial mark) shows it in the main window
+                     Dim i = Dns(people).FindIndex(Function(dn) dn <> "trial")
+                     Dim container = Dns(people)(i).Substring(Dns(people)(i).IndexOf(",") + 1)
                      people.lst.SelectedIndices.Clear()
                      people.lst.SelectedIndices.Add(i)
                      people.GetType().GetMethod("lst_Doubleclick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(people, {people.lst, EventArgs.Empty})
-                     WaitFor(Function() w.trv.SelectedNode IsNot Nothing AndAlso CStr(w.trv.SelectedNode.Tag).ToLower() = "ou=sales,ou=people,dc=lex,dc=test")
+                     WaitFor(Function() w.trv.SelectedNode IsNot Nothing AndAlso CStr(w.trv.SelectedNode.Tag).ToLower() = container)
                  Finally
                      CloseAll()
                  End Try
@@ -74,7 +74,12 @@ Public Class SearchFilterTests
                                             End Sub, Sub(f) CType(f, Global.LEX.dlg_msgbox).btn_right.PerformClick())
                      Assert.Single(seen)
                      Assert.Contains("Could not read objects from container", seen(0))
+                     ' the dialog stays for a corrected filter; closing it also closes the unseen result window
                      Assert.False(dlg.IsDisposed)
+                     Dim failed = CType(dlg.GetType().GetField("searchLex", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(dlg), Global.LEX.lex)
+                     Assert.False(failed.Visible)
+                     dlg.Close()
+                     Assert.True(failed.IsDisposed)
                  Finally
                      CloseAll()
                  End Try
@@ -90,6 +95,12 @@ Public Class SearchFilterTests
                      ' a term from an attribute of the selected entry, into the factory filter
                      w.trv.SelectedNode = w.trv.Nodes(0).Nodes.Cast(Of TreeNode)().First(Function(n) n.Text = "people")
                      WaitFor(Function() w.lbl_lst.Text.StartsWith("Objects (") AndAlso Not w.lbl_status2.Visible)
+                     ' The trial version hides every 4th row, moving on by one row per reload.
+                     For attempt As Integer = 1 To 4
+                         If Dns(w).Contains("uid=alice,ou=people,dc=lex,dc=test") Then Exit For
+                         w.show_new_lst()
+                         WaitFor(Function() w.lbl_lst.Text.StartsWith("Objects (") AndAlso Not w.lbl_status2.Visible)
+                     Next
                      w.lst.Focus()
                      w.lst.SelectedIndices.Clear()
                      w.lst.Items(Dns(w).IndexOf("uid=alice,ou=people,dc=lex,dc=test")).Selected = True
@@ -144,6 +155,9 @@ Public Class SearchFilterTests
                  Finally
                      Global.LEX.lexv.G_ldapFactoryFilter = oldFilter
                      Global.LEX.lexv.G_ldapFactoryFilterRelative = oldFilter
+                     For Each f In Application.OpenForms.OfType(Of Global.LEX.dlg_filterfac)().ToList()
+                         f.Close()
+                     Next
                      CloseAll()
                  End Try
              End Sub)
@@ -157,13 +171,14 @@ Public Class SearchFilterTests
                  ' and the window is taken for AD, so the editor picks the AD flag editors.
                  Dim schema = CType(Global.LEX.lexv.G_schema(w.schIdx)(6), Hashtable)
                  Dim oldDirType = w.dirType
+                 Dim fac As Global.LEX.dlg_filterfac = Nothing
                  Try
                      schema("userAccountControl") = schema("uidNumber")
                      schema("groupType") = schema("uidNumber")
                      schema("sAMAccountType") = schema("uidNumber")
                      w.dirType = 2
                      w.mnu_tools_openfilterfac.PerformClick()
-                     Dim fac = OpenForm(Of Global.LEX.dlg_filterfac)()
+                     fac = OpenForm(Of Global.LEX.dlg_filterfac)()
 
                      Dim ed As New Global.LEX.dlg_filterfac_edit(False, w, fac, Nothing, "userAccountControl", "=", ":1.2.840.113556.1.4.803:", "")
                      ed.Visible = True
@@ -210,6 +225,8 @@ Public Class SearchFilterTests
                      schema.Remove("groupType")
                      schema.Remove("sAMAccountType")
                      w.dirType = oldDirType
+                     ' Closing the factory enables the main window again, so it closes as usual.
+                     If fac IsNot Nothing AndAlso Not fac.IsDisposed Then fac.Close()
                      CloseAll()
                  End Try
              End Sub)
