@@ -179,8 +179,10 @@ Namespace System.DirectoryServices.Protocols
                 If novell Is Nothing OrElse Not novell.Connected Then
                     close_novell()
                     Dim con As New N.LdapConnection()
-                    ' Novell's finalizer can race its reader thread and kill the process.
+                    ' Novell's finalizers can race its reader thread and kill the process, and the one of
+                    ' its inner Connection waits for ever for a write lock when the AppDomain unloads.
                     GC.SuppressFinalize(con)
+                    GC.SuppressFinalize(inner_connection(con))
                     con.SecureSocketLayer = SessionOptions.SecureSocketLayer
                     Dim port As Integer = If(directory.port > 0, directory.port, If(SessionOptions.SecureSocketLayer, 636, 389))
                     Try
@@ -251,6 +253,7 @@ Namespace System.DirectoryServices.Protocols
 
         Shared Sub New()
             AddHandler AppDomain.CurrentDomain.ProcessExit, AddressOf close_all
+            AddHandler AppDomain.CurrentDomain.DomainUnload, AddressOf close_all
         End Sub
 
         Private Shared Sub close_all(sender As Object, e As EventArgs)
@@ -268,12 +271,16 @@ Namespace System.DirectoryServices.Protocols
         ' Novell's Disconnect closes a TLS stream while its reader thread still reads from it; Mono's
         ' SslStream then throws an AggregateException, which the reader (it catches IOException and
         ' ThreadAbortException) lets through, and that ends the process. So the reader is stopped first.
+        ' Novell's internal Connection object behind an LdapConnection.
+        Private Shared Function inner_connection(con As N.LdapConnection) As Object
+            Return GetType(N.LdapConnection).GetField("conn", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(con)
+        End Function
+
         Private Shared Sub stop_tls_reader(con As N.LdapConnection)
             If Not con.SecureSocketLayer Then Return
-            Const flags As Reflection.BindingFlags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
-            Dim inner As Object = GetType(N.LdapConnection).GetField("conn", flags).GetValue(con)
+            Dim inner As Object = inner_connection(con)
             If inner Is Nothing Then Return
-            Dim reader As Threading.Thread = TryCast(inner.GetType().GetField("reader", flags).GetValue(inner), Threading.Thread)
+            Dim reader As Threading.Thread = TryCast(inner.GetType().GetField("reader", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(inner), Threading.Thread)
             If reader Is Nothing OrElse reader Is Threading.Thread.CurrentThread Then Return
             reader.Abort()
             reader.Join(2000)
@@ -286,7 +293,10 @@ Namespace System.DirectoryServices.Protocols
             GC.SuppressFinalize(Me)
         End Sub
 
+        ' While the AppDomain unloads or the process ends, Novell's Disconnect can wait for ever on a
+        ' reader thread that is already gone, so a connection dropped without Dispose is left to the OS.
         Protected Overrides Sub Finalize()
+            If AppDomain.CurrentDomain.IsFinalizingForUnload() OrElse Environment.HasShutdownStarted Then Return
             close_novell()
         End Sub
 
