@@ -403,8 +403,9 @@ Partial Public Class lex
         att_exploded = False
         btn_lst_explode.Checked = att_exploded
         mnu_view_att.Checked = False
-        ' Focus returns to whichever pane drives the attribute view.
-        If attShowTrvItem = True Then trv.Focus() Else att.Focus()
+        ' Focus returns to whichever pane drives the attribute view. The collapsed att is off the
+        ' form and cannot take the focus (Mono would give it the focus all the same).
+        If attShowTrvItem = True Then trv.Focus() Else If att.FindForm() IsNot Nothing Then att.Focus()
     End Sub
 #End Region
 

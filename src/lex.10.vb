@@ -99,7 +99,7 @@ Partial Public Class lex
         ' soring means the contanierClasses occure everytime successively as a block on the top
         ' so we can use the sort position for Key Jump function.
         addSortArrow(Me)
-        For Each lstcount In lst.SelectedIndices
+        For Each lstcount In New ArrayList(lst.SelectedIndices)
             lst.Items(lstcount).Selected = False
         Next
 
@@ -121,7 +121,7 @@ Partial Public Class lex
             lstKeyJumpStart = 0
         End If
 
-        If lst.Items.Count > 0 Then lst.Items.Clear()
+        If Not lst.VirtualMode Then lst.Items.Clear()
         If lst.SelectedIndices.Count = 1 Then lst.Items(lst.SelectedIndices(0)).EnsureVisible()
         lst.EndUpdate()
         lbl_status2.Text = ""

@@ -215,7 +215,7 @@ Partial Module mod_ad
         Dim iPos As Integer
         Dim sNames As String()
         Dim sQuotedNames As String
-        Dim classAttrData As String()
+        Dim classAttrData As Object()
 
         classAttrData = IIf(classSearch, G_schema(schIdx)(12)(4), G_schema(schIdx)(12)(5))
 

@@ -948,6 +948,9 @@ Module mod_edit
 		' After any failure the view is reloaded, so it matches the directory again.
 		If Not ok Then
 			If IsNothing(parentAtt) Then
+				' The reload reads the pane that has the focus; under Mono the focus is not yet back
+				' from the error message at this point.
+				parentLex.att.Focus()
 				parentLex.mnu_view_reload_Click(Nothing, Nothing)
 			Else
 				parentAtt.reload_att()

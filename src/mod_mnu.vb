@@ -41,8 +41,11 @@ Module mod_mnu
                         sourceParentItem = parentLex.mnu_fav
                         ReDim destDropDownItems(0)
                         destDropDownItems(0) = currentLex.mnu_fav.DropDownItems
-                        ' Skips the four fixed items at the top of the favorites menu.
+                        ' Skips the four fixed items at the top of the favorites menu. A window opened
+                        ' without favorites has no separator yet; it gets one, as parentLex has.
                         sourceIndxStrt = 4
+                        If parentLex.mnu_fav.DropDownItems.Contains(parentLex.mnu_fav_sep1) AndAlso _
+                           Not destDropDownItems(0).Contains(currentLex.mnu_fav_sep1) Then destDropDownItems(0).Add(currentLex.mnu_fav_sep1)
                     Case 2
                         sourceParentItem = parentLex.mnu_tools_pipefac
                         ReDim destDropDownItems(2)
@@ -66,6 +69,14 @@ Module mod_mnu
                         destDropDownItem.Add(newParentItem)
                         If ParentItem.Tag(0) = "MNU" Then
                             transfer_mnu_subfolder(currentLex, ParentItem, newParentItem, mode, img)
+                            Select Case mode
+                                Case 1
+                                    AddHandler newParentItem.DropDownOpening, AddressOf currentLex.mnu_fav_DropDownOpening
+                                    AddHandler newParentItem.DropDownItemClicked, AddressOf currentLex.mnu_fav_item_Click
+                                Case 2
+                                    AddHandler newParentItem.DropDownOpening, AddressOf currentLex.mnu_pipe_DropDownOpening
+                                    AddHandler newParentItem.DropDownItemClicked, AddressOf currentLex.mnu_pipe_item_Click
+                            End Select
                         End If
                     Next i
                 Next destDropDownItem

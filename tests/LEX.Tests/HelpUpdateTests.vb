@@ -16,6 +16,7 @@ Public Class HelpUpdateTests
     Private ReadOnly oldProxy As IWebProxy = WebRequest.DefaultWebProxy
     Private ReadOnly oldHttpProxy As String = Environment.GetEnvironmentVariable("http_proxy")
     Private ReadOnly oldPath As String = Environment.GetEnvironmentVariable("PATH")
+    Private ReadOnly oldBrowserLog As String = Environment.GetEnvironmentVariable("LEX_BROWSER_LOG")
     Private ReadOnly browserLog As String = Path.GetTempFileName()
     Private ReadOnly oldCheck As Boolean = Global.LEX.lexv.G_checkUpdates
     Private ReadOnly oldFrequency As Integer = Global.LEX.lexv.G_checkUpdateFrequency
@@ -38,16 +39,29 @@ Public Class HelpUpdateTests
         WebRequest.DefaultWebProxy = oldProxy
         Environment.SetEnvironmentVariable("http_proxy", oldHttpProxy)
         Environment.SetEnvironmentVariable("PATH", oldPath)
+        Environment.SetEnvironmentVariable("LEX_BROWSER_LOG", oldBrowserLog)
         File.Delete(browserLog)
         Global.LEX.lexv.G_checkUpdates = oldCheck
         Global.LEX.lexv.G_checkUpdateFrequency = oldFrequency
         Global.LEX.lexv.G_checkUpdateLast = oldLast
     End Sub
 
-    ''' <summary>A main window as lexstart creates it, not connected.</summary>
-    Private Shared Function OpenWindow() As Global.LEX.lex
+    ''' <summary>
+    ''' The program's first main window as lexstart creates it, not connected. CloseAll disposes
+    ''' windows without counting G_lexNum down, and load_settings (run once a program run) adds to
+    ''' the attribute lists, so both are set back first.
+    ''' </summary>
+    Friend Shared Function OpenWindow() As Global.LEX.lex
         InitOnce()
+        Global.LEX.lexv.G_lexNum = 0
+        For Each list As Hashtable In {Global.LEX.lexv.G_MSDateTimeAttributesList, Global.LEX.lexv.G_MSIntervalAttributesList,
+                                       Global.LEX.lexv.G_BinaryOptionAttributesList, Global.LEX.lexv.G_BitmapAttributesList,
+                                       Global.LEX.lexv.G_GUIDAttributesList, Global.LEX.lexv.G_PasswordTextAttributesList,
+                                       Global.LEX.lexv.G_PasswordBinaryAttributesList, Global.LEX.lexv.G_AttShortDNsList}
+            list.Clear()
+        Next
         Dim w As New Global.LEX.lex(Nothing, False, False, Nothing, New Hashtable)
+        w.disconnected = True
         w.Show()
         Return w
     End Function
@@ -62,7 +76,7 @@ Public Class HelpUpdateTests
     End Sub
 
     <Fact>
-    Public Sub Check_for_updates_shows_a_newer_version_and_its_address_or_says_there_is_none()
+    Public Sub Check_for_updates_shows_a_newer_version_or_says_there_is_none()
         OnUi(Sub()
                  Try
                      Dim w = OpenWindow()
@@ -92,10 +106,7 @@ Public Class HelpUpdateTests
                      Dim w = OpenWindow()
                      server.Body = "[1.4]" & vbCrLf & "001;http://www.updates.example/lex-1.4.zip" & vbCrLf
                      w.mnu_help_updates.PerformClick()
-                     Dim windows = Global.LEX.lexv.G_lexNum
                      OpenForm(Of Global.LEX.dlg_msgbox_update)().btn_update.PerformClick()
-                     ' The program ends here; the session goes on as after CloseAll, which keeps the count.
-                     Global.LEX.lexv.G_lexNum = windows
                      WaitBrowser("http://www.updates.example/lex-1.4.zip")
                      Assert.Empty(Application.OpenForms.OfType(Of Global.LEX.lex)())
                  Finally

@@ -1,6 +1,7 @@
 Imports System.IO
 Imports System.Reflection
 Imports Microsoft.Win32
+Imports System.Drawing
 
 ' Issue 10: pipes (#84 run a program on the selected DNs, #85 the Pipe Factory) and issue 11:
 ' favourites (#86 add, #87 open, #88 organise, #89 sort), run through the main window's menus and
@@ -10,6 +11,7 @@ Public Class PipeFavTests
     Implements IDisposable
 
     Private Const Profile As String = "pipefav-test"
+
     ' dlg_pipe_edit looks the program up, Windows-style, in the directories of the environment
     ' variable "path" (";"-separated) and keeps the path in lower case: the script sits in a
     ' lower-case directory named there and is called by a name ending in .exe, which runs as given.
@@ -33,8 +35,11 @@ Public Class PipeFavTests
     ''' <summary>No pipes, no favourites and no test profile, as on a first start.</summary>
     Private Shared Sub ClearStore()
         If Global.LEX.lexv.G_storePath <> "" Then File.Delete(Global.LEX.lexv.G_storePath & "LEXProfile-" & Profile & ".ini")
-        Registry.CurrentUser.DeleteSubKeyTree("SOFTWARE\CyviTor\LEX\Pipes", False)
-        Registry.CurrentUser.DeleteSubKeyTree("SOFTWARE\CyviTor\LEX\Favorites", False)
+        ' Under the key names the program uses: Mono keeps its open keys by these names.
+        For Each key As String In {"SOFTWARE\CyviTor\LEX\Pipes\", "SOFTWARE\CyviTor\LEX\Favorites\"}
+            Registry.CurrentUser.DeleteSubKeyTree(key, False)
+            Registry.CurrentUser.CreateSubKey(key)
+        Next
         Global.LEX.lexv.G_favExist = False
     End Sub
 
@@ -47,31 +52,49 @@ Public Class PipeFavTests
         Process.Start("chmod", "+x """ & script & """").WaitForExit()
     End Sub
 
+    ''' <summary>
+    ''' The program started anew from the command line: its first window, which loads the settings,
+    ''' pipes and favourites from the registry; the trial marks counted from the start again. The
+    ''' trial's licence reminder that opens beside it is closed, as the user does, so that it does not
+    ''' take the focus from the window later.
+    ''' </summary>
+    Private Shared Function Start() As Global.LEX.lex
+        Global.LEX.lexv.G_trialCounter = 0
+        Dim w = OpenAdmin()
+        For Each nag As Form In Application.OpenForms.OfType(Of Global.LEX.splash_license)().ToList()
+            nag.Close()
+        Next
+        Return w
+    End Function
+
     Private Shared Sub WaitList(ByVal w As Global.LEX.lex)
         WaitFor(Function() w.lbl_lst.Text.StartsWith("Objects (") AndAlso Not w.lbl_status2.Visible)
     End Sub
 
     ''' <summary>Selects the tree node below the root called name, as a click does, and waits for the list.</summary>
-    Private Shared Function SelectNode(ByVal w As Global.LEX.lex, ByVal name As String) As TreeNode
+    Private Shared Sub SelectNode(ByVal w As Global.LEX.lex, ByVal name As String)
         Dim root As TreeNode = w.trv.Nodes(0)
         WaitFor(Function() root.Nodes.Cast(Of TreeNode)().Any(Function(n) n.Text = name))
-        Dim node As TreeNode = root.Nodes.Cast(Of TreeNode)().First(Function(n) n.Text = name)
-        w.trv.Focus()
-        w.trv.SelectedNode = node
+        w.trv.SelectedNode = root.Nodes.Cast(Of TreeNode)().First(Function(n) n.Text = name)
         WaitList(w)
-        Return node
-    End Function
+    End Sub
 
     ''' <summary>Selects the first count list rows the trial mark leaves readable; returns their DNs.</summary>
     Private Shared Function SelectRows(ByVal w As Global.LEX.lex, ByVal count As Integer) As List(Of String)
         Dim rows = Enumerable.Range(0, w.lst.Items.Count).Where(Function(i) CStr(w.lst.Items(i).Tag) <> "TRIAL").Take(count).ToList()
-        w.lst.Focus()
         w.lst.SelectedIndices.Clear()
         For Each i As Integer In rows
             w.lst.Items(i).Selected = True
         Next
+        Focus(w, w.lst)
         Return rows.Select(Function(i) CStr(w.lst.Items(i).Tag)).ToList()
     End Function
+
+    ''' <summary>The user clicks into the window's control: the window becomes the active one, the control gets the focus.</summary>
+    Private Shared Sub Focus(ByVal w As Global.LEX.lex, ByVal c As Control)
+        w.Activate()
+        c.Focus()
+    End Sub
 
     Private Shared Function Texts(ByVal items As ToolStripItemCollection, Optional ByVal from As Integer = 0) As List(Of String)
         Return items.Cast(Of ToolStripItem)().Skip(from).Select(Function(i) i.Text).ToList()
@@ -81,12 +104,25 @@ Public Class PipeFavTests
         Return Application.OpenForms.OfType(Of T)().Single()
     End Function
 
-    ''' <summary>Runs a private method of a form as its control's event would.</summary>
+    ''' <summary>Raises a control's event as the control does, through its On... method, to the handlers joined to it.</summary>
     Private Shared Sub Raise(ByVal target As Object, ByVal method As String, ByVal ParamArray args() As Object)
         target.GetType().GetMethod(method, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).Invoke(target, args)
     End Sub
 
-    ''' <summary>Tools > Pipe Factory > Add...: a pipe named label for the command script, then OK.</summary>
+    ''' <summary>Types text into the label editor of the node being renamed and ends the edit with Enter.</summary>
+    Private Shared Sub TypeLabel(ByVal trv As TreeView, ByVal text As String)
+        Dim box As TextBox = trv.Controls.OfType(Of TextBox)().First(Function(b) b.Visible)
+        box.Text = text
+        trv.SelectedNode.EndEdit(False)
+    End Sub
+
+    ''' <summary>Drags node in a tree and drops it onto target.</summary>
+    Private Shared Sub DragOnto(ByVal trv As TreeView, ByVal node As TreeNode, ByVal target As TreeNode)
+        Dim drop As Point = trv.PointToScreen(New Point(target.Bounds.X + 5, target.Bounds.Y + target.Bounds.Height \ 2))
+        Raise(trv, "OnDragDrop", New DragEventArgs(New DataObject(node), 0, drop.X, drop.Y, DragDropEffects.Move, DragDropEffects.Move))
+    End Sub
+
+    ''' <summary>Tools > Pipe Factory > Add...: a pipe named label for the command script, then OK; returns the messages seen.</summary>
     Private Shared Function AddPipe(ByVal w As Global.LEX.lex, ByVal label As String, ByVal script As String) As List(Of String)
         w.mnu_tools_pipefac.PerformClick()
         Dim fac = OpenForm(Of Global.LEX.dlg_pipe)()
@@ -96,22 +132,28 @@ Public Class PipeFavTests
                                        Dim ed = CType(f, Global.LEX.dlg_pipe_edit)
                                        ed.txt_script.Text = script
                                        ed.txt_name.Text = label
-                                       ed.btn_ok.PerformClick()
-                                       If ed.Visible Then ed.btn_cancel.PerformClick()
+                                       ' after this answer returns, so that a message OK opens is answered too
+                                       ed.BeginInvoke(New MethodInvoker(Sub()
+                                                                            ed.btn_ok.PerformClick()
+                                                                            If ed.Visible Then ed.btn_cancel.PerformClick()
+                                                                        End Sub))
                                    Else
                                        CType(f, Global.LEX.dlg_msgbox).btn_right.PerformClick()
                                    End If
                                End Sub)
         fac.btn_ok.PerformClick()
-        Return seen
+        Return seen.Skip(1).ToList()   ' the messages, after the edit dialog itself
     End Function
 
-    ''' <summary>The menu item of a pipe clicked, as the menu's DropDownItemClicked hands it on.</summary>
-    Private Shared Sub ClickPipe(ByVal w As Global.LEX.lex, ByVal menu As ToolStripMenuItem, ByVal label As String)
-        w.mnu_pipe_DropDownOpening(menu, EventArgs.Empty)
+    ''' <summary>
+    ''' The menu opens (its DropDownOpening event) and the item labelled label is clicked in it (the
+    ''' menu's DropDownItemClicked event), as the menu raises them, to whichever handlers are joined.
+    ''' </summary>
+    Private Shared Sub ClickIn(ByVal menu As ToolStripMenuItem, ByVal label As String)
+        Raise(menu, "OnDropDownShow", EventArgs.Empty)
         Dim item = menu.DropDownItems.Cast(Of ToolStripItem)().First(Function(i) i.Text = label)
         Assert.True(item.Enabled)
-        w.mnu_pipe_item_Click(menu, New ToolStripItemClickedEventArgs(item))
+        Raise(menu, "OnDropDownItemClicked", New ToolStripItemClickedEventArgs(item))
     End Sub
 
     ''' <summary>
@@ -132,21 +174,13 @@ Public Class PipeFavTests
                     End Sub)
     End Sub
 
-    ''' <summary>The favourite item labelled label chosen in menu (mnu_fav or a folder of it).</summary>
-    Private Shared Sub ChooseFavourite(ByVal w As Global.LEX.lex, ByVal menu As ToolStripMenuItem, ByVal label As String)
-        w.mnu_fav_DropDownOpening(menu, EventArgs.Empty)
-        Dim item = menu.DropDownItems.Cast(Of ToolStripItem)().First(Function(i) i.Text = label)
-        Assert.True(item.Enabled)
-        w.mnu_fav_item_Click(menu, New ToolStripItemClickedEventArgs(item))
-    End Sub
-
     ' --- issue 10: pipes -------------------------------------------------------------------
 
     <Fact>
     Public Sub Pipe_made_in_the_factory_is_in_three_menus_runs_once_per_DN_and_leaves_them_when_deleted()
         WriteScript("logdn.exe")
         OnUi(Sub()
-                 Dim w = OpenAdmin()
+                 Dim w = Start()
                  Try
                      Assert.Empty(AddPipe(w, "Log DN", "logdn.exe"))
                      Assert.Equal({"Log DN"}, Texts(w.mnu_tools_pipefac.DropDownItems))
@@ -156,14 +190,15 @@ Public Class PipeFavTests
                      ' two entries of the list, through the list's context menu "Pipe to..."
                      SelectNode(w, "many")
                      Dim dns = SelectRows(w, 2)
-                     ClickPipe(w, w.ctx_lst_pipe, "Log DN")
+                     ClickIn(w.ctx_lst_pipe, "Log DN")
                      WaitFor(Function() File.Exists(outFile) AndAlso File.ReadAllLines(outFile).Length = 2)
                      Assert.Equal(dns.Select(Function(dn) "1:" & dn).OrderBy(Function(s) s), File.ReadAllLines(outFile).OrderBy(Function(s) s))
 
                      ' the tree's node, through Tools > Pipe Factory
                      File.Delete(outFile)
                      SelectNode(w, "groups")
-                     ClickPipe(w, w.mnu_tools_pipefac, "Log DN")
+                     Focus(w, w.trv)
+                     ClickIn(w.mnu_tools_pipefac, "Log DN")
                      WaitFor(Function() File.Exists(outFile) AndAlso File.ReadAllLines(outFile).Length = 1)
                      Assert.Equal("1:ou=groups," & Base, File.ReadAllLines(outFile)(0))
 
@@ -175,7 +210,7 @@ Public Class PipeFavTests
                      Assert.Equal(0, w.mnu_tools_pipefac.DropDownItems.Count)
                      Assert.Equal(0, w.ctx_trv_pipe.DropDownItems.Count)
                      Assert.Equal(0, w.ctx_lst_pipe.DropDownItems.Count)
-                     Assert.Empty(Registry.CurrentUser.OpenSubKey("SOFTWARE\CyviTor\LEX\Pipes").GetSubKeyNames())
+                     Assert.Empty(Registry.CurrentUser.OpenSubKey("SOFTWARE\CyviTor\LEX\Pipes\").GetSubKeyNames())
                  Finally
                      CloseAll()
                  End Try
@@ -186,7 +221,7 @@ Public Class PipeFavTests
     Public Sub Pipe_to_a_missing_program_is_refused_and_one_whose_program_went_ends_in_the_launch_error()
         WriteScript("gone.exe")
         OnUi(Sub()
-                 Dim w = OpenAdmin()
+                 Dim w = Start()
                  Try
                      ' a program that is nowhere on "path" is refused when the pipe is made
                      Dim seen = AddPipe(w, "Nothing", "nothere.exe")
@@ -197,7 +232,8 @@ Public Class PipeFavTests
                      Assert.Empty(AddPipe(w, "Gone", "gone.exe"))
                      File.Delete(Path.Combine(dir, "gone.exe"))
                      SelectNode(w, "groups")
-                     seen = WithDialogs(Sub() ClickPipe(w, w.ctx_trv_pipe, "Gone"),
+                     Focus(w, w.trv)
+                     seen = WithDialogs(Sub() ClickIn(w.ctx_trv_pipe, "Gone"),
                                         Sub(f) CType(f, Global.LEX.dlg_msgbox).btn_right.PerformClick())
                      Assert.Single(seen)
                      Assert.Contains("Could not start pipe script/application:", seen(0))
@@ -213,11 +249,11 @@ Public Class PipeFavTests
     <Fact>
     Public Sub Favourites_added_from_tree_list_and_menu_are_in_the_menu_and_choosing_one_shows_it()
         OnUi(Sub()
-                 Dim w = OpenAdmin()
+                 Dim w = Start()
                  Try
                      ' tree: context menu "Add to Favorites" (the first one saves a profile)
                      SelectNode(w, "groups")
-                     Raise(w, "ctx_trv_ItemClicked", w.ctx_trv, New ToolStripItemClickedEventArgs(w.ctx_trv_fav))
+                     Raise(w.ctx_trv, "OnItemClicked", New ToolStripItemClickedEventArgs(w.ctx_trv_fav))
                      ConfirmFavourite(True)
                      Assert.Equal(Profile, w.currentProf)
                      ' list: context menu "Add to Favorites"
@@ -227,7 +263,8 @@ Public Class PipeFavTests
                      ConfirmFavourite()
                      ' menu: Favorites > Add to Favorites, the tree's node
                      SelectNode(w, "people")
-                     w.mnu_fav_DropDownOpening(w.mnu_fav, EventArgs.Empty)
+                     Focus(w, w.trv)
+                     Raise(w.mnu_fav, "OnDropDownShow", EventArgs.Empty)
                      Assert.True(w.mnu_fav_add.Enabled)
                      w.mnu_fav_add.PerformClick()
                      ConfirmFavourite()
@@ -236,15 +273,21 @@ Public Class PipeFavTests
 
                      ' choosing one shows that entry: the list's entry selected, the tree's node selected
                      SelectNode(w, "groups")
-                     ChooseFavourite(w, w.mnu_fav, entryLabel)
-                     WaitFor(Function() w.lst.SelectedIndices.Count = 1 AndAlso CStr(w.lst.Items(w.lst.SelectedIndices(0)).Tag) = entry)
-                     ChooseFavourite(w, w.mnu_fav, "people")
+                     ' (each listing moves the trial marks; chosen again while the entry's row is marked)
+                     For tries As Integer = 1 To 4
+                         ClickIn(w.mnu_fav, entryLabel)
+                         WaitList(w)
+                         If w.lst.SelectedIndices.Count = 1 AndAlso CStr(w.lst.Items(w.lst.SelectedIndices(0)).Tag) = entry Then Exit For
+                         Assert.DoesNotContain(entry, w.lstCache.Cast(Of Global.LEX.LstSortWrapper)().Select(Function(c) CStr(c.sortItem.Tag)))
+                     Next
+                     Assert.Equal(entry, CStr(w.lst.Items(w.lst.SelectedIndices(0)).Tag))
+                     ClickIn(w.mnu_fav, "people")
                      WaitFor(Function() w.trv.SelectedNode IsNot Nothing AndAlso CStr(w.trv.SelectedNode.Tag) = "ou=people," & Base)
 
                      ' disconnected, a favourite reconnects through its profile
                      w.mnu_con_disconnect.PerformClick()
                      Assert.True(w.disconnected)
-                     ChooseFavourite(w, w.mnu_fav, "groups")
+                     ClickIn(w.mnu_fav, "groups")
                      WaitFor(Function() Not w.disconnected AndAlso w.trv.SelectedNode IsNot Nothing AndAlso CStr(w.trv.SelectedNode.Tag) = "ou=groups," & Base)
                  Finally
                      CloseAll()
@@ -255,11 +298,11 @@ Public Class PipeFavTests
     <Fact>
     Public Sub Organised_favourites_renamed_moved_and_deleted_are_what_the_menu_shows_after_a_restart()
         OnUi(Sub()
-                 Dim w = OpenAdmin()
+                 Dim w = Start()
                  Try
                      For Each name As String In {"groups", "many"}
                          SelectNode(w, name)
-                         Raise(w, "ctx_trv_ItemClicked", w.ctx_trv, New ToolStripItemClickedEventArgs(w.ctx_trv_fav))
+                         Raise(w.ctx_trv, "OnItemClicked", New ToolStripItemClickedEventArgs(w.ctx_trv_fav))
                          ConfirmFavourite()
                      Next
 
@@ -267,15 +310,15 @@ Public Class PipeFavTests
                      Dim org = OpenForm(Of Global.LEX.fav_organize_dialog)()
                      Dim root As TreeNode = org.trv.Nodes(0)
                      Dim groups As TreeNode = root.Nodes(0)
-                     ' rename "groups" (F2 and typing), a new folder "Team", drag "Groups Fav" onto it
+                     ' rename "groups", then a new folder named "Team"; "Groups Fav" dragged onto it
                      org.trv.SelectedNode = groups
-                     Raise(org, "trv_AfterLabelEdit", org.trv, New NodeLabelEditEventArgs(groups, "Groups Fav"))
+                     org.btn_rename.PerformClick()
+                     TypeLabel(org.trv, "Groups Fav")
                      org.btn_newfolder.PerformClick()
                      Dim team As TreeNode = org.trv.SelectedNode
-                     org.trv.SelectedNode = team
-                     team.EndEdit(True)
-                     Raise(org, "trv_AfterLabelEdit", org.trv, New NodeLabelEditEventArgs(team, "Team"))
-                     Raise(org, "move_node", groups, team)
+                     TypeLabel(org.trv, "Team")
+                     DragOnto(org.trv, groups, team)
+                     Assert.Same(team, groups.Parent)
                      ' delete "many"
                      org.trv.SelectedNode = root.Nodes.Cast(Of TreeNode)().First(Function(n) n.Text = "many")
                      org.btn_delete.PerformClick()
@@ -284,12 +327,45 @@ Public Class PipeFavTests
                      CloseAll()
 
                      ' restart: a new window reads the favourites back (the registry keeps lower-case names)
-                     w = OpenAdmin()
+                     w = Start()
                      Assert.Equal({"team"}, Texts(w.mnu_fav.DropDownItems, 4))
                      Dim folder = CType(w.mnu_fav.DropDownItems(4), ToolStripMenuItem)
                      Assert.Equal({"groups fav"}, Texts(folder.DropDownItems))
-                     ChooseFavourite(w, folder, "groups fav")
+                     ClickIn(folder, "groups fav")
                      WaitFor(Function() w.trv.SelectedNode IsNot Nothing AndAlso CStr(w.trv.SelectedNode.Tag) = "ou=groups," & Base)
+                 Finally
+                     CloseAll()
+                 End Try
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Favourites_organised_in_one_window_work_in_the_other_open_window()
+        OnUi(Sub()
+                 Dim w = Start()
+                 Try
+                     ' a second window (Explore), opened while there are no favourites yet
+                     SelectNode(w, "groups")
+                     Raise(w.ctx_trv, "OnItemClicked", New ToolStripItemClickedEventArgs(w.ctx_trv_explore))
+                     Dim other = Application.OpenForms.OfType(Of Global.LEX.lex)().Single(Function(f) f IsNot w)
+                     WaitFor(Function() Not other.disconnected AndAlso other.trv.Nodes.Count > 0)
+                     Raise(w.ctx_trv, "OnItemClicked", New ToolStripItemClickedEventArgs(w.ctx_trv_fav))
+                     ConfirmFavourite()
+                     w.mnu_fav_org.PerformClick()
+                     Dim org = OpenForm(Of Global.LEX.fav_organize_dialog)()
+                     Dim groups As TreeNode = org.trv.Nodes(0).Nodes(0)
+                     org.btn_newfolder.PerformClick()
+                     Dim team As TreeNode = org.trv.SelectedNode
+                     TypeLabel(org.trv, "Team")
+                     DragOnto(org.trv, groups, team)
+                     org.btn_ok.PerformClick()
+
+                     ' the other window: the folder below the fixed items and the separator, its entry opens there
+                     Assert.Equal({"Team"}, Texts(other.mnu_fav.DropDownItems, 4))
+                     Assert.IsType(Of ToolStripSeparator)(other.mnu_fav.DropDownItems(3))
+                     other.trv.SelectedNode = other.trv.Nodes(0)
+                     ClickIn(CType(other.mnu_fav.DropDownItems(4), ToolStripMenuItem), "groups")
+                     WaitFor(Function() other.trv.SelectedNode IsNot Nothing AndAlso CStr(other.trv.SelectedNode.Tag) = "ou=groups," & Base)
                  Finally
                      CloseAll()
                  End Try
@@ -299,17 +375,17 @@ Public Class PipeFavTests
     <Fact>
     Public Sub Sort_orders_favourites_by_name_and_the_order_stays_after_a_restart()
         OnUi(Sub()
-                 Dim w = OpenAdmin()
+                 Dim w = Start()
                  Try
                      For Each name As String In {"people", "groups", "many"}
                          SelectNode(w, name)
-                         Raise(w, "ctx_trv_ItemClicked", w.ctx_trv, New ToolStripItemClickedEventArgs(w.ctx_trv_fav))
+                         Raise(w.ctx_trv, "OnItemClicked", New ToolStripItemClickedEventArgs(w.ctx_trv_fav))
                          ConfirmFavourite()
                      Next
                      w.mnu_fav_sort.PerformClick()
                      Assert.Equal({"groups", "many", "people"}, Texts(w.mnu_fav.DropDownItems, 4))
                      CloseAll()
-                     w = OpenAdmin()
+                     w = Start()
                      Assert.Equal({"groups", "many", "people"}, Texts(w.mnu_fav.DropDownItems, 4))
                  Finally
                      CloseAll()
