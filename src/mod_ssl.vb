@@ -174,6 +174,7 @@ Module mod_ssl
             Dim dlg As New dlg_msgbox("Cert Display Error", _
                                       "Could not display the certificate: Tempfile could not be created.", _
                                       "", MsgBoxStyle.Critical, MsgBoxStyle.OkOnly, False, False, parentForm, 325, 110, 60)
+            dlg.ShowDialog()
             Exit Sub
         End If
 
@@ -190,6 +191,7 @@ Module mod_ssl
             Dim dlg As New dlg_msgbox("Cert Display Error", _
                                       "Could not create certificate temp file, Error was:", _
                                       ex.Message, MsgBoxStyle.Critical, MsgBoxStyle.OkOnly, False, False, parentForm, 325, 110, 60)
+            dlg.ShowDialog()
             Exit Sub
         End Try
 
@@ -205,6 +207,7 @@ Module mod_ssl
             Dim dlg As New dlg_msgbox("Cert Display Error", _
                                       "Could not write certificate temp file, Error was:", _
                                       ex.Message, MsgBoxStyle.Critical, MsgBoxStyle.OkOnly, False, False, parentForm, 325, 110, 60)
+            dlg.ShowDialog()
             Exit Sub
         End Try
 
@@ -224,17 +227,20 @@ Module mod_ssl
                                               "Could not execute the certificate display command, Error was:", _
                                               certOpenApp & " " & certOpenArgs & vbNewLine & vbNewLine & _
                                               ex.Message, MsgBoxStyle.Critical, MsgBoxStyle.OkOnly, False, False, parentForm, 325, 110, 60)
+                    dlg.ShowDialog()
                 End Try
             Else
                 Dim dlg As New dlg_msgbox("Cert Display Error", _
                                           "Could not display the certificate: Registry read error.", _
                                           "", MsgBoxStyle.Critical, MsgBoxStyle.OkOnly, False, False, parentForm, 325, 110, 60)
+                dlg.ShowDialog()
 
             End If
         Else
             Dim dlg As New dlg_msgbox("Cert Display Error", _
                                        "Could not display the certificate: Registry read error.", _
                                        "", MsgBoxStyle.Critical, MsgBoxStyle.OkOnly, False, False, parentForm, 325, 110, 60)
+            dlg.ShowDialog()
 
         End If
 
