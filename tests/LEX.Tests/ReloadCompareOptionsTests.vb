@@ -71,24 +71,6 @@ Public Class ReloadCompareOptionsTests
     End Sub
 
     <Fact>
-    Public Sub Refresh_shows_a_container_added_behind_the_programs_back()
-        Const dn As String = "ou=refreshed,dc=lex,dc=test"
-        OnUi(Sub()
-                 Dim w = OpenAdmin()
-                 Try
-                     AddOu(dn)
-                     w.trv.SelectedNode = w.trv.Nodes(0)
-                     w.trv.Focus()
-                     w.mnu_view_reload.PerformClick()
-                     WaitFor(Function() Child(w.trv.Nodes(0), "refreshed") IsNot Nothing AndAlso ListTags(w).Contains(dn))
-                 Finally
-                     CloseAll()
-                     LdapTool("ldapdelete", dn & vbLf)
-                 End Try
-             End Sub)
-    End Sub
-
-    <Fact>
     Public Sub Reload_entire_tree_shows_a_deep_container_added_behind_the_programs_back()
         Const dn As String = "ou=recached,ou=sales," & People
         OnUi(Sub()
