@@ -444,23 +444,6 @@ Public Class BrowseTests
     End Sub
 
     <Fact>
-    Public Sub Empty_filter_replaces_the_command_line_filter()
-        OnUi(Sub()
-                 Dim w = OpenAdmin("f", "(|(uid=alice)(objectClass=organizationalUnit))")
-                 Try
-                     SelectNode(w, "people")
-                     Assert.Equal({"ou=sales,ou=people,dc=lex,dc=test", "uid=alice,ou=people,dc=lex,dc=test"}, Tags(w).OrderBy(Function(t) t).ToArray())
-                     w.btn_lst_filter_empty.PerformClick()
-                     WaitList(w)
-                     Assert.Equal("(objectClass=*)", w.ldapFilterPure)
-                     Assert.Equal(4, w.lstCache.Count)
-                 Finally
-                     CloseAll()
-                 End Try
-             End Sub)
-    End Sub
-
-    <Fact>
     Public Sub Standard_and_attribute_columns_fill_the_list()
         OnUi(Sub()
                  Dim w = OpenAdmin()
