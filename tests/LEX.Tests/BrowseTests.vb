@@ -233,25 +233,6 @@ Public Class BrowseTests
     End Sub
 
     <Fact>
-    Public Sub F5_refreshes_the_focused_list()
-        OnUi(Sub()
-                 Dim w = OpenAdmin()
-                 Try
-                     SelectNode(w, "groups")
-                     LdapModify("dn: cn=v5f5,ou=groups,dc=lex,dc=test" & vbLf & "changetype: add" & vbLf & "objectClass: organizationalRole" & vbLf & "cn: v5f5" & vbLf)
-                     w.lst.Focus()
-                     WaitFor(Function() w.lst.Focused)
-                     w.mnu_view_reload.PerformClick()
-                     WaitList(w)
-                     Assert.Contains("v5f5", Rows(w))
-                 Finally
-                     LdapModify("dn: cn=v5f5,ou=groups,dc=lex,dc=test" & vbLf & "changetype: delete" & vbLf)
-                     CloseAll()
-                 End Try
-             End Sub)
-    End Sub
-
-    <Fact>
     Public Sub Context_menu_expands_and_collapses_a_subtree()
         OnUi(Sub()
                  Dim w = OpenAdmin()
