@@ -383,6 +383,8 @@ Partial Public Class lex
     ''' implodes attview
     ''' </summary>
     Private Sub collapse_att()
+        ' The focus leaves att before it is taken off its parent (Mono throws otherwise).
+        lst.Focus()
         If att_bottom = True Then 'splittercontainer
             pnl_horizontal.Panel2.Controls.Remove(att)
             pnl_horizontal.Panel2Collapsed = True

@@ -92,7 +92,7 @@ Public Class dlg_filterfac
         Dim expr_cond As New Regex("^\((?<attr>[a-zA-z][\w\d\-]*)(?<rule>(:.+:)?)(?<op><=|>=|~=|<(?!=)|>(?!=)|(?<![<~>])=)(?<value>.*)\)$")
 
         realtiveFilter = txt_filter.Text
-        btn_edit.Enabled = expr_cond.IsMatch(Replace(Replace(txt_filter.Text, "\)", ""), "\(", "")) OrElse _
+        btn_edit.Enabled = expr_cond.IsMatch(txt_filter.Text.Replace("\)", "").Replace("\(", "")) OrElse _
                            New Regex("^\((?<attr>[a-zA-z][\w\d\-]*)\.\.\.\)$").IsMatch(txt_filter.Text)
     End Sub
 

@@ -388,8 +388,8 @@ Public Class dlg_filterfac_construct
             ' old attribute is kept: text "(cn=x)", old "cn", new "sn" gives Mid("(cn=x)", 4) =
             ' "=x)", so the result is "(sn=x)".
             trv.SelectedNode.Text = "(" + cmb.Text + Mid(trv.SelectedNode.Text, 2 + Len(filterCmbStack))
-            trv.SelectedNode.Tag = "(" + cmb.Text + Mid(trv.SelectedNode.Text, 2 + Len(filterCmbStack))
         End If
+        trv.SelectedNode.Tag = trv.SelectedNode.Text
         ' Remembers the attribute now shown, so the next keystroke knows how many characters of
         ' the old name to replace.
         filterCmbStack = cmb.Text

@@ -536,7 +536,7 @@ finishLoad:
     ''' the worker waits until the control is updated.
     ''' </summary>
     Public Sub set_lst_objCount(ByVal strVar As String)
-        If parentLex.lbl_lst.InvokeRequired Then
+        If parentLex.InvokeRequired Then
             Dim myDelegate As New delegate_string(AddressOf Me.set_lst_objCount)
             parentLex.Invoke(myDelegate, New Object() {strVar})
         Else

@@ -447,7 +447,8 @@ Partial Public Class lex
             For trv_index = 0 To lstCache.Count - 1
                 With CType(lstCache(trv_index), LstSortWrapper)
                     For bin_ctr = 1 To .sortItem.SubItems.Count - 1
-                        If .sortItem.SubItems(bin_ctr).Tag.Length > 0 Then
+                        ' Rows marked by the trial carry no values to convert.
+                        If .sortItem.Tag <> "TRIAL" AndAlso .sortItem.SubItems(bin_ctr).Tag.Length > 0 Then
                             If InStr(.sortItem.SubItems(bin_ctr).Name, "H") <> 0 AndAlso InStr(.sortItem.SubItems(bin_ctr).Text, "_______ [ARRAY] _______") = 0 Then
                                 ' "H" columns switch between hex and ASCII.
                                 .sortItem.SubItems(bin_ctr).Text = IIf(outHex, octet_to_hexstr_blank_max(.sortItem.SubItems(bin_ctr).Tag(0)), octet_to_ascii_max(.sortItem.SubItems(bin_ctr).Tag(0)))

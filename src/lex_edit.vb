@@ -176,12 +176,8 @@ Partial Public Class lex
                         ' the loop ends at 200 or more, the whole list is rebuilt once after the
                         ' loop.
                         If ii < 200 Then
-                            ' the cache:
-                            'note, we can use lst index items and the cache is ordered in the same way as each other
-                            ' but if "sort by column" is active cache lost that order!
-                            For Each i In lst.SelectedIndices
-                                ' The list index is used directly as the cache index. This only
-                                ' works while the cache and the list share the same order.
+                            ' the cache: the moved object's row is found by its DN
+                            For i = 0 To lstCache.Count - 1
                                 If CType(lstCache(i), LstSortWrapper).sortItem.Tag = dn(ii) Then
                                     'remove from cache
                                     lstCache.RemoveAt(i)

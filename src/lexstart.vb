@@ -119,10 +119,10 @@ Public NotInheritable Class lexstart
 
         internal_updates()
 
-        ' if there is an mru connection and it is to autoconnect and there is no shutdown flag set
-        ' and no shift key is pressed
+        ' if there is an mru connection and it is to autoconnect, or the command line names a
+        ' connection or a profile, and there is no shutdown flag set and no shift key is pressed
         ' -- try to connect
-        If G_autoLogonLast AndAlso
+        If (G_autoLogonLast OrElse cliParamsHash.Count > 0) AndAlso
                 Not IsNothing(firstLex) AndAlso
                 Not firstLex.isOnShutDown AndAlso
                 ModifierKeys <> Keys.Shift Then

@@ -531,7 +531,7 @@ Module mod_loadsave
                 ' Keys come out in Hashtable order, not insertion order. The loader sorts them, so
                 ' the order on disk carries no meaning.
                 For Each attrName In attrSet.Keys
-                    oWrite.WriteLine(attrName)
+                    oWrite.Write(attrName & vbCrLf)
                 Next
                 oWrite.Close()
             Catch ex As Exception
@@ -586,12 +586,12 @@ Module mod_loadsave
             Try
                 ' try to read and load the file into the attribute set
                 oRead = My.Computer.FileSystem.OpenTextFileReader(attrSetName)
-                filestring = oRead.ReadToEnd.Trim(" " + vbCrLf)
+                filestring = oRead.ReadToEnd.Trim(" "c, ControlChars.Cr, ControlChars.Lf)
                 ' Replace makes one pass, so three line breaks in a row collapse to two and one
                 ' empty entry can remain. The second Trim removes breaks left at either end after
                 ' the marker is taken out.
                 filestring = Replace(Replace(Replace(filestring, "~~objectType~~", ""), vbCrLf + vbCrLf, vbCrLf), vbLf + vbLf, vbLf)
-                filestring = filestring.Trim(" " + vbCrLf)
+                filestring = filestring.Trim(" "c, ControlChars.Cr, ControlChars.Lf)
                 ' Only CRLF separates entries. A file with bare LF line ends becomes one entry.
                 attrSet = Split(filestring, vbCrLf)
                 Array.Sort(attrSet)
