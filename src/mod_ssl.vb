@@ -178,11 +178,7 @@ Module mod_ssl
             Exit Sub
         End If
 
-        If Not tempDir.EndsWith("\") Then
-            tempDir &= "\"
-        End If
-
-        tempDir &= "LEX_" & CStr(Now.Ticks) & ".cer"
+        tempDir = IO.Path.Combine(tempDir, "LEX_" & CStr(Now.Ticks) & ".cer")
 
         'fetch certificate
         Try
@@ -220,7 +216,7 @@ Module mod_ssl
                 'open application via cmd
                 Try
                     certOpenApp = certOpenCommand.Split(" "c)(0)
-                    certOpenArgs = Trim(Replace(certOpenCommand.Substring(certOpenApp.Length), "%1", tempDir, 1, -1, CompareMethod.Text))
+                    certOpenArgs = Trim(Replace(certOpenCommand.Substring(certOpenApp.Length), "%1", """" & tempDir & """", 1, -1, CompareMethod.Text))
                     runAtPos(certOpenApp, certOpenArgs, False, parentForm.Location.X + 20, parentForm.Location.Y + 20)
                 Catch ex As Exception
                     Dim dlg As New dlg_msgbox("Cert Display Error", _

@@ -216,9 +216,13 @@ Namespace System.DirectoryServices.Protocols
                     Case Protocols.AuthType.Basic
                     Case Else
                         ' Novell has no Negotiate, Kerberos, NTLM, ... (it would send the password in
-                        ' clear): with a credential they fail, without one they bind anonymously.
+                        ' clear): with a credential they fail. Without one they bind as the Windows
+                        ' logon user; the stand-in for that logon session is LEX_LOGON_USER and
+                        ' LEX_LOGON_PASSWORD (a simple bind), else the bind is anonymous.
                         If has_credential() Then Throw ldap_error(86, Nothing)
-                        user = "" : password = ""
+                        user = If(Environment.GetEnvironmentVariable("LEX_LOGON_USER"), "")
+                        password = If(Environment.GetEnvironmentVariable("LEX_LOGON_PASSWORD"), "")
+                        If user = "" OrElse password = "" Then user = "" : password = ""
                 End Select
                 Dim bindKey As String = CInt(authKind) & vbNullChar & user & vbNullChar & password & vbNullChar & SessionOptions.ProtocolVersion
                 If bindKey <> boundAs Then

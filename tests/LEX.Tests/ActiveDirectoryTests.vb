@@ -132,6 +132,50 @@ Public Class ActiveDirectoryTests
              End Sub)
     End Sub
 
+    ' --- detect -------------------------------------------------------------------------------
+
+    <Fact>
+    Public Sub Detect_finds_the_domain_controller_as_the_logon_user_and_fills_the_connect_dialog()
+        ' The Windows logon: its logon server, and the logon session's user (README, stand-ins).
+        Dim logon = {"LOGONSERVER", "\\localhost", "LEX_LOGON_USER", "alice@CORP.EXAMPLE", "LEX_LOGON_PASSWORD", "Passw0rd!User"}
+        For i As Integer = 0 To logon.Length - 1 Step 2
+            Environment.SetEnvironmentVariable(logon(i), logon(i + 1))
+        Next
+        OnUi(Sub()
+                 Try
+                     InitOnce()
+                     NewProgramRun()
+                     Dim w As New Global.LEX.lex(Nothing, False, False, Nothing, New Hashtable)
+                     w.disconnected = True
+                     w.Show()
+                     Dim con As New Global.LEX.dlg_connect(w)
+                     con.Show()
+                     WithDialogs(Sub() con.btn_detect.PerformClick(),
+                                 Sub(f)
+                                     If TypeOf f IsNot Global.LEX.dlg_connect_detect Then Ok(f) : Exit Sub
+                                     ' Picks the first server once the search (on the dialog's own timer) has listed it.
+                                     Dim d = CType(f, Global.LEX.dlg_connect_detect)
+                                     Dim pick As New Windows.Forms.Timer With {.Interval = 200}
+                                     AddHandler pick.Tick, Sub()
+                                                               If d.lst_ad.Items.Count = 0 Then Exit Sub
+                                                               pick.Stop()
+                                                               d.lst_ad.Items(0).Selected = True
+                                                               d.btn_ok.PerformClick()
+                                                           End Sub
+                                     pick.Start()
+                                 End Sub)
+                     Assert.Equal("dc1.corp.example", con.txt_server.Text.ToLower())
+                     Assert.Equal(AdBase, con.txt_base.Text)
+                     Assert.True(con.chk_current_creds.Checked)
+                 Finally
+                     CloseAll()
+                     For i As Integer = 0 To logon.Length - 1 Step 2
+                         Environment.SetEnvironmentVariable(logon(i), Nothing)
+                     Next
+                 End Try
+             End Sub)
+    End Sub
+
     ' --- #107 permissions --------------------------------------------------------------------
 
     <Fact>

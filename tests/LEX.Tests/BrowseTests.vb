@@ -750,6 +750,9 @@ Public Class BrowseTests
 
     <Fact>
     Public Sub Status_bar_ssl_icon_shows_the_certificate()
+        Dim certLog As String = IO.Path.GetTempFileName()
+        IO.File.Delete(certLog)
+        Environment.SetEnvironmentVariable("LEX_CERT_LOG", certLog)
         OnUi(Sub()
                  Try
                      Dim w As Global.LEX.lex = Nothing
@@ -770,13 +773,14 @@ Public Class BrowseTests
                                                     CloseDialog(f)
                                                 End If
                                             End Sub)
-                     Assert.Equal(2, seen.Count)
+                     Assert.Equal(1, seen.Count)
                      Assert.Contains("Untrusted Root", seen(0))
-                     ' Show Cert writes the server's certificate to a temporary .cer file for the
-                     ' viewer registered for .cer, which this machine lacks.
-                     Assert.StartsWith("Cert Display Error: Could not display the certificate: Registry read error.", seen(1))
+                     ' Show Cert writes the server's certificate to a temporary .cer file and opens it
+                     ' with the viewer registered for .cer (stubs/browser/certview, which logs it).
                      Dim cer As String = CStr(Global.LEX.lexv.G_filesToRemove(files))
                      Assert.Equal(w.ldapCert.GetRawCertData(), IO.File.ReadAllBytes(cer))
+                     WaitFor(Function() IO.File.Exists(certLog) AndAlso IO.File.ReadAllText(certLog).Contains("subject=CN = 127.0.0.1"))
+                     Assert.Contains("file=" & cer & vbLf, IO.File.ReadAllText(certLog))
                  Finally
                      CloseAll()
                  End Try

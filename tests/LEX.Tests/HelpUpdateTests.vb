@@ -198,6 +198,37 @@ Public Class HelpUpdateTests
     End Sub
 
     <Fact>
+    Public Sub Help_index_and_search_open_the_help_file_and_F1_opens_each_places_topic()
+        ' The blank help file the build puts beside LEX.exe, here beside the program running the tests.
+        Dim helpFile As String = Path.Combine(Application.StartupPath, "LEX.chm")
+        Dim placed As Boolean = Not File.Exists(helpFile)
+        If placed Then File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "LEX.chm"), helpFile)
+        Dim helpLog As String = Path.GetTempFileName()
+        Environment.SetEnvironmentVariable("LEX_HELP_LOG", helpLog)
+        OnUi(Sub()
+                 Try
+                     Dim w = OpenWindow()
+                     w.mnu_help_index.PerformClick()
+                     w.mnu_help_search.PerformClick()
+                     WaitFor(Function() File.ReadAllLines(browserLog).Count(Function(l) l = helpFile) = 2, 5000)
+                     ' F1 on the main window and in the connect dialog: hh.exe with their topic ids.
+                     Dim m = GetType(Global.LEX.lex).GetMethod("lex_Key", BindingFlags.Instance Or BindingFlags.NonPublic)
+                     m.Invoke(w, New Object() {w, New KeyEventArgs(Keys.F1)})
+                     Dim con As New Global.LEX.dlg_connect(w)
+                     con.Show()
+                     m = GetType(Global.LEX.dlg_connect).GetMethod("dlg_connect_KeyDown", BindingFlags.Instance Or BindingFlags.NonPublic)
+                     m.Invoke(con, New Object() {con, New KeyEventArgs(Keys.F1)})
+                     WaitFor(Function() File.ReadAllLines(helpLog).Length = 2, 5000)
+                     Assert.Equal({"-mapid 101020000 " & helpFile, "-mapid 106010000 " & helpFile}, File.ReadAllLines(helpLog).OrderBy(Function(l) l))
+                 Finally
+                     CloseAll()
+                     If placed Then File.Delete(helpFile)
+                     File.Delete(helpLog)
+                 End Try
+             End Sub)
+    End Sub
+
+    <Fact>
     Public Sub Activate_existing_license_refuses_the_picked_file_and_stays_in_trial()
         Dim licFile As String = Path.GetTempFileName()
         File.WriteAllText(licFile, "0815" & vbCrLf & "LEX - The LDAP Explorer" & vbCrLf & "Someone" & vbCrLf & "x" & vbCrLf & "a@b.c" & vbCrLf & "1")
