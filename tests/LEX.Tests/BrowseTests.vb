@@ -290,6 +290,16 @@ Public Class BrowseTests
                      w.btn_att_explode_r.PerformClick()
                      Assert.NotEqual(bottom, w.att_bottom)
                      Assert.Equal(w.att_bottom, Not w.pnl_horizontal.Panel2Collapsed)
+                     ' The hover arrows: right to bottom (which gives att the focus), then back.
+                     If w.att_bottom Then w.btn_att_explode_r.PerformClick()
+                     w.btn_down.Visible = True
+                     w.btn_down.PerformClick()
+                     Assert.True(w.att_bottom)
+                     w.btn_right.Visible = True
+                     w.btn_right.Focus()       ' as the mouse click does
+                     w.btn_right.PerformClick()
+                     Assert.False(w.att_bottom)
+                     Assert.True(w.pnl_horizontal.Panel2Collapsed)
                  Finally
                      CloseAll()
                  End Try
@@ -395,6 +405,16 @@ Public Class BrowseTests
                      w.btn_lst_hex.PerformClick()
                      Assert.StartsWith("ff d8 ff", CellOf(w, "uid=alice", "jpegPhoto").ToLower())
                      Assert.True(w.mnu_view_att_hexout.Checked)
+                     ' Back to text while the trial hides alice's row, the one with a photo.
+                     Dim aliceShown = Function() w.lstCache.Cast(Of Global.LEX.LstSortWrapper)().Any(Function(c) CStr(c.sortItem.Tag).StartsWith("uid=alice,"))
+                     For attempt As Integer = 1 To 4
+                         If Not aliceShown() Then Exit For
+                         w.show_new_lst()
+                         WaitList(w)
+                     Next
+                     Assert.False(aliceShown())
+                     w.btn_lst_hex.PerformClick()
+                     Assert.False(w.mnu_view_att_hexout.Checked)
                  Finally
                      CloseAll()
                  End Try

@@ -237,6 +237,36 @@ Public Class ConnectTests
              End Sub)
     End Sub
 
+    ' --- command line connection with automatic logon off -----------------------------------------
+
+    <Fact>
+    Public Sub Start_with_a_command_line_connection_connects_with_automatic_logon_off()
+        Dim key As String = lexc.C_regRoot & "LDAP\"
+        OnUi(Sub()
+                 ' The program's My.Application (one per thread), whose command line lexstart reads.
+                 Dim app As Object = GetType(lex).Assembly.GetType("LEX.My.MyProject").GetProperty("Application", Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic).GetValue(Nothing, Nothing)
+                 Dim setArgs = Sub(args() As String) app.GetType().GetProperty("InternalCommandLine", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).SetValue(app, Array.AsReadOnly(args), Nothing)
+                 Dim oldLast As Object = Registry.GetValue(key, "AutoLogonLast", Nothing)
+                 Try
+                     NewStart()
+                     ' lexstart_load fills these tables once per program run.
+                     For Each table In {mod_helper_types.classIcons, mod_helper_types.LDAPSyntax, mod_helper_types.LDAPExtendedControl, mod_ldap.StandardOperationals}
+                         table.Clear()
+                     Next
+                     Registry.SetValue(key, "AutoLogonLast", 0)
+                     setArgs({"/s:" & LdapServer, "/b:" & Base, "/u:" & Admin, "/p:" & AdminPass})
+                     Dim start As New lexstart()
+                     start.Show()
+                     Assert.False(lexv.G_autoLogonLast)
+                     WaitConnected(Application.OpenForms.OfType(Of lex)().Single())
+                 Finally
+                     setArgs({})
+                     CloseAll()
+                     Registry.SetValue(key, "AutoLogonLast", If(oldLast, 1))
+                 End Try
+             End Sub)
+    End Sub
+
     ' --- #2 new window, #3 save from the main window ----------------------------------------------
 
     <Fact>

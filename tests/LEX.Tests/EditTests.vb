@@ -453,6 +453,32 @@ Public Class EditTests
              End Sub)
     End Sub
 
+    <Fact>
+    Public Sub Two_moved_objects_both_leave_the_list()
+        Dim dns = {Person("v7-move1"), Person("v7-move2")}
+        made.Add("cn=v7-move1,ou=many," & Base)
+        made.Add("cn=v7-move2,ou=many," & Base)
+        OnUi(Sub()
+                 Dim w = Open()
+                 Try
+                     SelectRows(w, dns)
+                     WithDialogs(Sub() w.mnu_edit_move.PerformClick(),
+                                 Sub(f)
+                                     Dim b = CType(f, Global.LEX.dlg_tree_browse)
+                                     b.trv.SelectedNode = b.trv.Nodes(0).Nodes.Cast(Of TreeNode)().First(Function(n) n.Text = "many")
+                                     b.btn_ok.PerformClick()
+                                 End Sub)
+                     For Each dn As String In dns
+                         Assert.False(Exists(dn))
+                         Assert.True(Exists(dn.Replace(Groups, "ou=many," & Base)))
+                         Assert.Equal(-1, RowOf(w, dn))
+                     Next
+                 Finally
+                     CloseAll()
+                 End Try
+             End Sub)
+    End Sub
+
     ' --- #65 rename --------------------------------------------------------------------------------
 
     <Fact>

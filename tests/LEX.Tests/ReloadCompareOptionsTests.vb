@@ -1,4 +1,5 @@
 Imports System.Drawing
+Imports System.IO
 Imports Microsoft.Win32
 
 ' Issue 13: Refresh and Reload Entire Tree, compare (also across windows and from the attribute
@@ -97,6 +98,17 @@ Public Class ReloadCompareOptionsTests
                      Dim right = SelectPerson(w, left)
                      w.mnu_tools_cmp_2.PerformClick()
                      WaitCompare(left, right)
+                     ' Select opens a picker whose list worker starts before the picker's window is
+                     ' there; cancelled once its list is in, a few times as that is a race.
+                     Dim cmp = Application.OpenForms.OfType(Of lexatt)().Last(Function(a) a.cmpMode)
+                     For i As Integer = 1 To 25
+                         WithDialogs(Sub() cmp.btn_choose_right.PerformClick(),
+                                     Sub(f)
+                                         WaitFor(Function() CType(f, lex).lbl_lst.Text.StartsWith("Objects ("))
+                                         CType(f, lex).btn_cancel.PerformClick()
+                                     End Sub)
+                     Next
+                     Assert.Equal(right, cmp.objDNRe)
                  Finally
                      CloseAll()
                  End Try
@@ -228,6 +240,46 @@ Public Class ReloadCompareOptionsTests
                              If v.Item2 IsNot Nothing Then k.SetValue(v.Item2, v.Item3, v.Item4)
                          End Using
                      Next
+                 End Try
+             End Sub)
+    End Sub
+
+    ''' <summary>Answers a file dialog (Mono's own form) with fileName and its Save or Open button.</summary>
+    Private Shared Sub ChooseFile(ByVal f As Form, ByVal fileName As String)
+        Dim all As New List(Of Control)
+        Dim walk As Action(Of Control) = Sub(c)
+                                             all.Add(c)
+                                             For Each child As Control In c.Controls
+                                                 walk(child)
+                                             Next
+                                         End Sub
+        walk(f)
+        all.OfType(Of ComboBox)().First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = fileName
+        all.OfType(Of Button)().First(Function(b) {"Save", "Open"}.Contains(b.Text.Replace("&", ""))).PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub Saved_attribute_filter_set_loads_back_the_same_names()
+        Dim file As String = Path.Combine(Path.GetTempPath(), "lex-attrset-" & Guid.NewGuid().ToString("N") & ".txt")
+        OnUi(Sub()
+                 Dim w = OpenAdmin()
+                 Try
+                     w.mnu_view_attfilterdisplay.PerformClick()
+                     Dim d = Application.OpenForms.OfType(Of dlg_options)().Last()
+                     d.rdb_attr_exclude.Checked = True
+                     For Each name In {"mail", "telephoneNumber"}
+                         d.cmb_attr.Text = name
+                         d.btn_attr_add.PerformClick()
+                     Next
+                     WithDialogs(Sub() d.btn_saveattr.PerformClick(), Sub(f) ChooseFile(f, file))
+                     d.lst_attr.SetSelected(0, True)
+                     d.btn_attr_delete.PerformClick()
+                     WithDialogs(Sub() d.btn_loadattr.PerformClick(), Sub(f) ChooseFile(f, file))
+                     Assert.Equal({"mail", "telephoneNumber"}, d.lst_attr.Items.Cast(Of String)().OrderBy(Function(n) n).ToArray())
+                     d.btn_cancel.PerformClick()
+                 Finally
+                     CloseAll()
+                     IO.File.Delete(file)
                  End Try
              End Sub)
     End Sub

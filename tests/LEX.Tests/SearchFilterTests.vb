@@ -125,6 +125,8 @@ Public Class SearchFilterTests
                      w.mnu_tools_openfilterfac.PerformClick()
                      Dim fac = OpenForm(Of Global.LEX.dlg_filterfac)()
                      Assert.Equal(Global.LEX.lexv.G_ldapFactoryFilter, fac.txt_filter.Text)
+                     fac.btn_empty.PerformClick()
+                     Assert.False(fac.btn_edit.Enabled)
                      fac.txt_filter.Text = "(sn=Adams)"
                      fac.btn_edit.PerformClick()
                      ed = OpenForm(Of Global.LEX.dlg_filterfac_edit)()
@@ -142,15 +144,22 @@ Public Class SearchFilterTests
                      Assert.Equal("0", br.trv.Nodes(0).Name)
                      Assert.Equal("AND", br.trv.Nodes(0).Nodes(0).Text)
                      br.Dispose()
+                     ' a new child of the AND, typed first as an attribute, then as a term
+                     con.btn_child.PerformClick()
+                     con.cmb.Text = "cn"
+                     con.cmb.Text = "cn=Bob*"
                      con.btn_ok.PerformClick()
-                     Assert.Equal("(|(sn=Adams)(&(sn=Brown)))", fac.txt_filter.Text)
-                     fac.txt_filter.Text = "(&(objectClass=inetOrgPerson)(|(sn=Adams)(sn=Brown)))"
+                     Const built As String = "(|(sn=Adams)(&(cn=Bob*)(sn=Brown)))"
+                     Assert.Equal(built, fac.txt_filter.Text)
                      Dim before = SearchWindows()
-                     fac.btn_search.PerformClick()
-                     WaitFor(Function() SearchWindows().Except(before).Any(Function(l) l.Visible))
+                     Dim seen = WithDialogs(Sub()
+                                                fac.btn_search.PerformClick()
+                                                WaitFor(Function() SearchWindows().Except(before).Any(Function(l) l.Visible), 10000)
+                                            End Sub, Sub(f) f.Close())
+                     Assert.Empty(seen)
                      Assert.Equal(2, SearchWindows().Except(before).First().lstCache.Count)
                      fac.btn_ok.PerformClick()
-                     Assert.Equal("(&(objectClass=inetOrgPerson)(|(sn=Adams)(sn=Brown)))", Global.LEX.lexv.G_ldapFactoryFilter)
+                     Assert.Equal(built, Global.LEX.lexv.G_ldapFactoryFilter)
                      Assert.True(w.Enabled)
                  Finally
                      Global.LEX.lexv.G_ldapFactoryFilter = oldFilter
