@@ -261,7 +261,7 @@ Public Class HelpUpdateTests
              End Sub)
     End Sub
 
-    Private Shared Function AllControls(ByVal c As Control) As List(Of Control)
+    Friend Shared Function AllControls(ByVal c As Control) As List(Of Control)
         Dim all As New List(Of Control)
         For Each child As Control In c.Controls
             all.Add(child)

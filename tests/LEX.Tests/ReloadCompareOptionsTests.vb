@@ -246,14 +246,7 @@ Public Class ReloadCompareOptionsTests
 
     ''' <summary>Answers a file dialog (Mono's own form) with fileName and its Save or Open button.</summary>
     Private Shared Sub ChooseFile(ByVal f As Form, ByVal fileName As String)
-        Dim all As New List(Of Control)
-        Dim walk As Action(Of Control) = Sub(c)
-                                             all.Add(c)
-                                             For Each child As Control In c.Controls
-                                                 walk(child)
-                                             Next
-                                         End Sub
-        walk(f)
+        Dim all = HelpUpdateTests.AllControls(f)
         all.OfType(Of ComboBox)().First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = fileName
         all.OfType(Of Button)().First(Function(b) {"Save", "Open"}.Contains(b.Text.Replace("&", ""))).PerformClick()
     End Sub
