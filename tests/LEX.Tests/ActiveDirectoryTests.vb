@@ -143,11 +143,7 @@ Public Class ActiveDirectoryTests
         Next
         OnUi(Sub()
                  Try
-                     InitOnce()
-                     NewProgramRun()
-                     Dim w As New Global.LEX.lex(Nothing, False, False, Nothing, New Hashtable)
-                     w.disconnected = True
-                     w.Show()
+                     Dim w = HelpUpdateTests.OpenWindow()
                      Dim con As New Global.LEX.dlg_connect(w)
                      con.Show()
                      WithDialogs(Sub() con.btn_detect.PerformClick(),
