@@ -15,12 +15,7 @@ Public Class ConnectTests
     Private Shared Sub NewStart()
         CloseAll()
         InitOnce()
-        lexv.G_lexNum = 0
-        For Each list As Hashtable In {lexv.G_MSDateTimeAttributesList, lexv.G_MSIntervalAttributesList, lexv.G_BinaryOptionAttributesList,
-                                       lexv.G_BitmapAttributesList, lexv.G_GUIDAttributesList, lexv.G_PasswordTextAttributesList,
-                                       lexv.G_PasswordBinaryAttributesList, lexv.G_AttShortDNsList}
-            list.Clear()
-        Next
+        NewProgramRun()
     End Sub
 
     ''' <summary>A main window without a connection, as lexstart_load creates it without arguments.</summary>

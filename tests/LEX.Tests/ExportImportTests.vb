@@ -19,18 +19,10 @@ Public Class ExportImportTests
     ' --- shared steps of these tests -----------------------------------------------------------
 
     ''' <summary>
-    ''' The program's first window, connected as admin (CloseAll skips the closing that counts the
-    ''' windows down), with the export settings LEX keeps between runs at their defaults. The first
-    ''' window loads the settings, which fill these tables once per program run.
+    ''' The program's first window, connected as admin (OpenAdmin starts it as a new program run),
+    ''' with the export settings LEX keeps between runs at their defaults.
     ''' </summary>
     Private Shared Function Open(ByVal ParamArray extra() As String) As Global.LEX.lex
-        Global.LEX.lexv.G_lexNum = 0
-        For Each table As Hashtable In {Global.LEX.lexv.G_MSDateTimeAttributesList, Global.LEX.lexv.G_MSIntervalAttributesList,
-                                        Global.LEX.lexv.G_BinaryOptionAttributesList, Global.LEX.lexv.G_BitmapAttributesList,
-                                        Global.LEX.lexv.G_GUIDAttributesList, Global.LEX.lexv.G_PasswordTextAttributesList,
-                                        Global.LEX.lexv.G_PasswordBinaryAttributesList, Global.LEX.lexv.G_AttShortDNsList}
-            table.Clear()
-        Next
         Dim w = OpenAdmin(extra)
         Global.LEX.lexv.G_export_append = False
         Global.LEX.lexv.G_export_header = True

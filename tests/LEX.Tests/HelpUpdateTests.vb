@@ -47,19 +47,11 @@ Public Class HelpUpdateTests
     End Sub
 
     ''' <summary>
-    ''' The program's first main window as lexstart creates it, not connected. CloseAll disposes
-    ''' windows without counting G_lexNum down, and load_settings (run once a program run) adds to
-    ''' the attribute lists, so both are set back first.
+    ''' The program's first main window as lexstart creates it, not connected.
     ''' </summary>
     Friend Shared Function OpenWindow() As Global.LEX.lex
         InitOnce()
-        Global.LEX.lexv.G_lexNum = 0
-        For Each list As Hashtable In {Global.LEX.lexv.G_MSDateTimeAttributesList, Global.LEX.lexv.G_MSIntervalAttributesList,
-                                       Global.LEX.lexv.G_BinaryOptionAttributesList, Global.LEX.lexv.G_BitmapAttributesList,
-                                       Global.LEX.lexv.G_GUIDAttributesList, Global.LEX.lexv.G_PasswordTextAttributesList,
-                                       Global.LEX.lexv.G_PasswordBinaryAttributesList, Global.LEX.lexv.G_AttShortDNsList}
-            list.Clear()
-        Next
+        NewProgramRun()
         Dim w As New Global.LEX.lex(Nothing, False, False, Nothing, New Hashtable)
         w.disconnected = True
         w.Show()
