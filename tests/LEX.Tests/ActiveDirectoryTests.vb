@@ -94,7 +94,7 @@ Public Class ActiveDirectoryTests
         w.lst.Focus()
         w.lst.SelectedIndices.Clear()
         w.lst.Items(RowOf(w, dnStart)).Selected = True
-        If Not w.selectMode Then WaitFor(Function() CStr(w.attObj).StartsWith(dnStart, StringComparison.OrdinalIgnoreCase) AndAlso Not w.attWorking AndAlso w.att.Cursor = Cursors.Default AndAlso w.att.Items.Count > 0)
+        If Not w.selectMode Then WaitFor(Function() CStr(w.attObj).StartsWith(dnStart, StringComparison.OrdinalIgnoreCase) AndAlso AttSettled(w))
     End Sub
 
     Private Shared Function OpenForm(Of T As Form)() As T

@@ -69,12 +69,9 @@ Public Class BrowseTests
         WaitAtt(w, CStr(w.lst.Items(i).Tag))
     End Sub
 
-    ''' <summary>
-    ''' Waits until the attribute pane shows dn. A superseded attribute worker may still fill the
-    ''' pane and clear attWorking; only the current one sets the pane's cursor back to Default.
-    ''' </summary>
+    ''' <summary>Waits until the attribute pane shows dn.</summary>
     Private Shared Sub WaitAtt(ByVal w As Global.LEX.lex, ByVal dn As String)
-        WaitFor(Function() w.attObj = dn AndAlso Not w.attWorking AndAlso w.att.Cursor = Cursors.Default AndAlso w.att.Items.Count > 0)
+        WaitFor(Function() w.attObj = dn AndAlso AttSettled(w))
     End Sub
 
     ''' <summary>The value column of the attribute row called name (first row of that name).</summary>

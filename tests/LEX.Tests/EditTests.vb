@@ -110,7 +110,7 @@ Public Class EditTests
 
     ''' <summary>Waits until the attribute pane shows dn.</summary>
     Private Shared Sub WaitAtt(ByVal w As Global.LEX.lex, ByVal dn As String)
-        WaitFor(Function() String.Equals(w.attObj, dn, StringComparison.OrdinalIgnoreCase) AndAlso Not w.attWorking AndAlso w.att.Cursor = Cursors.Default AndAlso w.att.Items.Count > 0)
+        WaitFor(Function() String.Equals(w.attObj, dn, StringComparison.OrdinalIgnoreCase) AndAlso AttSettled(w))
     End Sub
 
     ''' <summary>Selects the first attribute row called name (and, if given, showing value) in the focused pane.</summary>

@@ -240,7 +240,7 @@ Public Class ExportImportTests
                      w.lst.Focus()
                      w.lst.SelectedIndices.Clear()
                      w.lst.Items(i).Selected = True
-                     WaitFor(Function() w.attObj = "uid=alice,ou=people,dc=lex,dc=test" AndAlso Not w.attWorking AndAlso w.att.Cursor = Cursors.Default AndAlso w.att.Items.Count > 0)
+                     WaitFor(Function() w.attObj = "uid=alice,ou=people,dc=lex,dc=test" AndAlso AttSettled(w))
                      w.att.Items.Cast(Of ListViewItem)().First(Function(it) it.Text = "jpegPhoto").Selected = True
 
                      w.mnu_tools_export_att.PerformClick()

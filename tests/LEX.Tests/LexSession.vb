@@ -129,6 +129,15 @@ Public Module LexSession
         Loop
     End Sub
 
+    ''' <summary>
+    ''' True once the attribute pane of w holds the rows of its latest request. A superseded attribute
+    ''' worker may still fill the pane and clear attWorking; only the current one sets the pane's
+    ''' cursor back to Default.
+    ''' </summary>
+    Public Function AttSettled(ByVal w As Global.LEX.lex) As Boolean
+        Return Not w.attWorking AndAlso w.att.Cursor = Cursors.Default AndAlso w.att.Items.Count > 0
+    End Function
+
     ''' <summary>Runs the message loop for ms milliseconds.</summary>
     Public Sub Pump(ByVal ms As Integer)
         Dim sw As Stopwatch = Stopwatch.StartNew()
