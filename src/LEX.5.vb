@@ -454,7 +454,7 @@ Partial Public Class lex
         Try
             'save treeview-nodes
             '-----------------------
-            If Not searchResultMode AndAlso selectMode AndAlso Me.cacheFile.Length > 0 AndAlso Me.trv.Nodes IsNot Nothing AndAlso Me.trv.Nodes.Count > 0 Then save_treeview_data(trv, cacheFile)
+            If Not searchResultMode AndAlso Not selectMode AndAlso Me.cacheFile.Length > 0 AndAlso Me.trv.Nodes IsNot Nothing AndAlso Me.trv.Nodes.Count > 0 Then save_treeview_data(trv, cacheFile)
             'save column-widths
             '--------------------
             If saveClmWidths Then save_column_widths(Me)
