@@ -70,6 +70,16 @@ Public Class LstSortWrapper
             parentLex = parent
         End Sub
 
+        Private Function NegKey(ByVal digits As String) As String
+            Dim chars() As Char = digits.ToCharArray()
+            For n As Integer = 0 To chars.Length - 1
+                If AscW(chars(n)) >= AscW("0"c) AndAlso AscW(chars(n)) <= AscW("9"c) Then
+                    chars(n) = ChrW(AscW("9"c) - AscW(chars(n)) + AscW("0"c))
+                End If
+            Next
+            Return New String(chars)
+        End Function
+
 
         Function Compare(ByVal x As Object, ByVal y As Object) As Integer Implements IComparer.Compare
             Dim ix As LstSortWrapper = CType(x, LstSortWrapper)
@@ -114,9 +124,10 @@ Public Class LstSortWrapper
                         itemx = ix.sortItem.SubItems.Item(sortColumn).Tag(0)
                         If (Left(itemx, 1) = "-") Then
                             ' The sign is kept in front and only the digits are padded to 22
-                            ' characters, for example "-42" becomes "-" followed by 20 zeros and
-                            ' "42".
-                            itemx = "-" + Right("0000000000000000000000" + Mid(itemx, 2), 22)
+                            ' characters, then each digit d becomes 9 - d so that larger
+                            ' magnitudes sort first, for example "-42" becomes "-" followed by
+                            ' 20 nines and "57".
+                            itemx = "-" + NegKey(Right("0000000000000000000000" + Mid(itemx, 2), 22))
                         Else
                             ' Padding to a fixed 22 characters makes string order match numeric
                             ' order, so "42" becomes 20 zeros then "42" and sorts after "9". Right
@@ -130,7 +141,7 @@ Public Class LstSortWrapper
                     Else
                         itemy = iy.sortItem.SubItems.Item(sortColumn).Tag(0)
                         If (Left(itemy, 1) = "-") Then
-                            itemy = "-" + Right("0000000000000000000000" + Mid(itemy, 2), 22)
+                            itemy = "-" + NegKey(Right("0000000000000000000000" + Mid(itemy, 2), 22))
                         Else
                             itemy = Right("0000000000000000000000" & itemy, 22)
                         End If
