@@ -330,7 +330,7 @@ Public Class dlg_att_filter
 
             'Add each item to the main hash
             For j = 0 To attArray.Length - 1
-                temp_attrFilterList.Add(attArray(j), 0)
+                temp_attrFilterList(attArray(j)) = 0
             Next
 
             'Update the attribute list in the form
@@ -512,7 +512,7 @@ Public Class dlg_att_filter
             ' A failure here or while reading goes to the Catch below, which reports it as a file
             ' read error.
             For j = 0 To attArray.Length - 1
-                temp_attrFilterList.Add(attArray(j), 0)
+                temp_attrFilterList(attArray(j)) = 0
             Next
 
             'Update the attribute list on the form
