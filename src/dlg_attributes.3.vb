@@ -98,7 +98,7 @@ Partial Public Class dlg_attributes
             Next
             For Each objAttItem As ListViewItem In att.Items
                 If (objAttItem.Tag And 16384) <> 0 Then
-                    If Not objAttBitsHt_add.ContainsKey(objAttItem.Text) Then
+                    If Not objAttBitsHt_clear.ContainsKey(objAttItem.Text) Then
                         objAttBitsHt_clear.Add(objAttItem.Text, objAttItem.SubItems(1).Tag)
                     End If
                     If attributes.ContainsKey(objAttItem.Text) Then attributes.Remove(objAttItem.Text)
@@ -182,7 +182,6 @@ Partial Public Class dlg_attributes
                                         If TypeOf (objAttValsHt_att(objAttName)) Is String() Then
                                             For objValCount As Integer = 0 To UBound(objAttValsHt_att(objAttName))
                                                 objAttValsHt_att(objAttName)(objValCount) = Replace(objAttValsHt_att(objAttName)(objValCount), "%" & objVarName & "%", objAttValsHt(objVarName)(0), 1, -1, CompareMethod.Text)
-                                                objAttValsHt_att(objAttName)(objValCount) = Replace(objAttValsHt_att(objAttName)(objValCount), "%%", "%", 1, -1, CompareMethod.Text)
                                             Next
                                         End If
                                     Next
@@ -342,7 +341,7 @@ OperationAborted:
 
                 If create_obj(parentLex.ldapCon, objRdn & "," & ouDN, attributes, Me) Then
                     parentLex.focusNewList = True
-                    parentLex.focusObj = txt_rdn.Text & "," & ouDN
+                    parentLex.focusObj = objRdn & "," & ouDN
                     parentLex.fill_cache(True, False)
                 Else
                     ' On failure the dialog is shown again and left open, so the input can be
