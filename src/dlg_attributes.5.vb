@@ -64,7 +64,7 @@ Inherits System.Windows.Forms.Form
                 If (item.Tag And 32768) <> 0 AndAlso Not hashAttDel.ContainsKey(item.Text) Then
                     ' The pair is read back as display text and tag when the row is rebuilt at
                     ' 221.
-                    hashAttDel.Add(item.Text, New Object() {item.SubItems(1).Text, item.SubItems(1).Text})
+                    hashAttDel.Add(item.Text, New Object() {item.SubItems(1).Text, item.SubItems(1).Tag})
                 End If
                 If (item.Tag And 4096) <> 0 AndAlso Not hashAttEmpty.ContainsKey(item.Text) Then hashAttEmpty.Add(item.Text, 0)
             Next
