@@ -34,6 +34,7 @@ Partial Public Class dlg_attributes
         ctx_att_sep3.Visible = False
         ctx_att_hex.Visible = False
         ctx_att_multi.Visible = False
+        ctx_att_filled.Visible = False
 
         ' The label offers the opposite of the current outFilled filter.
         If outFilled Then
@@ -255,7 +256,7 @@ Partial Public Class dlg_attributes
             ' i is still 0 here, so this reads the only selected row.
             multipleValues = (att.SelectedItems(i).Tag And &H780) = 0
         ElseIf att.SelectedItems.Count > 1 Then
-            multipleValues = True
+            multipleValues = (att.SelectedItems(0).Tag And &H780) = 0
             attUsingContinuation = att.SelectedItems(0).Text
             For i = 1 To att.SelectedItems.Count - 1
                 ' Several rows count as one multi-value only if all share the first row's name and
