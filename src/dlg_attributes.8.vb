@@ -138,12 +138,12 @@ Partial Public Class dlg_attributes
 
         End If
 
-        For idx = 0 To oNewVals(attName).Length - 1
+        For idx = 0 To If(oNewVals.Contains(attName), oNewVals(attName).Length, 0) - 1
             sglVal = oNewVals(attName)(idx)
 
             ' When merging, values already on the attribute are skipped so they are not written
             ' twice.
-            If Array.IndexOf(preExist, sglVal) < 0 Then
+            If valueIndex(preExist, sglVal) < 0 Then
 
                 update_attributes(attName, Nothing, oNewVals(attName)(idx))
                 If TypeOf oNewVals(attName)(idx) Is String Then
@@ -161,6 +161,13 @@ Partial Public Class dlg_attributes
         Me.Update()
 
     End Sub
+
+    Private Function valueIndex(ByVal vals() As Object, ByVal val As Object) As Integer
+        For i As Integer = 0 To vals.Length - 1
+            If StructuralComparisons.StructuralEqualityComparer.Equals(vals(i), val) Then Return i
+        Next
+        Return -1
+    End Function
 
     Private Sub txt_edit_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles txt_edit.KeyDown
         Select Case e.KeyCode
