@@ -378,6 +378,7 @@ Partial Public Class dlg_connect_detect
             Thread.Sleep(100)
             My.Application.DoEvents()
             If canceled Then
+                swTCP.Close()
                 Exit Function
             End If
             If swTCP.Connected Then
@@ -454,7 +455,10 @@ Partial Public Class dlg_connect_detect
             End Try
 
             'checkpoint
-            If canceled Then Exit Function
+            If canceled Then
+                If connection IsNot Nothing Then connection.Dispose()
+                Exit Function
+            End If
 
             'start authenticated connection
             If ldapFound Then
@@ -575,6 +579,8 @@ Partial Public Class dlg_connect_detect
 
         End If
 
+        If connection IsNot Nothing Then connection.Dispose()
+
         'checkpoint
         If canceled Then Exit Function
 
@@ -602,7 +608,10 @@ Partial Public Class dlg_connect_detect
             Else
                 ' A single-label name is resolved to its FQDN so that its domain can be taken
                 ' below.
-                checkString = Dns.GetHostEntry(checkString).HostName
+                Try
+                    checkString = Dns.GetHostEntry(checkString).HostName
+                Catch
+                End Try
             End If
             If checkString.Contains(".") AndAlso Not checkString.EndsWith(".") Then
                 ' Drops the first label. Example: "dc01.corp.example.com" adds "corp.example.com".
@@ -729,6 +738,7 @@ Partial Public Class dlg_connect_detect
                     Loop
                 End If
             Next
+            keySub.Close()
 
         Catch
         End Try
@@ -986,6 +996,7 @@ Partial Public Class dlg_connect_detect
 
                 End If
             Next
+            openPreferredKey.Close()
         Catch
         End Try
 
@@ -1017,6 +1028,7 @@ Partial Public Class dlg_connect_detect
                     End If
                 End If
             Next
+            openKey.Close()
 
         Catch
         End Try
