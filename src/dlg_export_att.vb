@@ -238,7 +238,7 @@ Public Class dlg_export_att
     chk_shortname.Enabled = Not exportAll
     chk_hex.Enabled = Not exportAll
     chk_array_sep.Enabled = Not exportAll
-    chk_extractdns.Enabled = Not exportAll
+    chk_extractdns.Enabled = Not exportAll AndAlso parentLex.gotSchema
     chk_aot.Enabled = Not exportAll AndAlso parentLex.dirType = 3
     chl.Enabled = Not exportAll
     chk_all.Enabled = Not exportAll
@@ -546,8 +546,8 @@ nextSID:
             Catch ex As Exception
               Dim msgdlg As New dlg_msgbox("Export Error", "Error while writing to export file " & fname, ex.Message & " (" & Err.Number & ")", MsgBoxStyle.Critical, MsgBoxStyle.OkOnly, False, True, Me)
               msgdlg.ShowDialog()
-              bwr.Close()
-              outFs.Close()
+              If bwr IsNot Nothing Then bwr.Close()
+              If outFs IsNot Nothing Then outFs.Close()
               Exit Sub
             End Try
           Else
@@ -560,7 +560,7 @@ nextSID:
             Catch ex As Exception
               Dim msgdlg As New dlg_msgbox("Export Error", "Error while writing to export file " & fname, ex.Message & " (" & Err.Number & ")", MsgBoxStyle.Critical, MsgBoxStyle.OkOnly, False, True, Me)
               msgdlg.ShowDialog()
-              wr.Close()
+              If wr IsNot Nothing Then wr.Close()
               Exit Sub
             End Try
           End If
@@ -573,14 +573,21 @@ nextSID:
     Else
       ' The first value decides between binary and text mode for the whole file. A later value of
       ' the other type stops the export with a mismatch message.
-      If TypeOf (slvItemExp(0)) Is Byte() Then
-        isbin = True
-        outFs = New System.IO.FileStream(outfilename, IIf(lexv.G_export_append, System.IO.FileMode.Append, System.IO.FileMode.Create))
-        bwr = New System.IO.BinaryWriter(outFs)
-      Else
-        isbin = False
-        wr = New System.IO.StreamWriter(outfilename, lexv.G_export_append)
-      End If
+      Try
+        If TypeOf (slvItemExp(0)) Is Byte() Then
+          isbin = True
+          outFs = New System.IO.FileStream(outfilename, IIf(lexv.G_export_append, System.IO.FileMode.Append, System.IO.FileMode.Create))
+          bwr = New System.IO.BinaryWriter(outFs)
+        Else
+          isbin = False
+          wr = New System.IO.StreamWriter(outfilename, lexv.G_export_append)
+        End If
+      Catch ex As Exception
+        Dim msgdlg As New dlg_msgbox("Export Error", "Error while writing to export file " & outfilename, ex.Message & " (" & Err.Number & ")", MsgBoxStyle.Critical, MsgBoxStyle.OkOnly, False, True, Me)
+        msgdlg.ShowDialog()
+        If outFs IsNot Nothing Then outFs.Close()
+        Exit Sub
+      End Try
 
       For i = 0 To slvItemExp.Length - 1
         If TypeOf (slvItemExp(i)) Is Byte() Then
@@ -594,11 +601,13 @@ nextSID:
               bwr.Write(slvItemExp(i))
               If i <> slvItemExp.Length - 1 Then
                 ' The separator goes between binary values only, never after the last one.
-                bwr.Write(vbCrLf)
+                bwr.Write(System.Text.Encoding.ASCII.GetBytes(vbCrLf))
               End If
             Catch ex As Exception
               Dim msgdlg As New dlg_msgbox("Export Error", "Error while writing to export file " & outfilename, ex.Message & " (" & Err.Number & ")", MsgBoxStyle.Critical, MsgBoxStyle.OkOnly, False, True, Me)
               msgdlg.ShowDialog()
+              bwr.Close()
+              outFs.Close()
               Exit Sub
             End Try
           End If
