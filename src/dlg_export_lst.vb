@@ -365,7 +365,8 @@ Public Class dlg_export_lst
                         Dim msg2 As New dlg_msgbox("Export Error", "An error occurred in Excel automation.", ex.Message, MsgBoxStyle.Critical, MsgBoxStyle.OkOnly, False, True, Me, 385, 180, 55)
                         msg2.ShowDialog()
 
-                        Exit Select
+                        cleanup_output_files()
+                        Exit Sub
 
                     End Try
 
@@ -411,7 +412,7 @@ Public Class dlg_export_lst
             End If
             ' When appending, an existing folder is kept and new files are added to it. Otherwise
             ' the user must agree to wipe it.
-            If System.IO.Directory.Exists(folder) And Not G_export_append Then
+            If System.IO.Directory.Exists(folder) And Not (G_export_append And Not G_export_type = "XML") Then
                 Dim msg As New dlg_msgbox("Object Export", "Directory " & folder & " already exists." & vbNewLine & "Do you want to replace its current content?", "", MsgBoxStyle.Exclamation, MsgBoxStyle.YesNo, False, False, Me, 385, 120, 55)
                 If msg.ShowDialog() = Windows.Forms.DialogResult.No Then
                     cleanup_output_files()
@@ -696,10 +697,16 @@ Public Class dlg_export_lst
                         xmlput.WriteStartElement("Values")
 
                     ElseIf G_export_type = "LDIF" Then
-                        add_line_to_output("dn: " & objItem.Tag)
+                        If Not add_line_to_output("dn: " & objItem.Tag) Then
+                            cleanup_output_files()
+                            Exit Sub
+                        End If
 
                         If G_export_ldapadd Then
-                            add_line_to_output("changetype: add")
+                            If Not add_line_to_output("changetype: add") Then
+                                cleanup_output_files()
+                                Exit Sub
+                            End If
                             Dim ocPresent As Boolean = False
                             For col As Integer = 0 To parentLex.lst.Columns.Count - 1
                                 ' Option Compare Text makes this comparison case-insensitive, like
@@ -712,7 +719,10 @@ Public Class dlg_export_lst
                             If ocPresent = False Then
                                 ' When no objectClass column is exported, the item's ToolTipText
                                 ' supplies the objectClass line that an add record needs.
-                                add_line_to_output("objectClass: " & objItem.ToolTipText)
+                                If Not add_line_to_output("objectClass: " & objItem.ToolTipText) Then
+                                    cleanup_output_files()
+                                    Exit Sub
+                                End If
                             End If
 
                         End If
@@ -804,7 +814,10 @@ Public Class dlg_export_lst
                                                         Dim mergeString As String = line_output(objItem.SubItems(lineColumn), fieldIdx, False, False, True, False, attname, wasBase64)
                                                         ' A base64 value is written as "name:: value", the
                                                         ' LDIF marker for encoded data.
-                                                        add_line_to_output(attname & IIf(wasBase64, ":", "") & ": " & mergeString)
+                                                        If Not add_line_to_output(attname & IIf(wasBase64, ":", "") & ": " & mergeString) Then
+                                                            cleanup_output_files()
+                                                            Exit Sub
+                                                        End If
 
                                                     Else
                                                         exportMerge = exportMerge & line_output(objItem.SubItems(lineColumn), fieldIdx, False, False, True, False, attname, wasBase64)
@@ -846,7 +859,10 @@ Public Class dlg_export_lst
 
                                 ' For XML, the text goes into the currently open element through
                                 ' WriteString, which escapes markup characters.
-                                add_line_to_output(exportMerge)
+                                If Not add_line_to_output(exportMerge) Then
+                                    cleanup_output_files()
+                                    Exit Sub
+                                End If
 
                                 If G_export_type = "XML" Then xmlput.WriteEndElement()
 
@@ -861,7 +877,10 @@ Public Class dlg_export_lst
                         xmlput.WriteEndElement()
                     ElseIf G_export_type = "LDIF" Then
                         ' A blank line ends each LDIF record.
-                        add_line_to_output("")
+                        If Not add_line_to_output("") Then
+                            cleanup_output_files()
+                            Exit Sub
+                        End If
                     End If
             End Select
 
@@ -1433,7 +1452,9 @@ Public Class dlg_export_lst
 
                         End If
 
-                        xls.Cells(xlLine, ctr + 1).FormulaR1C1 = Replace(atom(ctr), MULTISEPARATOR, Chr(10))
+                        Dim cellText As String = Replace(atom(ctr), MULTISEPARATOR, Chr(10))
+                        If cellText <> "" AndAlso "=+-@".Contains(cellText.Substring(0, 1)) Then cellText = "'" & cellText
+                        xls.Cells(xlLine, ctr + 1).FormulaR1C1 = cellText
 
                     Next
 
@@ -1514,7 +1535,7 @@ Public Class dlg_export_lst
                     ' write each file
                     Try
                         ' Append mode extends existing attribute files. Create truncates them.
-                        exportFileStream = New System.IO.FileStream(outputMultiFileName, IIf(G_export_append, System.IO.FileMode.Append, System.IO.FileMode.Create))
+                        exportFileStream = New System.IO.FileStream(outputMultiFileName, IIf(G_export_append And Not G_export_type = "XML", System.IO.FileMode.Append, System.IO.FileMode.Create))
                         exportFile = New System.IO.BinaryWriter(exportFileStream)
                         If InStr(subItem.Name, "H", CompareMethod.Text) > 0 Then
                             exportFile.Write(octet_cut_aot(subItem.Tag(outputbits), G_export_aot))
@@ -1548,8 +1569,15 @@ Public Class dlg_export_lst
             ' single file, not seperate
             manyFiles = False
 
-            exportFileStream = New System.IO.FileStream(outputFileName, IIf(G_export_append, System.IO.FileMode.Append, System.IO.FileMode.Create))
-            exportFile = New System.IO.BinaryWriter(exportFileStream)
+            Try
+                exportFileStream = New System.IO.FileStream(outputFileName, IIf(G_export_append And Not G_export_type = "XML", System.IO.FileMode.Append, System.IO.FileMode.Create))
+                exportFile = New System.IO.BinaryWriter(exportFileStream)
+            Catch ex As Exception
+                If Not IsNothing(exportFileStream) Then exportFileStream.Close()
+                Dim msg As New dlg_msgbox("Export Error", "Error while writing to export file " & outputFileName, tidyError(ex), MsgBoxStyle.Critical, MsgBoxStyle.OkOnly, False, True, Me, 385, 160, 45)
+                msg.ShowDialog()
+                Return False
+            End Try
 
             For outputbits = 0 To subItem.Tag.Length - 1
 
@@ -1557,7 +1585,7 @@ Public Class dlg_export_lst
                     Try
                         exportFile.Write(octet_cut_aot(subItem.Tag(outputbits), G_export_aot))
                         If outputbits <> subItem.Tag.Length - 1 Then
-                            exportFile.Write(Chr(13) & Chr(10))
+                            exportFile.Write(New Byte() {13, 10})
                         End If
 
                     Catch ex As Exception
@@ -1632,8 +1660,16 @@ Public Class dlg_export_lst
                 xmlput.Close()
             End If
             If Not IsNothing(xlw) Then
-                xlw.Save()
-                xlw.Close()
+                Try
+                    xlw.Save()
+                Catch ex As Exception
+                    Dim msg As New dlg_msgbox("Export Error", "Could not save export file " & dlg_save.FileName, ex.Message, MsgBoxStyle.Critical, MsgBoxStyle.OkOnly, False, True, Me, 385, 180, 55)
+                    msg.ShowDialog()
+                End Try
+                Try
+                    xlw.Close()
+                Catch
+                End Try
                 xls = Nothing
                 xlw = Nothing
             End If
@@ -1652,13 +1688,13 @@ Public Class dlg_export_lst
         If shortName Then
 
             retVal = (get_rdn_pure(objDN))
-            While checkHash.ContainsKey(retVal)
+            While checkHash.ContainsKey(retVal & "[" & attName & "]")
                 ' The suffix always has two digits below 10: idx 2 gives "-02", and idx 12 gives
                 ' "-12".
                 retVal = (get_rdn_pure(objDN)) & IIf(idx < 10, "-0", "-") & idx
-                checkHash.Add(retVal, 0)
                 idx = idx + 1
             End While
+            checkHash.Add(retVal & "[" & attName & "]", 0)
 
         Else
             retVal = objDN
