@@ -63,7 +63,7 @@ Partial Public Class dlg_filterfac_edit
                     Case 1002, 1006
                         minWidth = 360
                     Case 1005
-                        minWidth = 345
+                        minWidth = 445
                     Case Else
                         minWidth = Me.Width
                 End Select
@@ -126,7 +126,7 @@ Partial Public Class dlg_filterfac_edit
         ' the dialog stays resizable. Heights add yOffset for the top panel.
         Select Case mode                        ' select the control to be used for editing
             Case 1
-                Me.Text = Me.Text & " [Boolean]"
+                Me.Text = "LDAP Filter Editor [Boolean]"
                 currentControl = editBool
                 pnl_main.Controls.Add(editBool, 0, 5) : pnl_main.RowStyles(3).SizeType = SizeType.Absolute : pnl_main.RowStyles(3).Height = 40 : pnl_main.RowStyles(4).Height = 8 : pnl_main.RowStyles(5).Height = 25 : editBool.Dock = DockStyle.Top : editBool.Visible = True
                 btn_op_eq.Visible = True : btn_op_neq.Visible = True : btn_op_exists.Visible = True : btn_op_notexists.Visible = True
@@ -309,7 +309,7 @@ Partial Public Class dlg_filterfac_edit
             Case 17
                 Me.Text = "LDAP Filter Editor [Timestamp {Nov}]"
                 currentControl = editNovTimeStamp
-                pnl_main.Controls.Add(editNovTimeStamp, 0, 5) : editNovTypedName.Dock = DockStyle.Fill
+                pnl_main.Controls.Add(editNovTimeStamp, 0, 5) : editNovTimeStamp.Dock = DockStyle.Fill
                 pnl_main.RowStyles(3).Height = 25 : pnl_main.RowStyles(5).Height = 75 : editNovTimeStamp.Visible = True
                 btn_op_eq.Visible = True : btn_op_neq.Visible = True : btn_op_exists.Visible = True : btn_op_notexists.Visible = True
                 btn_op_eq.Text = "equal  [WILDCARDS (*) NOT SUPPORTED HERE]     " : btn_op_neq.Text = "not equal  [WILDCARDS (*) NOT SUPPORTED HERE]"
