@@ -18,6 +18,7 @@ Partial Public Class dlg_filterfac_edit
         Dim editInt, editHexString As String
         Dim match As Match
         Dim msi As TimeSpan
+        Dim epochSecs As UInteger
 
         ' Writing into the editor controls below raises their own change events. This flag makes
         ' those handlers, and a nested call of this one, return without writing back into
@@ -670,10 +671,12 @@ Partial Public Class dlg_filterfac_edit
 
 
                     editInt = valueString
-                    ' AndAlso keeps CUInt from running unless the value has exactly three parts.
+                    ' AndAlso keeps the first part from being parsed unless the value has exactly
+                    ' three parts, and the first part must parse as an unsigned integer.
                     ' When the test fails, the pickers show the current local time.
                     If UBound(Split(editInt, "#")) = 2 AndAlso _
-                    epoch_to_datetime(CUInt(Split(editInt, "#")(0)), dt) Then
+                    UInteger.TryParse(Split(editInt, "#")(0), epochSecs) AndAlso _
+                    epoch_to_datetime(epochSecs, dt) Then
 
                         datetime_novtimestmap_date.Value = dt
                         datetime_novtimestamp_time.Value = dt
