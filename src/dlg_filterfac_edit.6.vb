@@ -324,6 +324,7 @@ Partial Public Class dlg_filterfac_edit
         If txt_editint_bin.Text = "" Then
             txt_editint_dec.Text = ""
             txt_editint_hex.Text = ""
+            set_bit_checks("0", True, True)
         Else
             On Error Resume Next
             Err.Clear()
