@@ -55,7 +55,7 @@ Partial Public Class dlg_filterfac_edit
         ' FFFFFFFF gives -1.
         If tmpLong > 2147483647 Then
             tmpLong = (UInteger.MaxValue - tmpLong) + 1
-            varY = -tmpLong
+            varY = CInt(-CLng(tmpLong))
         Else
             varY = tmpLong
         End If
@@ -261,8 +261,12 @@ Partial Public Class dlg_filterfac_edit
         Dim tmpStr As String = Mid(txt_editLong_high.Text, i)
 
         ' The low part is padded or cut to exactly 8 digits. Example: high "0001" and low "2A"
-        ' give "10000002A".
+        ' give "10000002A". The hex handler then rewrites both parts, so the caret is saved and
+        ' restored to keep typing in place.
+        Dim cp As Integer = sender.SelectionStart
+        othersAreChanging = False
         txt_editLong_hex.Text = tmpStr & Strings.Right("00000000" & txt_editLong_low.Text, 8)
+        sender.Select(cp, 0)
         txt_filter.BackColor = C_defaultColorCorrectFilter
         btn_op.Visible = True
 
@@ -307,6 +311,7 @@ Partial Public Class dlg_filterfac_edit
             childDlg = Nothing
 
         End If
+        exp_lex.Dispose()
         ' Runs even when explore fails, so the cursor and the enabled state are always restored.
         Me.Enabled = True
         Me.Cursor = Cursors.Default
@@ -481,7 +486,7 @@ Partial Public Class dlg_filterfac_edit
             intervalVal = CLng(datetime_to_intervalticks(Now))
 
             pnl_MSDateInterval.Visible = False
-            msdatetime_date.Value = Now
+            msdatetime_date.Value = Now.Date
             msdatetime_time.Value = Now
 
             txt_filter.Text = "(" & opStrStart & attrName & opStr & CStr(intervalVal) & ")" & opStrEnd
