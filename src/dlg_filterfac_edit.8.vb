@@ -315,6 +315,7 @@ Partial Public Class dlg_filterfac_edit
         If r.ShowDialog() = Windows.Forms.DialogResult.OK Then
             txt_nov_acl_attr.Text = r.lst.SelectedItems(0).Text
         End If
+        r.Dispose()
     End Sub
 
     Private Sub txt_nov_acl_attr_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txt_nov_acl_attr.TextChanged
