@@ -115,6 +115,7 @@ Public Class dlg_import
 				 dlg_input_open.FileName & """", ex.Message, MsgBoxStyle.Critical, MsgBoxStyle.OkOnly, False, True, Me, _
 				 385, 180, 50)
 				dlg_msg.ShowDialog()
+				pseudo_enable()
 			End Try
 		End If
 	End Sub
@@ -225,7 +226,7 @@ Public Class dlg_import
 
 				' check for the DN identifier within the current ldif line
 				If ldif(i).Length > 1 Then
-					If ldif(i).Substring(0, 2).ToLower = "dn" Then
+					If ldif(i).Substring(0, 2).ToLower = "dn" AndAlso (ldif(i).Length = 2 OrElse ldif(i).Chars(2) = ":"c) Then
 
 						'check for base64 encoding within the DN line
 						If ldif(i).Length > 3 Then
@@ -243,7 +244,7 @@ Public Class dlg_import
 							mainDN = tmp
 						Else
 							' now also find the root DN of the file
-							While mainDN.Contains(",") AndAlso (mainDN.IndexOf(",") + 1 < mainDN.Length) AndAlso Not tmp.Contains(mainDN)
+							While Replace(mainDN, "\,", "~~c~~").Contains(",") AndAlso (mainDN.IndexOf(",") + 1 < mainDN.Length) AndAlso Not tmp.Contains(mainDN)
 								' Escaped commas are masked first so that "\," is not treated as a
 								' component boundary.
 								mainDN = Replace(mainDN, "\,", "~~c~~")
@@ -269,6 +270,7 @@ Public Class dlg_import
 				i += 1
 			End While
 		Catch ex As Exception
+			Throw
 		End Try
 	End Sub
 
