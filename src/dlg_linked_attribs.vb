@@ -185,6 +185,8 @@ Public Class dlg_linked_attribs
         Select Case lst.SelectedItems.Count
             Case 0
                 btn_delete.Enabled = False
+                btn_add.Text = "Add"
+                btn_add.Enabled = False
                 Exit Sub
             Case 1
                 ' The case order must match op_ImageIndex and the image list key order.
@@ -615,9 +617,11 @@ Public Class dlg_linked_attribs
             r = lst.Items(i).SubItems(1).Text.ToLower) Then
                 ' Stops the selection handler from overwriting the boxes being typed in.
                 othersAreChanging = True
+                lst.SelectedItems.Clear()
                 lst.Items(i).Selected = True
                 lst.Items(i).EnsureVisible()
                 othersAreChanging = False
+                selected_anything = True
                 Exit For
             End If
         Next
