@@ -149,7 +149,7 @@ Public Class dlg_msgbox
             Me.DialogResult = DialogResult.OK
           Case "Ignore"
             Me.DialogResult = DialogResult.Ignore
-          Case "No"
+          Case "No", "Ignore All"
             Me.DialogResult = DialogResult.No
         End Select
       End If
