@@ -48,8 +48,8 @@ Public Class dlg_msgbox_del
     End Sub
     Private Sub dlg_msgbox_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         If closeIt = False Then
-            ' Closing without a button, such as with Alt+F4, counts as Yes.
-            Me.DialogResult = Windows.Forms.DialogResult.Yes
+            ' Closing without a button, such as with Alt+F4, counts as Abort.
+            Me.DialogResult = Windows.Forms.DialogResult.Abort
         End If
     End Sub
 
