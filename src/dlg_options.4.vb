@@ -28,23 +28,25 @@ Partial Public Class dlg_options
         ' Any of these forces the full object list reload further down, not just a redraw of the
         ' attributes.
         Dim boolTempLDAPFilter As Boolean = booltempMSDateTimeAttributes OrElse (lexv.G_convertToLocalTime <> Me.chk_converttime.Checked) OrElse (parentLex.ldapFilterPure <> Me.txt_filter_br.Text)
-        ' The two colour terms compare against the default colours, not the current ones. While
-        ' either colour differs from its default, every OK triggers the rescan.
+        ' The two colour terms compare against the colours currently in use, so only a real
+        ' colour change triggers the rescan.
         Dim boolReScanList As Boolean = _
             boolAttForm OrElse boolTempAttLinkHandling OrElse boolTempAttrFilterMode OrElse booltempMSDateTimeAttributes OrElse _
             parentLex.translateLDAPSyntaxes <> Me.chk_show_syntax.Checked OrElse lexv.G_convertToLocalTime <> Me.chk_converttime.Checked OrElse parentLex.ldapFilterPure <> Me.txt_filter_br.Text OrElse _
-            Me.lbl_color_changed.ForeColor() <> lexv.C_defaultChangedColor OrElse Me.lbl_color_novalue.ForeColor <> lexv.C_defaultNoFilledColor
+            Me.lbl_color_changed.ForeColor() <> lexv.G_changedColor OrElse Me.lbl_color_novalue.ForeColor <> lexv.G_noFilledColor
 
         Dim OldAttObj As Object() = Nothing
 
         'LDAP Pagesize setzen
         OldAttObj = {}
 
-        ' Empty text maps to 0. Typed input is limited to digits by txt_int_KeyPress.
+        ' Empty or non-numeric text maps to 0. Typed input is limited to digits by txt_int_KeyPress.
         If Me.txt_pagesize.Text = "" Then
             temp_PageSize = 0
         Else
-            temp_PageSize = CInt(Me.txt_pagesize.Text)
+            Dim intPageSize As Integer = 0
+            Integer.TryParse(Me.txt_pagesize.Text, intPageSize)
+            temp_PageSize = intPageSize
         End If
 
         'gab es eine Aenderung?
@@ -94,7 +96,7 @@ Partial Public Class dlg_options
             If boolTempAttrFilterMode Then
                 ' Clone gives the connection its own list, separate from the dialog's temp copy.
                 ' Clearing ldapAttrHash drops cached attribute info built under the old filter.
-                parentLex.ldapConInfo.ldapAttrFilterList = temp_attrFilterList.Clone
+                If Not IsNothing(temp_attrFilterList) Then parentLex.ldapConInfo.ldapAttrFilterList = temp_attrFilterList.Clone
                 parentLex.ldapConInfo.ldapAttrFilterMode = temp_attrFilterMode
                 'vorhandene Infos fuer alten filter zuruecksetzen
                 parentLex.ldapConInfo.ldapAttrHash.Clear()
@@ -112,7 +114,8 @@ Partial Public Class dlg_options
         End If
 
         'LDAP_connection_timeout setzen
-        lexv.G_connectTimeout = CInt(Me.txt_ldapcon_timeout.Text)
+        Dim intTimeout As Integer
+        If Integer.TryParse(Me.txt_ldapcon_timeout.Text, intTimeout) Then lexv.G_connectTimeout = intTimeout
 
         lexv.G_showMultiLst = Me.chk_show_multi_list.Checked
 
@@ -320,7 +323,8 @@ Partial Public Class dlg_options
         Next i
 
         'MaxLength of Salt
-        lexv.G_hashSaltLength = CInt(Me.txt_syntax_pw.Text)
+        Dim intSaltLength As Integer
+        If Integer.TryParse(Me.txt_syntax_pw.Text, intSaltLength) Then lexv.G_hashSaltLength = intSaltLength
 
 
         ''LDAP linked attributes
