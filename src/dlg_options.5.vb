@@ -165,7 +165,7 @@ Partial Public Class dlg_options
         If load_attribute_set(list, file, Me) Then
             temp_attrFilterList.Clear()
             For i = 0 To list.Length - 1
-                temp_attrFilterList.Add(list(i), 0)
+                If Not temp_attrFilterList.ContainsKey(list(i)) Then temp_attrFilterList.Add(list(i), 0)
             Next
             list_attr_set(True)
 
@@ -297,7 +297,7 @@ Partial Public Class dlg_options
             temp_attrFilterList.Clear()
 
             For i = 0 To list.Length - 1
-                temp_attrFilterList.Add(list(i), 0)
+                If Not temp_attrFilterList.ContainsKey(list(i)) Then temp_attrFilterList.Add(list(i), 0)
             Next
 
             ' False also sets the radio buttons from temp_attrFilterMode after loading.
@@ -697,8 +697,8 @@ Partial Public Class dlg_options
         Dim dlg As select_list_schema_dialog
         Dim i As Integer
 
-        dlg = New select_list_schema_dialog(temp_GUIDAttributes, Me.Location.X + btn_bitmap_attr.Location.X, _
-                    Me.Location.Y + btn_bitmap_attr.Location.Y, selectListContext.GUIDAttributes, parentLex)
+        dlg = New select_list_schema_dialog(temp_GUIDAttributes, Me.Location.X + btn_attr_GUID.Location.X, _
+                    Me.Location.Y + btn_attr_GUID.Location.Y, selectListContext.GUIDAttributes, parentLex)
         If dlg.ShowDialog() = Windows.Forms.DialogResult.OK Then
             ReDim temp_GUIDAttributes(-1)
             ReDim temp_GUIDAttributes(dlg.lst.Items.Count - 1)
