@@ -108,6 +108,7 @@ Public Class dlg_pipe_edit
                 If Not execPath.Contains("""") Then
                     Throw New Exception("Invalid executable string" & inpExec)
                 End If
+                execParams = execPath.Substring(execPath.IndexOf("""") + 1).Trim
                 execPath = execPath.Substring(0, execPath.IndexOf(""""))
             ElseIf inpExec.Contains(" ") Then
                 ' Unquoted text is split at the first space. For example, "notepad c:\a.txt" gives
@@ -233,7 +234,7 @@ Public Class dlg_pipe_edit
             get_icon = extract_icon(fullPath, 0)
         ElseIf fullPath.EndsWith(".com") OrElse fullPath.EndsWith(".cmd") OrElse fullPath.EndsWith(".bat") Then
             Try
-                execPath = expand_to_fullpath("%comspec1%").ToLower
+                execPath = expand_to_fullpath("%comspec%").ToLower
             Catch
                 Try
                     execPath = expand_to_fullpath("cmd").ToLower
