@@ -137,6 +137,8 @@ Public Class dlg_profile_save
             Nothing,
             Nothing) Then
                 parentLex.currentProf = cmb_prof.Text
+            Else
+                Exit Sub
             End If
         Else
 
@@ -188,6 +190,8 @@ Public Class dlg_profile_save
                 Next
                 parentConnect.currentProf = cmb_prof.Text
                 parentConnect.btn_delete_prof.Enabled = True
+            Else
+                Exit Sub
             End If
         End If
 
@@ -337,7 +341,7 @@ Public Class dlg_profile_save
             For Each filePath As String In My.Computer.FileSystem.GetFiles(lexv.G_storePath)
                 pathParts = Split(filePath, "\")
                 fileName = pathParts(UBound(pathParts))
-                If fileName.Substring(fileName.Length - ".ini".Length) = ".ini" And fileName.Substring(0, "LEXProfile-".Length) = "LEXProfile-" Then
+                If fileName.Length >= "LEXProfile-".Length + ".ini".Length AndAlso fileName.Substring(fileName.Length - ".ini".Length) = ".ini" AndAlso fileName.Substring(0, "LEXProfile-".Length) = "LEXProfile-" Then
                     ' For example, "LEXProfile-Work.ini" has length 19, giving 19 - 11 - 4 = 4
                     ' characters, which is "Work".
                     otherProfName = fileName.Substring("LEXProfile-".Length, fileName.Length - "LEXProfile-".Length - ".ini".Length)
@@ -355,7 +359,7 @@ Public Class dlg_profile_save
                         AndAlso profLines(2) = port _
                         AndAlso profLines(8) = user _
                         AndAlso profLines(9) = "1" _
-                        AndAlso profLines(10) <> pass Then
+                        AndAlso String.CompareOrdinal(profLines(10), pass) <> 0 Then
                             ' Grows the array by one, since the old Length becomes the new upper
                             ' bound, and the new last slot takes the name.
                             ReDim Preserve same(same.Length)
