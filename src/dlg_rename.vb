@@ -67,7 +67,7 @@ Public Class dlg_rename
         loc_lbl = IIf(inTrv, parentLex.lbl_status1, parentLex.lbl_status2)
         loc_pgb = IIf(inTrv, parentLex.pgb_status1, parentLex.pgb_status2)
         ' If the RDN is unchanged, no rename is sent, but the dialog still closes with OK.
-        If StrComp(rdn, txt_newname.Text) <> 0 Then
+        If StrComp(rdn, txt_newname.Text, CompareMethod.Binary) <> 0 Then
             Me.Cursor = Cursors.WaitCursor
             loc_lbl.Visible = True
             loc_lbl.Text = "Renaming object..."
