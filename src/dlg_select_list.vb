@@ -73,7 +73,6 @@ Public Class dlg_select_list
         Else
             Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
         End If
-        Me.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.Close()
     End Sub
 
