@@ -180,7 +180,7 @@ Public Class dlg_undelete_prepare
                         lvit.ForeColor = lexv.C_defaultChangedColor
                         ' On failure the Tag keeps the deleted object's name, so it can be found
                         ' again.
-                        lvit.Tag = (distinguishedName)
+                        lvit.Tag = (dummy1(k))
                         lvit.IndentCount = k1
                         lvit.SubItems.Add("")
                         lvit_errCode = errMsg(k)
@@ -260,6 +260,7 @@ Public Class dlg_undelete_prepare
             ' The node Tag holds the container name that is later passed as the target.
             Me.txt_container.Text = CStr(selectDlg.trv.SelectedNode.Tag)
         End If
+        selectDlg.Dispose()
 
     End Sub
 
