@@ -50,7 +50,7 @@ Public Class fav_create_dialog
             tooBusy = True
         Loop
         If tooBusy Then
-            lbl_fav_dn.Text = Strings.Left(dn, Len(dn) - 4) + " ..."
+            lbl_fav_dn.Text = Strings.Left(checkText, Len(checkText) - 4) + " ..."
         End If
 
 
