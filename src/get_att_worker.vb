@@ -260,7 +260,7 @@ Public Class get_att_worker
         Dim checkedBaseEX As String = ""
         Dim repaint As Boolean = False
 
-        If canceled Then
+        If canceled OrElse Not IsNothing(e.Error) Then
             If ownWindow Then
                 parentAtt.attWorking = False
             Else
@@ -506,14 +506,13 @@ Public Class get_att_worker
 
         tempDummy = ""
         Try
-            Dim tempWatermark As Integer = parentWatermark()
             ' attRequesting lives on parentLex in both modes, so only one request at a time goes
             ' to the server. The wait ends early when a newer worker has raised the watermark.
-            While parentLex.attRequesting AndAlso myWaterMark = tempWatermark
+            While parentLex.attRequesting AndAlso myWaterMark = parentWatermark()
                 delay100(3)
             End While
             ' A newer worker took over while waiting; this one returns without sending a request.
-            If myWaterMark <> tempWatermark Then Return False
+            If myWaterMark <> parentWatermark() Then Return False
             searchRequest = New SearchRequest(objDN, _
                                               "(objectClass=*)", _
                                               SearchScope.Base, _
@@ -769,7 +768,7 @@ Public Class get_att_worker
                         noValues = True
                         newSize = 128
                         valueSize = 0
-                        allSize = 0
+                        allSize += valueSize
                         valueText = vbCrLf
                         displayText = ""
                         ReDim attrValueArray(-1)
@@ -1258,7 +1257,7 @@ Public Class get_att_worker
 
     Private Sub handleStatusLabelExit()
 
-        If oldLabelText.Length = 0 Then
+        If oldLabelText.Length <> 0 Then
             If ownWindow Then
                 statusStripLabel.Text = oldLabelText
             Else
