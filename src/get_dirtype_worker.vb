@@ -95,6 +95,7 @@ Public Class get_dirtype_worker
 
         If Not objClient.Connected Then
             dirType = 0
+            objClient.Close()
             Exit Sub
         End If
 
@@ -107,7 +108,7 @@ Public Class get_dirtype_worker
 
         Dim creds As System.Net.NetworkCredential
         Dim id As DirectoryServices.Protocols.LdapDirectoryIdentifier
-        Dim connection As DirectoryServices.Protocols.LdapConnection
+        Dim connection As DirectoryServices.Protocols.LdapConnection = Nothing
         Try
             ''
             '' Always try unprotected first...
@@ -138,6 +139,7 @@ Public Class get_dirtype_worker
                     '' If the anonymous bind fails, perform an unprotected bind and try again.
                     ''
                     creds = New System.Net.NetworkCredential("", "")
+                    connection.Dispose()
                     id = New DirectoryServices.Protocols.LdapDirectoryIdentifier(serverName, False, False)
                     connection = New DirectoryServices.Protocols.LdapConnection(id, creds, System.DirectoryServices.Protocols.AuthType.Anonymous)
                     '' 
@@ -214,6 +216,7 @@ Public Class get_dirtype_worker
                     '' If the anonymous bind fails, perform an unprotected bind and try again.
                     ''
                     creds = New System.Net.NetworkCredential("", "")
+                    connection.Dispose()
                     id = New DirectoryServices.Protocols.LdapDirectoryIdentifier(serverName, False, False)
                     connection = New DirectoryServices.Protocols.LdapConnection(id, creds, System.DirectoryServices.Protocols.AuthType.Anonymous)
                     '' 
@@ -230,12 +233,13 @@ Public Class get_dirtype_worker
                             SearchBase = New DirectoryServices.Protocols.SearchRequest("", "(objectClass=*)", DirectoryServices.Protocols.SearchScope.Base, rootDSEOperationals)
                             sr = CType(connection.SendRequest(SearchBase), DirectoryServices.Protocols.SearchResponse)
                         Catch
+                            sr = Nothing
                         End Try
                     End Try
                 End Try
             End Try
 
-            If sr.Entries.Count <> 0 Then
+            If rootDSEOperationals.Length > 0 AndAlso sr IsNot Nothing AndAlso sr.Entries.Count <> 0 Then
                 For Each attrib In sr.Entries(0).Attributes.Values
                     mod_ldap.get_attribute_values(attrib, lookFor, True)
                     ' Hashtable.Add throws on a key already present, and the outer Catch then sets
@@ -249,6 +253,8 @@ Public Class get_dirtype_worker
 
         Catch
             dirType = 0
+        Finally
+            If connection IsNot Nothing Then connection.Dispose()
         End Try
 
     End Sub
