@@ -298,7 +298,7 @@ Public Class get_lst_worker
                                 ' Values are joined with a leading ";" each, and the first one is
                                 ' stripped here. For example, {"a","b"} gives ";a;b" and then
                                 ' "a;b".
-                                If valueText.Length > 1 Then valueText = valueText.Substring(1)
+                                If valueText.Length > 0 Then valueText = valueText.Substring(1)
                                 newSubItem.Text = valueText
                             Else
                                 newSubItem.Text = ""
