@@ -145,7 +145,7 @@ Public Class get_trv_worker
 
     Private Sub get_trv_worker_Completed(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs)
 
-        If canceled Then
+        If canceled OrElse Not IsNothing(e.Error) Then
             parentLex.btn_abort.Visible = False
             parentLex.lbl_status1.Text = ""
             parentLex.pgb_status1.Visible = False
@@ -318,7 +318,10 @@ Public Class get_trv_worker
 
                     While asyncGotResponse = False
 
-                        If canceled Then Exit Sub
+                        If canceled Then
+                            set_cursor(True)
+                            Exit Sub
+                        End If
                         Application.DoEvents()
 
                     End While
@@ -1123,6 +1126,8 @@ exit_sub:
             Else
                 If childNode.Nodes.Count >= subNodesHash(childNode.Text).Nodes.Count Then
                     subNodesHash(childNode.Text).Remove()
+                    subNodesHash(childNode.Text) = childNode
+                    treeChanged = True
                 Else
                     'remove current node'
                     childNode.Remove()
