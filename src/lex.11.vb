@@ -487,11 +487,11 @@ Partial Public Class lex
   Private Sub btn_goto_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btn_goto.Click
 
     If attShowTrvItem Then
-      If cmb_adr.Text = oldNode.Tag Then Exit Sub
+      If CStr(cmb_adr.Tag) = oldNode.Tag Then Exit Sub
     Else
-      If cmb_adr.Text = lstOldDn Then Exit Sub
+      If CStr(cmb_adr.Tag) = lstOldDn Then Exit Sub
     End If
-    show_object(cmb_adr.Text)
+    show_object(CStr(cmb_adr.Tag))
   End Sub
 
   Private Sub btn_goto_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles btn_goto.MouseEnter
