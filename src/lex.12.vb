@@ -31,7 +31,7 @@ Partial Public Class lex
         ' Tree focus takes precedence; the list selection is used only when the tree does not have
         ' focus.
         If trv.Focused Then                         ' attributes of treeview object
-            att_window(ldapConInfo, trv.SelectedNode.Tag, trv.SelectedNode.ToolTipText)
+            If Not IsNothing(trv.SelectedNode) Then att_window(ldapConInfo, trv.SelectedNode.Tag, trv.SelectedNode.ToolTipText)
         Else
             ' With more than one selected entry, multi edit opens instead of a single attribute
             ' window.
@@ -194,16 +194,16 @@ Partial Public Class lex
         ' The clipboard is cleared first, so an active control of any other type leaves it empty.
         If TypeOf con Is TextBox Then
             'Textbox
-            Clipboard.SetText(CType(con, System.Windows.Forms.TextBox).SelectedText)
+            If CType(con, System.Windows.Forms.TextBox).SelectedText <> "" Then Clipboard.SetText(CType(con, System.Windows.Forms.TextBox).SelectedText)
         ElseIf TypeOf con Is ComboBox Then
             'Combobox read only
-            Clipboard.SetText(con.Text)
+            If con.Text <> "" Then Clipboard.SetText(con.Text)
         ElseIf TypeOf con Is System.Windows.Forms.PictureBox Then
             'picturebox
             Clipboard.SetData(DataFormats.Bitmap, CType(con, System.Windows.Forms.PictureBox).Image)
         ElseIf TypeOf Me.ActiveControl Is System.Windows.Forms.ListBox Then
             ' For a ListBox, Text is the text of the selected item.
-            Clipboard.SetText(con.Text)
+            If con.Text <> "" Then Clipboard.SetText(con.Text)
         End If
     End Sub
 
@@ -252,7 +252,7 @@ Partial Public Class lex
             Dim firstAtt As String = att.SelectedItems(0).Text
             ' Several rows must all carry one name and must not have any 1920 bit set; otherwise a
             ' message is shown and nothing is copied.
-            For tmpI = 1 To att.SelectedItems.Count - 1
+            For tmpI = 0 To att.SelectedItems.Count - 1
                 If att.SelectedItems(tmpI).Text <> firstAtt OrElse (att.SelectedItems(tmpI).Tag And 1920) <> 0 Then
                     Dim dlgMsgBox As New dlg_msgbox("LEX Clipboard", _
                                                     "You can only copy values from ONE attribute into the clipboard.", _
