@@ -171,6 +171,7 @@ Partial Public Class lex
         Dim bRoot As Boolean = False
 
         If trv.Focused Then
+            If IsNothing(trv.SelectedNode) Then Exit Sub
             strDn = trv.SelectedNode.Tag
             strAD = trv.SelectedNode.ToolTipText
             ' bRoot is true only for the first root node of the tree.
@@ -201,14 +202,14 @@ Partial Public Class lex
         Dim passDlg As dlg_pass_set
 
         ' Password and permission edits act on a single list entry only.
-        If lst.SelectedIndices.Count > 1 Then Exit Sub
+        If lst.SelectedIndices.Count <> 1 Then Exit Sub
 
         passDlg = New dlg_pass_set(Me, lst.Items(lst.SelectedIndices(0)).Tag)
         passDlg.Visible = True
     End Sub
 
     Private Sub mnu_edit_perm_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnu_edit_perm.Click, ctx_lst_perm.Click
-        If lst.SelectedIndices.Count > 1 Then Exit Sub
+        If lst.SelectedIndices.Count <> 1 Then Exit Sub
 
         Dim dlg As dlg_editbox
 
