@@ -477,7 +477,7 @@ Partial Public Class lex
                 .Margin = New System.Windows.Forms.Padding(0, 0, 0, 1)
                 .TabIndex = 2
                 .Text = "LDAP Filter"
-                specialHeaderBaseBtn.TextAlign = ContentAlignment.MiddleLeft
+                .TextAlign = ContentAlignment.MiddleLeft
                 .UseVisualStyleBackColor = True
                 AddHandler .Click, AddressOf btn_searchResultFilter_Click
             End With
@@ -522,8 +522,8 @@ Partial Public Class lex
                 .ColumnCount = 1
                 .RowCount = 2
                 .ColumnStyles.Add(New ColumnStyle(SizeType.Percent, 100.0!))
-                .RowStyles.Add(New RowStyle(SizeType.Percent, CSng(AutoSize)))
-                .RowStyles.Add(New RowStyle(SizeType.Percent, CSng(AutoSize)))
+                .RowStyles.Add(New RowStyle(SizeType.Percent, 50.0!))
+                .RowStyles.Add(New RowStyle(SizeType.Percent, 50.0!))
                 .Controls.Add(specialHeaderBase, 0, 0)
                 .Controls.Add(specialHeaderText, 0, 1)
                 .Margin = New System.Windows.Forms.Padding(0, 3, 0, 0)
