@@ -104,7 +104,7 @@ Partial Public Class lex
                     ' An empty page size becomes 0. The flag before the control list is True only
                     ' when there is no user and the anonymous flag is not "1", matching the rule
                     ' used for later formats.
-                    ldapConInfo = New LdapConnectionInfo(profLines(2), profLines(3), profLines(6), IIf(encPass_bool, profLines(8), ""), profLines(7), If(profLines(11) <> "", CInt(profLines(11)), 0), IIf(profLines(5) = "1", AuthType.Anonymous, 9999), profLines(4) = "1", False, False, Not (profLines(6) <> "" OrElse profLines(5) = "1"), New DirectoryControl() {}, 0, New String() {})
+                    ldapConInfo = New LdapConnectionInfo(profLines(2), profLines(3), profLines(6), IIf(encPass_bool, profLines(7), ""), profLines(8), If(profLines(11) <> "", CInt(profLines(11)), 0), IIf(profLines(5) = "1", AuthType.Anonymous, 9999), profLines(4) = "1", False, False, Not (profLines(6) <> "" OrElse profLines(5) = "1"), New DirectoryControl() {}, 0, New String() {})
 
                     passSet = encPass_bool
                     ldapFilterPure = profLines(9)
@@ -271,6 +271,7 @@ Partial Public Class lex
                                     ' The file is split on CrLf only, so lines separated by bare
                                     ' Lf would be read as one attribute.
                                     dirlines = Split(sr_dirfile.ReadToEnd.Trim(" "c, vbCr, vbLf), vbCrLf)
+                                    sr_dirfile.Close()
 
                                     'make the attributes first part of list for queries
                                     lstAttributes = "objectClass"
@@ -340,6 +341,7 @@ Partial Public Class lex
                                     'Dir file exists - open it.
                                     sr_dirfile = My.Computer.FileSystem.OpenTextFileReader(dirdataFullPath)
                                     lstAttr_line = sr_dirfile.ReadToEnd.Trim(" "c, vbCr, vbLf)
+                                    sr_dirfile.Close()
 
                                     ' Removing the marker leaves a doubled line break, which is
                                     ' collapsed. For example, "cn", "~~objectType~~", "mail"
@@ -417,6 +419,7 @@ Partial Public Class lex
                             'Dir file exists - open it.
                             sr_dirfile = My.Computer.FileSystem.OpenTextFileReader(dirdataFullPath)
                             dirlines = Split(sr_dirfile.ReadToEnd.Trim(" "c, vbCr, vbLf), vbCrLf)
+                            sr_dirfile.Close()
 
                             'make the attributes first part of list for queries
                             lstAttributes = "objectClass"
@@ -472,6 +475,7 @@ Partial Public Class lex
                             'Dir file exists - open it.
                             sr_dirfile = My.Computer.FileSystem.OpenTextFileReader(dirdataFullPath)
                             lstAttr_line = sr_dirfile.ReadToEnd.Trim(" "c, vbCr, vbLf)
+                            sr_dirfile.Close()
 
                             lstAttr_line = Replace(Replace(Replace(lstAttr_line, "~~objectType~~", "", 1, -1, CompareMethod.Text), vbCrLf & vbCrLf, vbCrLf, 1, -1, CompareMethod.Text), vbLf & vbLf, vbLf, 1, -1, CompareMethod.Text)
                             lstAttr_line = lstAttr_line.Trim(" "c, vbCr, vbLf)
