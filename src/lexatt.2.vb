@@ -236,9 +236,11 @@ Partial Public Class lexatt
     End Sub
 
     Private Sub lexatt_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
-        parentLex.outText = outText
-        ' Auto width is stored as 0, which Load maps back to autoWidth through Case 0.
-        parentLex.widthOut = IIf(autoWidth, 0, widthOut)
+        If Not cmpMode Then
+            parentLex.outText = outText
+            ' Auto width is stored as 0, which Load maps back to autoWidth through Case 0.
+            parentLex.widthOut = IIf(autoWidth, 0, widthOut)
+        End If
         parentLex.outOnlyValues = outOnlyValues
         If cmpMode Then
             Dim cnt As Integer
@@ -537,7 +539,7 @@ Partial Public Class lexatt
                     listobj = IIf(sender.Equals(attLi), attRe, attLi)
                     ' Selection is mirrored, so the other list's first selected row is the paired
                     ' row and is toggled with it.
-                    If (listobj.SelectedItems.Item(0).Tag And 2) <> 0 Then
+                    If listobj.SelectedItems.Count > 0 AndAlso (listobj.SelectedItems.Item(0).Tag And 2) <> 0 Then
                         toggle_att_hex(listobj.SelectedItems(0), (listobj.SelectedItems.Item(0).Tag And 4) <> 0, CLM_SIZE)
                     End If
                 End If
