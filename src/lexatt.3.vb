@@ -20,8 +20,8 @@ Partial Public Class lexatt
         Dim dlg_exp As lex
         If inPlaceEdit Then close_inplace_edit(Me, True)
 
-        Dim ldapConInfoLi_Save As Object = parentLexLi.ldapConInfo
-        Dim ldapConInfoRe_Save As Object = parentLexRe.ldapConInfo
+        Dim ldapConInfoLi_Save As Object = If(IsNothing(parentLexLi), Nothing, parentLexLi.ldapConInfo)
+        Dim ldapConInfoRe_Save As Object = If(IsNothing(parentLexRe), Nothing, parentLexRe.ldapConInfo)
         Dim parentLexTemp As lex
 
         If sender.Equals(btn_choose_left) Then
