@@ -29,7 +29,7 @@ Partial Public Class lexatt
             ' Every other selected row must carry this same attribute name.
             De = att.SelectedItems(0).Text
 
-            For i = 1 To att.SelectedItems.Count - 1
+            For i = 0 To att.SelectedItems.Count - 1
                 ' And binds tighter than Or, so this reads as "different name Or (Tag And 1920)".
                 ' A row with another attribute name, or with any bit of mask 1920, stops the copy
                 ' before anything is written.
