@@ -30,7 +30,7 @@ Public NotInheritable Class lexstart
                         errMsg2 = argN
                         ' Every argument must start with "/" or "-". Anything else is rejected, so
                         ' a bare value separated by a space is never accepted.
-                        If argN.Substring(0, 1) <> "/" AndAlso argN.Substring(0, 1) <> "-" Then
+                        If Not argN.StartsWith("/") AndAlso Not argN.StartsWith("-") Then
                             splash_usage.Visible = True
                             GoTo errSub
                         Else
@@ -49,7 +49,8 @@ Public NotInheritable Class lexstart
                                 cliValue = cliParam.Substring(cliParam.IndexOf(":") + 1).Trim(" "c, """"c, "'"c)
                                 cliParam = cliParam.Substring(0, cliParam.IndexOf(":"))
                             End If
-                            Select Case cliParam.ToLower
+                            cliParam = cliParam.ToLower
+                            Select Case cliParam
                                 Case "b", "s", "f", "u", "p", "auth", "page", "ia", "xa", "col", "prof" 'params with text value
                                     ' A repeated parameter or an empty value is rejected with the
                                     ' same message.
