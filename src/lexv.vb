@@ -502,14 +502,14 @@ Module lexv
   Public G_searchX As Integer = -1 ' store window coordinates and
   Public G_searchY As Integer = -1
   ''' <summary>
-  ''' Starts at 450, taken from C_selectWindowHeight rather than C_selectWindowWidth (600), so
-  ''' editing that height constant also changes this width default.
+  ''' Starts at 600, taken from C_selectWindowWidth, so editing that width constant also changes
+  ''' this width default.
   ''' </summary>
-  Public G_searchWidth As Integer = C_selectWindowHeight ' store window dimensions
+  Public G_searchWidth As Integer = C_selectWindowWidth ' store window dimensions
   Public G_searchHeight As Integer = 500
   Public Const C_selectWindowWidth As Integer = 600
   ''' <summary>
-  ''' Also the starting value of G_searchWidth.
+  ''' Default height of the search settings window.
   ''' </summary>
   Public Const C_selectWindowHeight As Integer = 450 ' height of search settings window
 
