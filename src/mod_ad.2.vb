@@ -248,7 +248,7 @@ Partial Module mod_ad
                     iPos = InStr(s, " PROPERTY-GUID ", CompareMethod.Text) + iLastPos
                 End If
 
-                If iPos > 12 Then
+                If iPos > iLastPos Then
 
                     ' The GUID value is either wrapped in single quotes or runs bare up to the
                     ' next space.
