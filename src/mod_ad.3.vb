@@ -93,7 +93,7 @@ Partial Module mod_ad
 
                         'get the UUID and add this name to the known names
                         With New Guid(hexstr_to_GUIDString(strTemp))
-                            G_schema(idx)(12)(9).Add(.ToString, sString(q1))
+                            If Not G_schema(idx)(12)(9).ContainsKey(.ToString) Then G_schema(idx)(12)(9).Add(.ToString, sString(q1))
                             Return .ToString
                         End With
                     End If
@@ -288,7 +288,7 @@ Partial Module mod_ad
                                             result(idx) = nullPair
                                             dupe = True
                                             Exit For
-                                        ElseIf linkID.ToLower = CR_dn.ToLower AndAlso s_dn.ToLower = search_guid.ToLower Then
+                                        ElseIf s_dn.ToLower = CR_dn.ToLower AndAlso linkID.ToLower = search_guid.ToLower Then
                                             result(idx) = nullPair
                                             dupe = True
                                             Exit For
