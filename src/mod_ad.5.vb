@@ -41,8 +41,7 @@ Partial Module mod_ad
             ' The cache is keyed by SID string with the DN as value, so finding a DN means
             ' scanning the keys and comparing values case-insensitively.
             For Each objSID_Hex In lexv.G_schema(schemaIDX)(12)(8).Keys
-                If lexv.G_schema(schemaIDX)(12)(8)(objSID_Hex).Tolower = objDN.ToLower Then
-                    mod_helper_convert.sidstring_to_sidoctet(objSID_Hex, sid)
+                If lexv.G_schema(schemaIDX)(12)(8)(objSID_Hex).Tolower = objDN.ToLower AndAlso mod_helper_convert.sidstring_to_sidoctet(objSID_Hex, sid) Then
                     Return True
                 End If
             Next
@@ -85,8 +84,10 @@ Partial Module mod_ad
             ' Only the first objectSid value is used.
             sid = adAttributes("objectSid")(0)
 
-            If mod_helper_convert.sidoctet_to_sidstring(sid, objSID_Hex) AndAlso Not lexv.G_schema(schemaIDX)(12)(8).ContainsKey(objSID_Hex) Then
-                lexv.G_schema(schemaIDX)(12)(8).Add(objSID_Hex, objDN)
+            If mod_helper_convert.sidoctet_to_sidstring(sid, objSID_Hex) Then
+                If Not lexv.G_schema(schemaIDX)(12)(8).ContainsKey(objSID_Hex) Then
+                    lexv.G_schema(schemaIDX)(12)(8).Add(objSID_Hex, objDN)
+                End If
             Else
                 errorDescription = "Could not convert attribute data (Object <" & objDN & ">) to a valid SID"
                 Return False
