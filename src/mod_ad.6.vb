@@ -50,6 +50,7 @@ Partial Module mod_ad
         Dim daclInheritedFromStart As Boolean
         Dim originalValue As Byte()
         Dim dirSecCurrent As New ActiveDirectorySecurity
+        Dim sdWritten As Boolean = False
 
         aceData = New Object() {}
         originalValue = oldValueInPut
@@ -91,6 +92,7 @@ Partial Module mod_ad
                 errorMsg = "Could not set RuleProtection for attribute <" & attrName & ">."
                 Return False
             End If
+            sdWritten = True
             ' The second read fills this same table. Hashtable.Add throws on a duplicate key, so
             ' the table must be emptied first.
             attributes.Clear()
@@ -106,6 +108,8 @@ Partial Module mod_ad
 
             If Not attributes.ContainsKey(attrName) Then
                 errorMsg = "Attribute <" & attrName & "> not found."
+                sdWritten = False
+                write_attribute(parentLex.ldapCon, objDN, attrName, parentLex.ldapConInfo.ldapControls, parentLex.dirType, False, False, object_ACL, originalValue, parentForm, False, False, dialogRes)
                 Return False
             End If
             rawdata = attributes(attrName)(0)
@@ -180,6 +184,12 @@ Partial Module mod_ad
             Return True
         Catch ex As Exception
             errorMsg = ex.Message
+            If sdWritten Then
+                Try
+                    write_attribute(parentLex.ldapCon, objDN, attrName, parentLex.ldapConInfo.ldapControls, parentLex.dirType, False, False, object_ACL, originalValue, parentForm, False, False, dialogRes)
+                Catch
+                End Try
+            End If
             Return False
         End Try
     End Function
