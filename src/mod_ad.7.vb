@@ -141,6 +141,7 @@ Partial Module mod_ad
 
         Try
             acl = rsd.DiscretionaryAcl
+            ReDim permCheck(acl.BinaryLength - 1)
             acl.GetBinaryForm(permCheck, 0)
         Catch
             permCheck = {}
@@ -148,6 +149,7 @@ Partial Module mod_ad
 
         Try
             acl = rsd.SystemAcl
+            ReDim auditCheck(acl.BinaryLength - 1)
             acl.GetBinaryForm(auditCheck, 0)
         Catch
             auditCheck = {}
