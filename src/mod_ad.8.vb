@@ -51,8 +51,10 @@ Partial Module mod_ad
         ElseIf aceScopeObject = "" AndAlso (aceRights = 65602 OrElse aceRights = 65600 OrElse aceRights = 65538) Then
             result(5) = True
             Select Case aceRights
-                Case 65602, 65600
+                Case 65602
                     result(7) = "Object and subtree"
+                Case 65600
+                    result(7) = "Entire subtree"
                 Case 65538
                     result(7) = "Object and childs"
             End Select
