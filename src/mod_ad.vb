@@ -116,7 +116,7 @@ Partial Module mod_ad
 
                     ' When the connected server's name matches, its site is remembered as the
                     ' closest one.
-                    If ldapServer = siteName Then
+                    If ldapServer = Split(siteName, ".")(0) Then
                         closestSiteDN = gcAdress
                     End If
                 Next
