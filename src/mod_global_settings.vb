@@ -28,12 +28,12 @@ Module mod_global_settings
 
         ' The keys are created up front so the reads below find an existing key. A missing value
         ' then returns the marker default instead of Nothing.
-        My.Computer.Registry.CurrentUser.CreateSubKey("SOFTWARE\CyviTor\LEX\")
-        My.Computer.Registry.CurrentUser.CreateSubKey("SOFTWARE\CyviTor\LEX\Colors\")
-        My.Computer.Registry.CurrentUser.CreateSubKey("SOFTWARE\CyviTor\LEX\Window\")
-        My.Computer.Registry.CurrentUser.CreateSubKey("SOFTWARE\CyviTor\LEX\LDAP\")
-        My.Computer.Registry.CurrentUser.CreateSubKey("SOFTWARE\CyviTor\LEX\Export\")
-        My.Computer.Registry.CurrentUser.CreateSubKey("SOFTWARE\CyviTor\LEX\Dialogs\")
+        My.Computer.Registry.CurrentUser.CreateSubKey("SOFTWARE\CyviTor\LEX\").Close()
+        My.Computer.Registry.CurrentUser.CreateSubKey("SOFTWARE\CyviTor\LEX\Colors\").Close()
+        My.Computer.Registry.CurrentUser.CreateSubKey("SOFTWARE\CyviTor\LEX\Window\").Close()
+        My.Computer.Registry.CurrentUser.CreateSubKey("SOFTWARE\CyviTor\LEX\LDAP\").Close()
+        My.Computer.Registry.CurrentUser.CreateSubKey("SOFTWARE\CyviTor\LEX\Export\").Close()
+        My.Computer.Registry.CurrentUser.CreateSubKey("SOFTWARE\CyviTor\LEX\Dialogs\").Close()
 
         '###
         '### Application
@@ -109,9 +109,9 @@ Module mod_global_settings
         ' Last update check
         If get_reg_str("HKEY_CURRENT_USER\SOFTWARE\CyviTor\LEX\", "CheckUpdateLast", regValue) Then
             ' The date is stored by save_settings as text produced from a Date. It is read back
-            ' with CDate, which parses using the current culture. Without a stored value, the last
-            ' check time is set to the present moment.
-            G_checkUpdateLast = CDate(regValue)
+            ' with Date.TryParse, which parses using the current culture. Without a stored value,
+            ' or with one that does not parse, the last check time is set to the present moment.
+            If Not Date.TryParse(regValue, G_checkUpdateLast) Then G_checkUpdateLast = Now
         Else
             G_checkUpdateLast = Now
         End If
@@ -641,7 +641,7 @@ Module mod_global_settings
 
         Else
             ' nothing in registry settings
-            parentLex.myColumnsLstFull = C_defaultColumnsLstFull
+            parentLex.myColumnsLstFull = CType(C_defaultColumnsLstFull.Clone, Integer())
         End If
 
         ' SUBWindows object list columns half view
@@ -659,7 +659,7 @@ Module mod_global_settings
 
         Else
             ' nothing in registry settings
-            parentLex.myColumnsLstHalf = C_defaultColumnsLstHalf
+            parentLex.myColumnsLstHalf = CType(C_defaultColumnsLstHalf.Clone, Integer())
         End If
 
         ' SUBWindows attributes columns full view
@@ -1220,17 +1220,17 @@ Module mod_global_settings
             ' Half array. The loop assumes the array has at least as many entries as att has
             ' columns.
             If Not grandLex.att_exploded Or grandLex.att_bottom Then
-                parentLex.myColumnsAttFull = grandLex.myColumnsAttFull
+                parentLex.myColumnsAttFull = CType(grandLex.myColumnsAttFull.Clone, Integer())
                 For i As Integer = 0 To grandLex.att.Columns.Count - 1
                     parentLex.myColumnsAttFull(i) = grandLex.att.Columns(i).Width
                 Next
-                parentLex.myColumnsAttHalf = grandLex.myColumnsAttHalf
+                parentLex.myColumnsAttHalf = CType(grandLex.myColumnsAttHalf.Clone, Integer())
             Else
-                parentLex.myColumnsAttHalf = grandLex.myColumnsAttHalf
+                parentLex.myColumnsAttHalf = CType(grandLex.myColumnsAttHalf.Clone, Integer())
                 For i As Integer = 0 To grandLex.att.Columns.Count - 1
                     parentLex.myColumnsAttHalf(i) = grandLex.att.Columns(i).Width
                 Next
-                parentLex.myColumnsAttFull = grandLex.myColumnsAttFull
+                parentLex.myColumnsAttFull = CType(grandLex.myColumnsAttFull.Clone, Integer())
             End If
 
         End If
@@ -1278,7 +1278,7 @@ Module mod_global_settings
         Try
             ' Only the root key is checked here. Registry.SetValue creates the Colors, Window,
             ' LDAP, Export and Dialogs subkeys itself on first write.
-            My.Computer.Registry.CurrentUser.CreateSubKey("SOFTWARE\CyviTor\LEX\")
+            My.Computer.Registry.CurrentUser.CreateSubKey("SOFTWARE\CyviTor\LEX\").Close()
         Catch ex As Exception
             Dim dlgm As New dlg_msgbox("Save Settings Error", _
                 "Could not create LEX subkey in registry.", _
@@ -1398,7 +1398,7 @@ Module mod_global_settings
         Registry.SetValue("HKEY_CURRENT_USER\SOFTWARE\CyviTor\LEX\LDAP\", "ConnectTimeout", G_connectTimeout)
 
         ' Convert to local time
-        Registry.SetValue("HKEY_CURRENT_USER\SOFTWARE\CyviTor\LEX\LDAP\", "ConvertToLocalTime", G_convertToLocalTime)
+        Registry.SetValue("HKEY_CURRENT_USER\SOFTWARE\CyviTor\LEX\LDAP\", "ConvertToLocalTime", IIf(G_convertToLocalTime, 1, 0))
 
         ' Schema: Crypto Options
         Registry.SetValue("HKEY_CURRENT_USER\SOFTWARE\CyviTor\LEX\LDAP\", "CryptoHashUpperCase", IIf(G_hashUppercase, 1, 0))
