@@ -56,8 +56,8 @@ Module mod_helper_convert
             temp_string = temp_string & Right("0" & temp_chr, 2) & " "
         Next
         octet_to_hexstr_blank_max = LCase(Left(temp_string, Len(temp_string) - 1))
-        ' After the loop i is maxLen + 1, so the ellipsis appears only when the cap was reached.
-        If i > 1024 Then octet_to_hexstr_blank_max &= "..."
+        ' The ellipsis appears only when bytes past the cap were left out.
+        If UBound(octet) > 1024 Then octet_to_hexstr_blank_max &= "..."
     End Function
     Public Function octet_to_hexstr_blank_part(ByVal octet() As Byte, ByVal idx As Integer, ByVal len As Integer) As String
         Dim i As Integer
@@ -93,7 +93,7 @@ Module mod_helper_convert
             End If
             temp_string = temp_string & temp_chr
         Next
-        If i > 1024 Then temp_string = temp_string & "..."
+        If UBound(octet) > 1024 Then temp_string = temp_string & "..."
         octet_to_ascii_max = temp_string
     End Function
     Public Function octet_to_ascii(ByVal octet() As Byte) As String
@@ -198,12 +198,12 @@ Module mod_helper_convert
                 Return enc.GetString(octet, 2, octet.Length - 2)
             End If
 
-            If octet(0) = &HFF AndAlso octet(1) = &HFE Then
+            If octet(0) = &HFF AndAlso octet(1) = &HFE AndAlso Not (octet.Length >= 4 AndAlso octet(2) = 0 AndAlso octet(3) = 0) Then
                 enc = System.Text.Encoding.Unicode
                 Return enc.GetString(octet, 2, octet.Length - 2)
             End If
 
-            If octet(0) = &HFE AndAlso octet(1) = &HFF AndAlso octet(2) = 0 AndAlso octet(3) = 0 Then
+            If octet(0) = &HFF AndAlso octet(1) = &HFE AndAlso octet(2) = 0 AndAlso octet(3) = 0 Then
                 enc = System.Text.Encoding.UTF32
                 Return enc.GetString(octet, 4, octet.Length - 4)
             End If
@@ -232,10 +232,10 @@ Module mod_helper_convert
                 If octet_to_ascii_part(octet, 0, 8) = "AOT FILE" Then
 
                     ' Matches the 8-byte header followed by a fixed 12-byte block, then skips 24
-                    ' bytes in all; the expected string ends in a space because
-                    ' octet_to_hexstr_blank_part puts one after every byte.
+                    ' bytes in all, or every byte when fewer remain; the expected string ends in a
+                    ' space because octet_to_hexstr_blank_part puts one after every byte.
                     If octet.Length >= 20 AndAlso (octet_to_hexstr_blank_part(octet, 8, 12) = "08 00 00 00 09 00 00 00 10 00 00 00 ") Then
-                        idx = 24
+                        idx = Math.Min(24, octet.Length)
                     Else
                         idx = 8
                     End If
@@ -359,7 +359,7 @@ Module mod_helper_convert
         s &= CStr(x).PadLeft(6, "0") & "  "
         hexBytes = idx - x
         ' Three spaces per missing byte keep the text column aligned with full rows.
-        s &= octet_to_hexstr_blank_part(data, x, hexBytes) & StrDup(3 * (hexWidth - hexBytes), " ")
+        s &= octet_to_hexstr_blank_part(data, x, hexBytes).ToUpper() & StrDup(3 * (hexWidth - hexBytes), " ")
         s &= "  " & octet_to_ascii_part(data, x, hexBytes)
         s &= StrDup(hexWidth - hexBytes, " ")
         Return s
@@ -798,7 +798,7 @@ Module mod_helper_convert
         If s.Length = 0 Then Return False
         ' A leading ":", "<" or space, or any character outside 32 to 127, needs conversion;
         ' otherwise the function returns the default False.
-        If Asc(s.Substring(0, 1)) >= 32 AndAlso Asc(s.Substring(0, 1)) <= 127 Then
+        If AscW(s.Substring(0, 1)) >= 32 AndAlso AscW(s.Substring(0, 1)) <= 127 Then
             If s.Substring(0, 1) = ":" Then
                 Return True
             ElseIf s.Substring(0, 1) = "<" Then
@@ -811,7 +811,7 @@ Module mod_helper_convert
         End If
 
         For i = 0 To s.Length - 1
-            If Asc(s.Substring(i, 1)) < 32 OrElse Asc(s.Substring(i, 1)) > 127 Then
+            If AscW(s.Substring(i, 1)) < 32 OrElse AscW(s.Substring(i, 1)) > 127 Then
                 Return True
             End If
         Next
