@@ -131,8 +131,12 @@ Module mod_helper_types
 
             lexTypeStr = lexv.G_schema(schIdx)(6)(attrName)(0)
             ' Element 0 of the schema entry is the syntax OID; element 1 of its LDAPSyntax entry
-            ' is the type code.
-            lexType = LDAPSyntax(lexTypeStr)(1)
+            ' is the type code. A syntax missing from the table gives type 0.
+            If LDAPSyntax.ContainsKey(lexTypeStr) Then
+                lexType = LDAPSyntax(lexTypeStr)(1)
+            Else
+                lexType = 0
+            End If
 
         Else
 
@@ -992,16 +996,13 @@ Module mod_helper_types
                         ' attribute is multi valued
                         For valueIDX = 0 To (att.Items(itemIDX).SubItems(1).Tag.Length - 1)
                             sidoctet_to_sidstring(DirectCast(att.Items(itemIDX).SubItems(1).Tag(valueIDX), Byte()), tmpSID)
+                            ' The tag keeps the full DN; the friendly or short form is made when
+                            ' the values are shown. An unresolved SID keeps its string form.
                             If get_ad_dn_by_sid(parentLex, tmpSID, dn) Then
-                                If outFriendlyNames AndAlso G_AttShortDNsList.ContainsKey(attName) Then
-                                    att.Items(itemIDX).SubItems(1).Tag(valueIDX) = mod_ldap.get_rdn_pure(dn)
-                                Else
-                                    att.Items(itemIDX).SubItems(1).Tag(valueIDX) = _
-                                            IIf(outNovDNs, mod_ldap.get_novdn(dn), dn)
-                                End If
+                                att.Items(itemIDX).SubItems(1).Tag(valueIDX) = dn
+                            Else
+                                att.Items(itemIDX).SubItems(1).Tag(valueIDX) = tmpSID
                             End If
-
-                            att.Items(itemIDX).SubItems(1).Tag(valueIDX) = dn
 
                         Next
 
@@ -1075,7 +1076,7 @@ Module mod_helper_types
         Dim cmpItemPointer As Integer
         Dim cmpDiffColor As Color
 
-        cmpDiffColor = Nothing
+        cmpDiffColor = G_CmpColorDiff
 
         cmpItemPointer = 0
         Do Until cmpItemPointer > (attListLeftCmp.Items.Count - 1)
@@ -1154,13 +1155,13 @@ Module mod_helper_types
                             attListLeftCmp.Items(cmpItemPointer).Tag = attListLeftCmp.Items(cmpItemPointer).Tag Or 8
                             attListRightCmp.Items(cmpItemPointer).Tag = attListRightCmp.Items(cmpItemPointer).Tag Or 8
 
-                            ' Expanded values are paired by display text using a case-sensitive
-                            ' compare. The side whose text sorts later gets a placeholder in
-                            ' front, so both lists must hold their values sorted by text, as
-                            ' toggle_att_multi leaves them.
-                            compareDiff = StrComp(attListLeftCmp.Items(cmpItemPointer).SubItems(1).Text, _
+                            ' Expanded values are paired by display text using the culture-aware
+                            ' compare that sorted them. The side whose text sorts later gets a
+                            ' placeholder in front, so both lists must hold their values sorted by
+                            ' text, as toggle_att_multi leaves them.
+                            compareDiff = String.Compare(attListLeftCmp.Items(cmpItemPointer).SubItems(1).Text, _
                                                   attListRightCmp.Items(cmpItemPointer).SubItems(1).Text, _
-                                                  vbBinaryCompare)
+                                                  StringComparison.CurrentCulture)
 
                             If compareDiff < 0 Then
 
