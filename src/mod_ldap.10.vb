@@ -149,8 +149,8 @@ Partial Module mod_ldap
             add_ldapcontrols(dirReq1, ldapControls)
             ldapMRequest = CType(dirReq1, ModifyRequest)
             ldapMResponse = CType(ldapCon.SendRequest(ldapMRequest), ModifyResponse)
-            If ldapSResult2.ResultCode <> ResultCode.Success Then
-                errMsg(currentObj) = Replace(Replace(tidyError(ldapSResult2), vbCrLf, "  "), vbLf, "  ") & " / LEX Internals: Error raised in modify operation"
+            If ldapMResponse.ResultCode <> ResultCode.Success Then
+                errMsg(currentObj) = Replace(Replace(tidyError(ldapMResponse), vbCrLf, "  "), vbLf, "  ") & " / LEX Internals: Error raised in modify operation"
                 Return False
             End If
         Catch ex As Exception
