@@ -236,11 +236,10 @@ Partial Module mod_ldap
                             write_multivalue_attribute_backlink_error(c_otherAttrBacklink, a_lastSuccessfulLinkedAttr, c_sErrMsg, parentForm)
                         End Try
 
-                        ' Leaves the function with True through LSkipModAdd. The remaining DNs,
-                        ' the paired attribute write and the linkedSameHandling assignment are not
-                        ' reached.
+                        ' Moves on to the next DN. The remaining DNs, the paired attribute write
+                        ' and the linkedSameHandling assignment are still reached.
                         write_multivalue_attribute = True
-                        GoTo LSkipModAdd
+                        Continue For
                     End If
 
                     'neg = unexpected error, we got an err msg already: "already exists"
@@ -381,6 +380,10 @@ LSkipModAdd:
 
                 Try
                     Dim req As New ModifyRequest(objDN, DirectoryAttributeOperation.Add, attrName, New String() {""})
+                    Dim ldapreq2 As DirectoryRequest = req
+                    add_ldapcontrols(ldapreq2, ldapControls)
+                    req = CType(ldapreq2, ModifyRequest)
+
                     Dim responseMod As ModifyResponse = ldapConnection.SendRequest(req)
 
                     If responseMod.ResultCode <> ResultCode.Success Then
