@@ -67,7 +67,7 @@ Partial Module mod_ldap
                 For Each attrToInsert As String In New ArrayList(attributes.Keys)
                     If isLinked_writeThisAndSame(linkedAttrs, attrToInsert, linkedAttrOfCurInternal) Then
                         If attributes.ContainsKey(linkedAttrOfCurInternal) Then
-                            For i = 0 To attributes(linkedAttrOfCurInternal).Length - 1
+                            For i = 0 To attributes(attrToInsert).Length - 1
                                 If Array.IndexOf(attributes(linkedAttrOfCurInternal), attributes(attrToInsert)(i)) < 0 Then
                                     ' ReDim Preserve builds a larger array that is stored back
                                     ' into the table. For example, a length of 2 grows to 3 and
@@ -124,6 +124,8 @@ Partial Module mod_ldap
                     add_ldapcontrols(searchreq, ldapControls)
                     searchres = ldapConnection.SendRequest(searchreq)
                 Catch exi As Exception
+                    errMsg = tidyError(exi)
+                    GoTo csError
                 End Try
 
                 Dim allAttributesOfCur As DirectoryAttribute
