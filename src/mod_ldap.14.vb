@@ -130,6 +130,8 @@ Partial Module mod_ldap
                         get_attribute_values(singleDirAttr, attrValues, True)
                     Next
                 Catch ex As Exception
+                    errmsg = tidyError(ex) & vbNewLine & vbNewLine & "LEX internals: Error raised in replace/search operation"
+                    GoTo err_remove_attribute
                 End Try
             Else
                 ' oldValue is late-bound here, so Length is resolved at run time on whatever value
@@ -180,7 +182,7 @@ Partial Module mod_ldap
                                 For i = 0 To singleDirAttr.Count - 1
                                     ' Exit For leaves only the inner loop. The base search asks
                                     ' for a single attribute, so only one attribute is iterated.
-                                    If Not values_different(singleDirAttr(i), oldValue) Then
+                                    If entireAttribute OrElse Not values_different(singleDirAttr(i), oldValue) Then
                                         noException = True : Exit For
                                     End If
                                 Next i
@@ -228,7 +230,7 @@ y_until_failure:
 
                         For Each singleDirAttr In ldapSearchResponse.Entries(0).Attributes.Values
                             For j = 0 To singleDirAttr.Count - 1
-                                If Not values_different(singleDirAttr(j), oldValue) Then
+                                If Not values_different(singleDirAttr(j), objDN) Then
                                     noException = True : Exit For
                                 End If
                             Next j
@@ -361,14 +363,14 @@ err_remove_attribute:
                     GoTo err_set_attribute_bits
                 Else
                     newValue = value
-                    modifyRequest = New ModifyRequest(objDN, DirectoryAttributeOperation.Add, attrName, newValue)
+                    modifyRequest = New ModifyRequest(objDN, DirectoryAttributeOperation.Add, attrName, CStr(newValue))
                     add_ldapcontrols(modifyRequest, ldapControls)
                     modifyResponse = CType(ldapConnection.SendRequest(modifyRequest), ModifyResponse)
                 End If
             End If
 
-            If searchResponse.ResultCode <> ResultCode.Success Then
-                errmsg = tidyError(searchResponse) & vbNewLine & vbNewLine & "LEX internals: Error raised in set value operation"
+            If modifyResponse.ResultCode <> ResultCode.Success Then
+                errmsg = tidyError(modifyResponse) & vbNewLine & vbNewLine & "LEX internals: Error raised in set value operation"
                 GoTo err_set_attribute_bits
             End If
 
