@@ -493,7 +493,7 @@ End_Of_Function:
                 ' ### Control abholen
                 ' #####################################################################################
                 If pagingActive AndAlso Not ldapResponse_PGControl_Check(ldapResponse, pagingResponseCounter) Then
-                    Return -1
+                    Return ""
                 End If
                 ' ##################################################################################
                 ' ### Ein Modul NACH DER ANDEREN -> siehe microsoft IM HELP zu CONTROL
@@ -604,7 +604,13 @@ End_Of_Function:
 
         Return ""
     End Function
+
+    Private Function escape_filter_value(ByVal value As String) As String
+        Return value.Replace("\", "\5c").Replace("*", "\2a").Replace("(", "\28").Replace(")", "\29").Replace(ChrW(0), "\00")
+    End Function
+
     Public Function simple_filter(ByVal dirType As Integer, ByVal searchString As String) As String
+        searchString = escape_filter_value(searchString)
         Select Case dirType
             Case 2
                 ' Type 2 uses ambiguous name resolution, and the server decides which attributes
@@ -612,7 +618,7 @@ End_Of_Function:
                 Return "(anr=" & searchString & ")"
             Case 4
                 ' Type 4 matches rdn instead of name and fullname. Each term is a substring match
-                ' on the raw search string.
+                ' on the escaped search string.
                 Return "(|(cn=*" & searchString & "*)(ou=*" & searchString & "*)(rdn=*" & searchString & "*)(uid=*" & searchString & "*)(mail=*" & searchString & "*))"
 
             Case Else
