@@ -36,7 +36,7 @@ Partial Module mod_ldap
                 ' The root DN suffix is swapped for "cn=" plus the domain name, so the reversed
                 ' path starts with the root node's text. If the tag is not found, Substring throws
                 ' and the Catch returns False.
-                objDN = objDN.Substring(0, objDN.LastIndexOf(root.Tag)) + rootRDN
+                objDN = objDN.Substring(0, objDN.LastIndexOf(CStr(root.Tag), System.StringComparison.OrdinalIgnoreCase)) + rootRDN
             End If
 
             Dim nods() As String = Split(get_reverse_dn(objDN), " / ")
@@ -83,13 +83,14 @@ Partial Module mod_ldap
         ' A string without "=" is treated as an already bare name.
         If InStr(distinguishedName, "=") = 0 Then Return distinguishedName
 
-        Dim s As String = unescape_dn(Replace(Split(Replace(distinguishedName, "\,", "~~c~~", 1, -1, CompareMethod.Text), ",", -1, CompareMethod.Text)(0), "~~c~~", ",", 1, -1, CompareMethod.Text))
+        Dim s As String = Replace(Split(Replace(Replace(distinguishedName, "\\", "~~b~~"), "\,", "~~c~~", 1, -1, CompareMethod.Text), ",", -1, CompareMethod.Text)(0), "~~c~~", "\,", 1, -1, CompareMethod.Text)
 
         'если присутствует plus (rdn нескольких атрибутов) используем полный rdn
         If InStr(Replace(s, "\+", "~~p~~"), "+") Then
-            Return s
+            Return unescape_dn(s)
         Else
-            Return Split(s, "=", -1, CompareMethod.Text)(1)
+            s = unescape_dn(s)
+            Return Mid(s, InStr(s, "=") + 1)
         End If
 
     End Function
@@ -152,9 +153,13 @@ Partial Module mod_ldap
         Dim x As String = CType(distinguishedName, String)
         ' Both escaped-comma forms are masked before unescape_dn, which would otherwise turn them
         ' into plain commas that split the name wrongly.
+        x = Replace(x, "\\", "~~b~~")
         x = Replace(x, "\,", "~~c~~")
         x = Replace(x, "\2C", "~~c~~")
         x = Replace(x, "\2c", "~~c~~")
+        x = Replace(x, "\+", "~~p~~")
+        x = Replace(x, "\2B", "~~p~~")
+        x = Replace(x, "\2b", "~~p~~")
         ' приведение к UCS-2
         x = unescape_dn(x)
         'Relative Distinguished Names
@@ -182,9 +187,10 @@ Partial Module mod_ldap
         For i = UBound(nods) To 0 Step -1
             Dim cCont As String = Replace(nods(i), "~~c~~", ",") 'убиваем замены , на время, в парсере учитываются только разделяющие rdn запятые
             ' For multi-valued RDNs, all labels are kept.
-            If InStr(Replace(cCont, "\+", "~~p~~"), "+") > 0 Then delta &= cCont & " / " : Continue For 'абсолютные имена сложных rdn показываем со всеми вхождениями
+            If InStr(Replace(cCont, "\+", "~~p~~"), "+") > 0 Then delta &= Replace(cCont, "~~p~~", "+") & " / " : Continue For 'абсолютные имена сложных rdn показываем со всеми вхождениями
+            cCont = Replace(cCont, "~~p~~", "+")
             If InStr(cCont, "=") > 0 Then
-                delta &= Split(cCont, "=")(1) & " / "
+                delta &= Mid(cCont, InStr(cCont, "=") + 1) & " / "
                 Continue For 'rdn показываем без меток
             End If
             delta &= cCont & " / "
@@ -197,11 +203,11 @@ Partial Module mod_ldap
     Public Function unescape_dn(ByVal dn As String) As String
         Dim i As Integer
 
-        unescape_dn = Replace(dn, "\,", ",")
+        unescape_dn = Replace(dn, Chr(92) & Chr(92), "~~b~~")
+        unescape_dn = Replace(unescape_dn, "\,", ",")
         unescape_dn = Replace(unescape_dn, "\+", "+")
         unescape_dn = Replace(unescape_dn, "\ ", " ")
         unescape_dn = Replace(unescape_dn, Chr(92) & Chr(34), Chr(34))
-        unescape_dn = Replace(unescape_dn, Chr(92) & Chr(92), Chr(92))
         unescape_dn = Replace(unescape_dn, "\<", "<")
         unescape_dn = Replace(unescape_dn, "\>", ">")
         unescape_dn = Replace(unescape_dn, "\;", ";")
@@ -215,6 +221,7 @@ Partial Module mod_ldap
         For i = 0 To mc.Count - 1
             unescape_dn = unescape_dn.Replace(mc(i).Value, System.Text.Encoding.UTF8.GetString(mod_helper_convert.hexfilter_to_octet(mc(i).Value)))
         Next
+        unescape_dn = Replace(unescape_dn, "~~b~~", Chr(92))
     End Function
 
     Public Function escape_rdn(ByVal rdn As String) As String
