@@ -27,7 +27,7 @@ Partial Module mod_ldap
             startTime = Now
             netcl.BeginConnect(server, CInt(port), Nothing, Nothing)
 
-            While (Now - startTime).Seconds < timeout
+            While (Now - startTime).TotalSeconds < timeout
 
                 My.Application.DoEvents()
                 If netcl.Connected Then Exit While
@@ -38,6 +38,7 @@ Partial Module mod_ldap
             netcl.Close()
 
         Catch
+            If netcl IsNot Nothing Then netcl.Close()
             port_reachable = False
         End Try
 
@@ -367,6 +368,10 @@ Partial Module mod_ldap
             absolut_ldap_filter = _
                 Replace(absolut_ldap_filter, "%OneYearAheadMS%", datetime_to_intervalticks(tmp), , , vbTextCompare)
 
+        End If
+
+        If absolut_ldap_filter <> infilter Then
+            absolut_ldap_filter = mod_ldap.absolut_ldap_filter(absolut_ldap_filter, timeStringSyntax)
         End If
 
     End Function
