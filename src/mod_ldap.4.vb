@@ -143,7 +143,7 @@ Partial Module mod_ldap
                 ' NAME is either one quoted name or a parenthesised list of quoted names; posn
                 ' points just past " NAME ".
                 posn=InStr(response," NAME ",CompareMethod.Text)+6
-                If posn>0 Then
+                If posn>6 Then
                     If Mid(response,posn,1)="(" Then
                         ' For "NAME ( 'cn' 'commonName' )" the ")" is 21 characters into the tail,
                         ' so 17 characters are taken from posn+2, giving "'cn' 'commonName'"; the
@@ -208,7 +208,7 @@ Partial Module mod_ldap
 
                                     If InStr(response,"USAGE directoryOperation",CompareMethod.Text)>0 OrElse
                                         InStr(response,"USAGE dSAOperation ",CompareMethod.Text)>0 Then
-                                        lexv.G_schema(schIdx)(7).Add(attrList(parentOff),0)
+                                        If lexv.G_schema(schIdx)(7).ContainsKey(attrList(parentOff))=FALSE Then lexv.G_schema(schIdx)(7).Add(attrList(parentOff),0)
                                     End If
                                     ' A name that is already in attrs under the table's comparer
                                     ' makes Add throw. The first definition is kept, and the
@@ -223,10 +223,10 @@ Partial Module mod_ldap
                                 For parentOff=0 To UBound(attrList)
                                     ' For this directory type, operational attributes are
                                     ' recognised by this quoted text instead of the USAGE keyword.
-                                    If InStr(response,"'Operational Attribute'",CompareMethod.Text)>0 Then
+                                    If InStr(response,"'Operational Attribute'",CompareMethod.Text)>0 AndAlso lexv.G_schema(schIdx)(7).ContainsKey(attrList(parentOff))=FALSE Then
                                         lexv.G_schema(schIdx)(7).Add(attrList(parentOff),0)
                                     End If
-                                    attrs.Add(attrList(parentOff),New Object(){syntax,singleValue,notModifiable})
+                                    If attrs.ContainsKey(attrList(parentOff))=FALSE Then attrs.Add(attrList(parentOff),New Object(){syntax,singleValue,notModifiable})
                                 Next
                         End Select
                     End If
