@@ -138,7 +138,7 @@ Partial Friend Module mod_ldap
         End If
 
         '/////////////////////////////////////////////////// NC global catalog
-        If rootDSE.ContainsKey("isGlobalCatalogReady") Then
+        If rootDSE.ContainsKey("rootDomainNamingContext") Then
             arr_ADS_Info(3) = rootDSE("rootDomainNamingContext")(0)
         End If
 
@@ -248,9 +248,9 @@ Partial Friend Module mod_ldap
 
                 For Each searchResult In response.Entries
 
-                    ' This table is created without ciComparer, so the attribute names below must
-                    ' match the case the server returns.
-                    htObjectClassInfo = New Hashtable
+                    ' This table uses ciComparer, so the attribute names below need not match the
+                    ' case the server returns.
+                    htObjectClassInfo = New Hashtable(ciComparer)
 
                     For Each directoryAttribute In searchResult.Attributes.Values
 
@@ -497,9 +497,15 @@ Partial Friend Module mod_ldap
         lexv.G_schema(schIdx)(12) = arr_ADS_Info
         ' Slot 13 becomes True only here; every error jumps past it.
         lexv.G_schema(schIdx)(13) = True
+        If objAddLdapConnection IsNot Nothing AndAlso objAddLdapConnection IsNot parentLex.ldapCon Then
+            objAddLdapConnection.Dispose()
+        End If
         Exit Sub
 
 schemaerror:
+        If objAddLdapConnection IsNot Nothing AndAlso objAddLdapConnection IsNot parentLex.ldapCon Then
+            objAddLdapConnection.Dispose()
+        End If
         ' The status label and cursor are reset, and the form is repainted before the modal dialog
         ' blocks the UI thread.
         parentLex.lbl_status1.Text = ""
