@@ -229,10 +229,10 @@ Partial Module mod_ldap
                                 GoTo Early_exit
                             End If
                             For Each entry In resultDMD.Entries
-                                ' Unlike sch_master, this table has no ciComparer. The key lookups
-                                ' below therefore require the exact attribute name case returned
+                                ' Like sch_master, this table uses ciComparer. The key lookups
+                                ' below therefore do not depend on the attribute name case returned
                                 ' by the server.
-                                oneAttrHash = New Hashtable
+                                oneAttrHash = New Hashtable(ciComparer)
                                 For Each attrH In entry.Attributes.Values
                                     get_attribute_values(attrH, tmpAttVals, True)
                                     oneAttrHash.Add(attrH.Name, tmpAttVals)
