@@ -180,7 +180,7 @@ Partial Module mod_ldap
             Dim these_sups() As String = Split(Trim(classHash(className)(3)), " ")
             For this_index As Integer = 0 To these_sups.Length - 1
                 If these_sups(this_index) <> "" Then
-                    If Array.IndexOf(sups, these_sups(this_index)) < 1 Then
+                    If Array.IndexOf(sups, these_sups(this_index)) < 0 Then
                         ReDim Preserve sups(UBound(sups) + 1)
                         sups(UBound(sups)) = these_sups(this_index)
                     End If
@@ -293,7 +293,7 @@ Partial Module mod_ldap
         For i As Integer = 0 To UBound(result)
             If c_str.ContainsKey(result(i)) Then
                 For j As Integer = 0 To UBound(c_str(result(i))(4))
-                    If Array.IndexOf(result, c_str(result(i))(4)(j)) < 1 Then
+                    If Array.IndexOf(result, c_str(result(i))(4)(j)) < 0 Then
                         ReDim Preserve result(UBound(result) + 1)
                         result(UBound(result)) = c_str(result(i))(4)(j)
                     End If
@@ -310,7 +310,7 @@ Partial Module mod_ldap
     ''' </summary>
     Public Sub get_aux_classes(className As String, classHash As Hashtable, ByRef result() As String)
         For aux_index As Integer = 0 To UBound(classHash(className)(5))
-            If Array.IndexOf(result, classHash(className)(5)(aux_index)) < 1 Then
+            If Array.IndexOf(result, classHash(className)(5)(aux_index)) < 0 Then
                 ReDim Preserve result(UBound(result) + 1)
                 result(UBound(result)) = classHash(className)(5)(aux_index)
             End If
