@@ -84,6 +84,7 @@ Partial Module mod_ldap
                 useBasicIfNegotiateLDAPFails = True
             End If
             oDirectoryId = New LdapDirectoryIdentifier(parentLex.ldapConInfo.ldapServer & ":" & serverPort, False, parentLex.ldapConInfo.ldapUDP)
+            If Not IsNothing(parentLex.ldapCon) Then parentLex.ldapCon.Dispose()
             parentLex.ldapCon = New LdapConnection(oDirectoryId, CType(oNetCredential, System.Net.NetworkCredential), CType(parentLex.ldapConInfo.ldapAuthType, System.DirectoryServices.Protocols.AuthType))
             parentLex.ldapCon.SessionOptions.ProtocolVersion = 3
 
@@ -258,7 +259,9 @@ Partial Module mod_ldap
             oDirectoryId = New LdapDirectoryIdentifier(parentLex.ldapConInfo.ldapServer & ":" & parentLex.ldapConInfo.ldapPort, False, parentLex.ldapConInfo.ldapUDP)
             parentLex.ldapConInfo.ldapProtocolVersion = parentLex.ldapCon.SessionOptions.ProtocolVersion
             parentLex.ldapConInfo.attUseSchema = parentLex.attUseSchema
-            parentLex.ldapCon = New LdapConnection(oDirectoryId, CType(oNetCredential, System.Net.NetworkCredential), CType(parentLex.ldapCon.AuthType, System.DirectoryServices.Protocols.AuthType))
+            Dim oldLdapCon As LdapConnection = parentLex.ldapCon
+            parentLex.ldapCon = New LdapConnection(oDirectoryId, CType(oNetCredential, System.Net.NetworkCredential), CType(oldLdapCon.AuthType, System.DirectoryServices.Protocols.AuthType))
+            oldLdapCon.Dispose()
             parentLex.ldapCon.SessionOptions.ProtocolVersion = parentLex.ldapConInfo.ldapProtocolVersion
 
             parentLex.ldapCon.SessionOptions.ReferralHopLimit = 0
@@ -370,6 +373,7 @@ displayError:
             oSearchRequest = New SearchRequest("", "(objectClass=*)", SearchScope.Base)
             oSearchResponse = myLdapCon.SendRequest(oSearchRequest)
         Catch
+            myLdapCon.Dispose()
             oDirectoryId = New LdapDirectoryIdentifier(ldapServer & ":" & ldapPort, False, False)
             oNetCredential = New NetworkCredential("", "")
             myLdapCon = New LdapConnection(oDirectoryId, oNetCredential, AuthType.Anonymous)
@@ -384,6 +388,7 @@ displayError:
             Catch ex1 As Exception
 
                 ''no plain V3, go for V3 on port 389
+                myLdapCon.Dispose()
                 oDirectoryId = New LdapDirectoryIdentifier(ldapServer & ":389", False, False)
                 oNetCredential = New NetworkCredential("", "")
                 myLdapCon = New LdapConnection(oDirectoryId, oNetCredential, AuthType.Anonymous)
@@ -399,6 +404,7 @@ displayError:
                     errNumberV3 = Err.Number
 
                     ''no V3 on 389, try plain V2 on original port
+                    myLdapCon.Dispose()
                     oDirectoryId = New LdapDirectoryIdentifier(ldapServer & ":" & ldapPort, False, False)
                     oNetCredential = New NetworkCredential("", "")
                     myLdapCon = New LdapConnection(oDirectoryId, oNetCredential, AuthType.Anonymous)
@@ -412,12 +418,14 @@ displayError:
                     Catch ex3 As Exception
                         errDescriptionV2 = Err.Description
                         errNumberV2 = Err.Number
+                        myLdapCon.Dispose()
                         Return False
                     End Try
                 End Try
             End Try
 
         End Try
+        myLdapCon.Dispose()
         ldapConInfo = New LdapConnectionInfo(ldapServer, tryPort, "", "", "", 0, AuthType.Anonymous, trySSL, True, False, False, New DirectoryControl() {}, 0, New String() {})
         If tryV2 Then ldapConInfo.ldapProtocolVersion = 2
         Return True
