@@ -455,7 +455,7 @@ Module mod_ldif
                                         response = parentLex.ldapCon.SendRequest(deleteRequest)
                                         If response.ResultCode <> DirectoryServices.Protocols.ResultCode.Success Then ldappanic(ldif, lineMap, dnLine, _
                                                                                                                                  output, txt, lax, _
-                                                                                                                                 "ADD", tidyError(response), "record", dn)
+                                                                                                                                 "DELETE", tidyError(response), "record", dn)
                                         countDelete += 1
                                     Catch ex As Exception
                                         ldappanic(ldif, lineMap, dnLine, _
@@ -500,8 +500,8 @@ Module mod_ldif
                                                 parseWarning = True
                                             Else
                                                 deleteOldRdn = vs = "1"
+                                                lineIdx += 1
                                             End If
-                                            lineIdx += 1
                                         End If
 
                                         ' Parse "newSuperior" parameter
@@ -676,7 +676,7 @@ Module mod_ldif
                                             ' This steps past the line where the spec ended,
                                             ' normally the "-" line left by the inner loop or by
                                             ' skip_til_next_modifyrecord.
-                                            lineIdx += 1
+                                            If lineIdx < ldif.Length AndAlso ldif(lineIdx).Trim.Length > 0 Then lineIdx += 1
                                         End While
 
 
