@@ -167,6 +167,7 @@ Module mod_loadsave
                 Dim lxdlg_errmsgbox As dlg_msgbox = New dlg_msgbox("LDAP Filter Error", _
                     "Could not load filter definitions" & vbCrLf & vbCrLf & "Error message was:", "Could not read filter file " & dirFilename & vbCrLf & vbCrLf & ex.Message, MsgBoxStyle.Critical, MsgBoxStyle.OkOnly, False, True, parentForm, 325, 175, 45)
                 lxdlg_errmsgbox.ShowDialog()
+                If oRead IsNot Nothing Then oRead.Close()
                 Return False
             End Try
             ' A failure while closing is ignored, so the loaded filter still counts as success.
@@ -313,11 +314,11 @@ Module mod_loadsave
                 oWrite = My.Computer.FileSystem.OpenTextFileWriter(lxdlg_savecolumnset.FileName, False, System.Text.Encoding.ASCII)
                 oWrite.Write(Join(columnSet, vbCrLf))
                 oWrite.Close()
-                ' This assumes the chosen file sits directly in the column set folder. Example:
-                ' for folder S and file S\wide.txt, skipping S's length plus 1 drops the
-                ' backslash, leaving "wide.txt", and the next line cuts 4 characters to give
-                ' "wide".
-                clmsListSet = lxdlg_savecolumnset.FileName.Substring((G_storePath & C_clmsetSubDir).Length + 1)
+                ' The column set folder prefix is removed, whichever separator the dialog gives.
+                ' Example: for folder S and file S\wide.txt this leaves "wide.txt", and the next
+                ' line cuts 4 characters to give "wide". A file in another folder keeps its path.
+                clmsListSet = lxdlg_savecolumnset.FileName
+                If Replace(clmsListSet, "/", "\").StartsWith(Replace(G_storePath & C_clmsetSubDir & "\", "/", "\")) Then clmsListSet = clmsListSet.Substring((G_storePath & C_clmsetSubDir).Length + 1)
                 clmsListSet = clmsListSet.Substring(0, clmsListSet.Length - 4)
             Catch ex As Exception
                 ' could not write file
@@ -385,6 +386,7 @@ Module mod_loadsave
                 Dim lxdlg_errmsgbox As dlg_msgbox = New dlg_msgbox("Column Set Error", _
                     "Could not load column set definitions" & vbCrLf & vbCrLf & "Error message was:", "Could not read column set file " & clmSetName & vbCrLf & vbCrLf & ex.Message, MsgBoxStyle.Critical, MsgBoxStyle.OkOnly, False, True, parentForm, 325, 175, 45)
                 lxdlg_errmsgbox.ShowDialog()
+                If oRead IsNot Nothing Then oRead.Close()
                 Return False
             End Try
             Try
@@ -604,6 +606,7 @@ Module mod_loadsave
                 Dim lxdlg_errmsgbox As dlg_msgbox = New dlg_msgbox("Attribut Filter Set Error", _
                     "Could not load attribute set definitions" & vbCrLf & vbCrLf & "Error message was:", "Could not read attribute set file " & attrSetName & vbCrLf & vbCrLf & ex.Message, MsgBoxStyle.Critical, MsgBoxStyle.OkOnly, False, True, parentForm, 325, 175, 45)
                 lxdlg_errmsgbox.ShowDialog()
+                If oRead IsNot Nothing Then oRead.Close()
                 Return False
             End Try
             Try
