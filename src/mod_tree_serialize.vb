@@ -89,11 +89,17 @@ Module mod_tree_serialize
         Dim serial As New XmlSerializer(GetType(TreeViewData))
         ' Create truncates any existing cache file.
         Dim fileStream As New FileStream(path, FileMode.Create)
-        Dim textWriter As New XmlTextWriter(fileStream, Nothing)
+        Try
+            Dim textWriter As New XmlTextWriter(fileStream, Nothing)
 
-        serial.Serialize(textWriter, (New TreeViewData(treeView)))
-        ' Close the writer before the stream so the XML is flushed into the file first.
-        textWriter.Close()
+            serial.Serialize(textWriter, (New TreeViewData(treeView)))
+            ' Close the writer before the stream so the XML is flushed into the file first.
+            textWriter.Close()
+        Catch
+            fileStream.Close()
+            File.Delete(path)
+            Throw
+        End Try
 
         fileStream.Close()
         fileStream = Nothing
@@ -103,14 +109,16 @@ Module mod_tree_serialize
         Dim serial As New XmlSerializer(GetType(TreeViewData))
         ' Open throws if the file does not exist, so callers must check first.
         Dim fileStream As New FileStream(path, FileMode.Open)
-        Dim textReader As New XmlTextReader(fileStream)
-        ' No external resource named by the document is fetched.
-        textReader.XmlResolver = Nothing
-        Dim treeViewData As TreeViewData = CType(serial.Deserialize(textReader), TreeViewData)
-        treeViewData.PopulateTree(treeView)
-        textReader.Close()
-
-        fileStream.Close()
+        Try
+            Dim textReader As New XmlTextReader(fileStream)
+            ' No external resource named by the document is fetched.
+            textReader.XmlResolver = Nothing
+            Dim treeViewData As TreeViewData = CType(serial.Deserialize(textReader), TreeViewData)
+            treeViewData.PopulateTree(treeView)
+            textReader.Close()
+        Finally
+            fileStream.Close()
+        End Try
         fileStream = Nothing
     End Sub
     ''' <summary>
@@ -143,6 +151,7 @@ Module mod_tree_serialize
         'file name
         path = serverPort & "_" & baseDN & "_" & get_rdn_pure(userDn)
         path = Replace(path, "/,", "-")
+        path = Replace(path, "/", "-")
         path = Replace(path, "\", "-")
         path = Replace(path, "|", "-")
         path = Replace(path, "<", "-")
