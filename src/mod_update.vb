@@ -334,15 +334,16 @@ Module mod_update
             ' remove from the registry
             Try
                Dim regSW As RegistryKey = Registry.CurrentUser.OpenSubKey("SOFTWARE\CyviTor\LEX\LDAP", True)
-               regSW.DeleteValue("SpeedBrowsing", True)
-               regSW.DeleteValue("SpeedBrowsingWarn")
-               regSW.DeleteValue("OmitAttribsOpenLDAP")
-               regSW.DeleteValue("OmitAttribsADS")
-               regSW.DeleteValue("OmitAttribsEdir")
-               regSW.DeleteValue("OmitAttribsE55")
-               regSW.DeleteValue("OmitAttribsDirX")
-               regSW.DeleteValue("OmitAttribsiPlanet")
-               regSW.DeleteValue("OmitAttribsGeneric")
+               regSW.DeleteValue("SpeedBrowsing", False)
+               regSW.DeleteValue("SpeedBrowsingWarn", False)
+               regSW.DeleteValue("OmitAttribsOpenLDAP", False)
+               regSW.DeleteValue("OmitAttribsADS", False)
+               regSW.DeleteValue("OmitAttribsEdir", False)
+               regSW.DeleteValue("OmitAttribsE55", False)
+               regSW.DeleteValue("OmitAttribsDirX", False)
+               regSW.DeleteValue("OmitAttribsiPlanet", False)
+               regSW.DeleteValue("OmitAttribsGeneric", False)
+               regSW.Close()
             Catch ex As Exception
             End Try
          End If
@@ -385,6 +386,7 @@ Module mod_update
             End If
          Catch
          End Try
+         If regSW IsNot Nothing Then regSW.Close()
       End If
    End Sub
 
