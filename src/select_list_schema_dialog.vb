@@ -198,7 +198,7 @@ Partial Public Class select_list_schema_dialog
                     LCase(lst.Items(i)) <> "modifiersname" AndAlso _
                     LCase(lst.Items(i)) <> "createtimestamp" AndAlso _
                     LCase(lst.Items(i)) <> "creatorsname" Then
-                    h.Add(lst.Items(i), 0)
+                    h(lst.Items(i)) = 0
                 End If
             Next
             lst.Items.Clear()
