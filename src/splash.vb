@@ -19,13 +19,6 @@ Public NotInheritable Class splash
                                         parentLex.Location.Y + (parentLex.Height / 2) - (Me.Height / 2))
             End If
 
-            ' The thank-you label overlaps the tutorial note and link, so those are hidden when it
-            ' shows.
-            If lbl_thankyou.Visible Then
-                lbl_adsi.Visible = False
-                lbl_cerrolink.Visible = False
-            End If
-
             lbl_version.Text = "Version 1.3"
             lbl_build.Text = "Build 006"
 
@@ -43,6 +36,13 @@ Public NotInheritable Class splash
     End Sub
 
     Private Sub splash_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
+        ' The thank-you label overlaps the tutorial note and link, so those are hidden when it
+        ' shows.
+        If lbl_thankyou.Visible Then
+            lbl_adsi.Visible = False
+            lbl_cerrolink.Visible = False
+        End If
+
         Me.TopMost = True
         ' Opacity is clamped to 1.0.
         Me.Opacity = 100
