@@ -495,6 +495,7 @@ Public Class dlg_editbox
                 End If
             End If
         End If
+        frm.Dispose()
         Me.Cursor = Cursors.Default
     End Sub
 
