@@ -499,7 +499,7 @@ Partial Public Class lex
         trv.LabelEdit = False
         If e.Label = "" Then
             ' do nothing
-        ElseIf oldLabelText <> e.Label Then
+        ElseIf StrComp(oldLabelText, e.Label, CompareMethod.Binary) <> 0 Then
             Dim answer As DialogResult
             Dim i As Integer
             Me.Cursor = Cursors.AppStarting
