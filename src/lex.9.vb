@@ -631,10 +631,9 @@ Partial Public Class lex
         lst.LabelEdit = False
         If e.Label = "" Then Exit Sub
 
-        ' Under Option Compare Text, StrComp ignores letter case, so a rename that only changes
-        ' case counts as no change and never reaches the directory. A nonzero result (the texts
-        ' differ) converts to True.
-        If StrComp(oldLabelText, e.Label) Then
+        ' The comparison is binary, so a rename that only changes letter case is sent too. A
+        ' nonzero result (the texts differ) converts to True.
+        If StrComp(oldLabelText, e.Label, CompareMethod.Binary) Then
             Me.Cursor = Cursors.AppStarting
             lbl_status2.Visible = True
             lbl_status2.Text = "Renaming object..."
