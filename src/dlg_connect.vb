@@ -168,7 +168,7 @@ Public Class dlg_connect
 
             Select Case profLines(0)
                 Case "LEX v1.0 connect profile "
-                    profLines = New String() {profLines(0), profLines(2), profLines(3), "0", IIf(profLines(5) = "1", CStr(lexc.C_AuthTypeValue("Anonymous")), "9999"), profLines(4), "0", profLines(11), profLines(6), profLines(1), profLines(8), profLines(7), profLines(9), profLines(10), "", "", "0", IIf(linked_attribute_handling_default(CInt(profLines(10))), "1", "0")}
+                    profLines = New String() {profLines(0), profLines(2), profLines(3), "0", IIf(profLines(5) = "1", CStr(lexc.C_AuthTypeValue("Anonymous")), "9999"), profLines(4), "0", profLines(11), profLines(6), profLines(1), profLines(7), profLines(8), profLines(9), profLines(10), "", "", "0", IIf(linked_attribute_handling_default(CInt(profLines(10))), "1", "0")}
                 Case "LEX LDAP connection profile [v2]", "LEX LDAP connection profile [v3]"
                     ' v2 and v3 share lines 1 to 13 with v4, v3 also 14 to 16
                     oldLength = profLines.Length
