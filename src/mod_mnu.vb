@@ -330,6 +330,7 @@ Module mod_mnu
             Case 1
                 REGKEY = Registry.CurrentUser.CreateSubKey("SOFTWARE\CyviTor\LEX\Favorites\")
                 keyName = REGKEY.GetSubKeyNames()
+                REGKEY.Close()
                 ' The separator shows only when at least one favorite is stored; favorites are
                 ' appended after it.
                 If keyName.Length > 0 Then
@@ -342,6 +343,7 @@ Module mod_mnu
 
             Case 2
                 REGKEY = Registry.CurrentUser.CreateSubKey("SOFTWARE\CyviTor\LEX\Pipes\")
+                REGKEY.Close()
                 Call load_mnu_subkey(parentLex, parentLex.mnu_tools_pipefac, "Pipes\", mode, img)
 
         End Select
@@ -375,6 +377,7 @@ Module mod_mnu
 
         REGKEY = Registry.CurrentUser.CreateSubKey("SOFTWARE\CyviTor\LEX\" & keyName)
         ParentKeyName = REGKEY.GetSubKeyNames()
+        REGKEY.Close()
 
         Select Case mode
             Case 1
