@@ -37,6 +37,7 @@ Module mod_ssl
         End Try
 
         'Recreate SSL connection (needed for certificate fetching)
+        ldapCon.Dispose()
         ldapCon = New LdapConnection(ldapConID, ldapCreds, CType(parentLex.ldapConInfo.ldapAuthType, System.DirectoryServices.Protocols.AuthType))
         ldapCon.SessionOptions.ProtocolVersion = 3
         ldapCon.SessionOptions.SecureSocketLayer = True
@@ -49,6 +50,7 @@ Module mod_ssl
             request = New SearchRequest(parentLex.ldapConInfo.ldapBase, "(objectClass=*)", SearchScope.Base, New String() {"1.1"})
             response = CType(ldapCon.SendRequest(request), SearchResponse)
         Catch ex As Exception
+            ldapCon.Dispose()
             cert = Nothing
             Return False
         End Try
@@ -59,6 +61,7 @@ Module mod_ssl
         While x509Data Is Nothing AndAlso tsTimeout.TotalSeconds < 2
             tsTimeout = New TimeSpan(Now.Ticks - nowTicks)
         End While
+        ldapCon.Dispose()
 
         If x509Data Is Nothing Then
             cert = Nothing
