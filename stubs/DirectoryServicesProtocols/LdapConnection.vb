@@ -241,7 +241,7 @@ Namespace System.DirectoryServices.Protocols
         Private Sub close_novell()
             If novell Is Nothing Then Return
             Try
-                stop_tls_reader(novell)
+                stop_reader(novell)
                 novell.Disconnect()
             Catch
             End Try
@@ -264,7 +264,7 @@ Namespace System.DirectoryServices.Protocols
             SyncLock open
                 For Each con As N.LdapConnection In open
                     Try
-                        stop_tls_reader(con)
+                        stop_reader(con)
                         con.Disconnect()
                     Catch
                     End Try
@@ -272,16 +272,16 @@ Namespace System.DirectoryServices.Protocols
             End SyncLock
         End Sub
 
-        ' Novell's Disconnect closes a TLS stream while its reader thread still reads from it; Mono's
-        ' SslStream then throws an AggregateException, which the reader (it catches IOException and
-        ' ThreadAbortException) lets through, and that ends the process. So the reader is stopped first.
+        ' Novell's Disconnect closes the stream while its reader thread still reads from it; Mono's
+        ' SslStream then throws an AggregateException and its NetworkStream an ObjectDisposedException,
+        ' which the reader (it catches IOException and ThreadAbortException) lets through, and that ends
+        ' the process. So the reader is stopped first.
         ' Novell's internal Connection object behind an LdapConnection.
         Private Shared Function inner_connection(con As N.LdapConnection) As Object
             Return GetType(N.LdapConnection).GetField("conn", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(con)
         End Function
 
-        Private Shared Sub stop_tls_reader(con As N.LdapConnection)
-            If Not con.SecureSocketLayer Then Return
+        Private Shared Sub stop_reader(con As N.LdapConnection)
             Dim inner As Object = inner_connection(con)
             If inner Is Nothing Then Return
             Dim reader As Threading.Thread = TryCast(inner.GetType().GetField("reader", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(inner), Threading.Thread)
