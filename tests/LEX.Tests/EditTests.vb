@@ -411,6 +411,10 @@ Public Class EditTests
         Dim inner = Entry("ou=inner", top, "objectClass: organizationalUnit", "ou: inner")
         Entry("cn=leaf1", top, "objectClass: person", "cn: leaf1", "sn: leaf1")
         Entry("cn=leaf2", inner, "objectClass: person", "cn: leaf2", "sn: leaf2")
+        Dim keep1 = Entry("ou=v7-keep1", Groups, "objectClass: organizationalUnit", "ou: v7-keep1")
+        Entry("cn=leaf3", keep1, "objectClass: person", "cn: leaf3", "sn: leaf3")
+        Dim keep2 = Entry("ou=v7-keep2", Groups, "objectClass: organizationalUnit", "ou: v7-keep2")
+        Entry("cn=leaf4", keep2, "objectClass: person", "cn: leaf4", "sn: leaf4")
         OnUi(Sub()
                  Dim w = Open()
                  Try
@@ -420,6 +424,11 @@ Public Class EditTests
                      Assert.Contains("object with child objects", seen(0))
                      Assert.False(Exists(top))
                      WaitFor(Function() RowOf(w, top) < 0 AndAlso Not w.lbl_status2.Visible)
+
+                     ' Closing the warning for several objects without a button deletes none of them.
+                     SelectRows(w, keep1, keep2)
+                     WithDialogs(Sub() w.mnu_edit_delete.PerformClick(), Sub(f) If TypeOf f Is Global.LEX.dlg_msgbox_del Then f.Close() Else Yes(f))
+                     Assert.True(Exists(keep1) AndAlso Exists(keep2))
                  Finally
                      CloseAll()
                  End Try

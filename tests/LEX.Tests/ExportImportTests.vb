@@ -351,6 +351,27 @@ Public Class ExportImportTests
             "objectClass: inetOrgPerson",
             "cn: lex-bad-c",
             "sn: C",
+            "",
+            "dn: cn=lex-bad-a,ou=groups,dc=lex,dc=test",
+            "changetype: modify",
+            "frobnicate: A",
+            "",
+            "dn: cn=lex-bad-d,ou=groups,dc=lex,dc=test",
+            "changetype: add",
+            "objectClass: inetOrgPerson",
+            "cn: lex-bad-d",
+            "sn: D",
+            "",
+            "dn: cn=lex-bad-c,ou=groups,dc=lex,dc=test",
+            "changetype: moddn",
+            "newrdn: cn=lex-bad-e",
+            "deleteoldrdn: 2",
+            "",
+            "dn: cn=lex-bad-f,ou=groups,dc=lex,dc=test",
+            "changetype: add",
+            "objectClass: inetOrgPerson",
+            "cn: lex-bad-f",
+            "sn: F",
             ""}))
         Try
             OnUi(Sub()
@@ -361,10 +382,11 @@ Public Class ExportImportTests
                          Assert.Contains("---> Syntax Error in line 5" & vbLf & "     Valid attrval-spec expected, but no "":"" found" & vbLf & "     Invalid LDIF line: ""this line has no colon""", output.Replace(vbCrLf, vbLf))
                          Assert.Contains("---> Syntax Error in line 9" & vbLf & "     Unknown changetype ""frobnicate"" specifier found", output.Replace(vbCrLf, vbLf))
                          Assert.Contains("---> LDAP Error in DELETE operation in line 11", output)
-                         Assert.Contains("add:2; delete:0; modify:0; moddn:0", output)
-                         Assert.Contains("LDAP protocol errors:1; LDIF syntax errors:2", output)
-                         Assert.Equal(2, LdapSearch("ou=groups," & Base, "(cn=lex-bad-*)", "cn").Split({"dn: "}, StringSplitOptions.RemoveEmptyEntries).Length)
-                         LdapDelete("cn=lex-bad-a,ou=groups,dc=lex,dc=test", "cn=lex-bad-c,ou=groups,dc=lex,dc=test")
+                         ' A bad modify spec or deleteoldrdn value ends its own record, not the next one.
+                         Assert.Contains("add:4; delete:0; modify:0; moddn:0", output)
+                         Assert.Contains("LDAP protocol errors:1; LDIF syntax errors:3", output)
+                         Assert.Equal(4, LdapSearch("ou=groups," & Base, "(cn=lex-bad-*)", "cn").Split({"dn: "}, StringSplitOptions.RemoveEmptyEntries).Length)
+                         LdapDelete("cn=lex-bad-a,ou=groups,dc=lex,dc=test", "cn=lex-bad-c,ou=groups,dc=lex,dc=test", "cn=lex-bad-d,ou=groups,dc=lex,dc=test", "cn=lex-bad-f,ou=groups,dc=lex,dc=test")
 
                          ' Strict ("Stop import if errors occur"): the first bad line ends the import.
                          output = Import(w, Path.Combine(dir, "bad.ldif"), True)
@@ -377,7 +399,7 @@ Public Class ExportImportTests
                      End Try
                  End Sub)
         Finally
-            LdapDelete("cn=lex-bad-a,ou=groups,dc=lex,dc=test", "cn=lex-bad-c,ou=groups,dc=lex,dc=test")
+            LdapDelete("cn=lex-bad-a,ou=groups,dc=lex,dc=test", "cn=lex-bad-c,ou=groups,dc=lex,dc=test", "cn=lex-bad-d,ou=groups,dc=lex,dc=test", "cn=lex-bad-f,ou=groups,dc=lex,dc=test")
         End Try
     End Sub
 

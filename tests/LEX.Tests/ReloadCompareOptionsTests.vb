@@ -204,6 +204,7 @@ Public Class ReloadCompareOptionsTests
                      d.chk_pagedresults.Checked = True
                      d.txt_pagesize.Text = "7"
                      d.chk_readonlymode.Checked = Not oldReadOnly
+                     d.chk_converttime.Checked = False
                      ' What the colour button sets from the colour dialog.
                      d.lbl_color_diff.ForeColor = Color.Orange
                      d.btn_ok.PerformClick()
@@ -216,6 +217,7 @@ Public Class ReloadCompareOptionsTests
                      Global.LEX.mod_global_settings.save_settings(w)
                      lexv.G_readonlyLEX = oldReadOnly
                      lexv.G_CmpColorDiff = Color.Empty
+                     lexv.G_convertToLocalTime = True
                      NewProgramRun()
                      Using restarted As New lex(Nothing, False, False, Nothing, Nothing)
                          ' Never connected, so its read-only timer must not outlive it.
@@ -223,8 +225,10 @@ Public Class ReloadCompareOptionsTests
                      End Using
                      Assert.Equal(Not oldReadOnly, lexv.G_readonlyLEX)
                      Assert.Equal(Color.Orange.ToArgb(), lexv.G_CmpColorDiff.ToArgb())
+                     Assert.False(lexv.G_convertToLocalTime)
                  Finally
                      CloseAll()
+                     lexv.G_convertToLocalTime = True
                      ' The next tests start from the registry as it was.
                      lexv.G_autoLogonProfile = oldLogon(0)
                      lexv.G_autoLogonObj = oldLogon(1)
