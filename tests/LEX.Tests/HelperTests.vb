@@ -82,6 +82,14 @@ Public Class HelperTests
     End Sub
 
     <Fact>
+    Public Sub Dn_names_keep_escaped_plus_and_equals_signs_in_their_values()
+        Assert.Equal("a+b", Global.LEX.mod_ldap.get_rdn_pure("cn=a\+b,ou=x,dc=ex"))
+        Assert.Equal("a=b", Global.LEX.mod_ldap.get_rdn_pure("cn=a\=b,dc=ex"))
+        Assert.Equal("ex.com / x / a=b", Global.LEX.mod_ldap.get_reverse_dn("cn=a\=b,ou=x,dc=ex,dc=com"))
+        Assert.Equal("ex / x / a+b", Global.LEX.mod_ldap.get_reverse_dn("cn=a\+b,ou=x,dc=ex"))
+    End Sub
+
+    <Fact>
     Public Sub Unsalted_lm_and_nt_hashes_give_the_known_values()
         Assert.Equal("X03MO1qnZdYdgyfeuILPmQ==", Global.LEX.mod_hash.hash_md5("password"))
         Assert.Equal("W6ph5Mm5Pz8GgiULbPgzG37mj9g=", Global.LEX.mod_hash.hash_sha("password"))
