@@ -250,13 +250,14 @@ Namespace Excel
             End Set
         End Property
 
-        ' The text is kept as it is given (no formulas are worked out).
+        ' The text is kept as it is given (no formulas are worked out); a leading apostrophe, Excel's
+        ' mark for text, is not part of the value.
         Public Property FormulaR1C1 As Object
             Get
                 Return Value
             End Get
             Set(ByVal v As Object)
-                Value = v
+                Value = If(TypeOf v Is String AndAlso CStr(v).StartsWith("'"), CStr(v).Substring(1), v)
             End Set
         End Property
 
