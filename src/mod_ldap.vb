@@ -54,7 +54,7 @@ Partial Module mod_ldap
         ''check whether host/port is reachable without trying to do ldap bind
         ''if LDAP server is down, check takes 0s and we catch the issue here
         ''if LDAP server is up, the check times out after 5s
-        ''Issue 283: do not perform this check for UDP. There's no way to do a connection test for stateless UDP
+        ''Do not perform this check for UDP. There's no way to do a connection test for stateless UDP
         If Not parentLex.ldapConInfo.ldapUDP Then
             parentLex.Cursor = Cursors.WaitCursor
             parentLex.lbl_status1.Visible = True

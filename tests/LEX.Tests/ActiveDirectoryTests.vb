@@ -2,8 +2,7 @@ Imports System.Security.AccessControl
 Imports System.Security.Principal
 Imports System.Text
 
-' Issue 15: the Active Directory jobs (#107-#110, #98, #92, #66, #73) against the Samba AD test
-' server of tests/samba (started by .ci/run): ldap://127.0.0.1:389 and ldaps://127.0.0.1:636,
+' The Active Directory jobs against the Samba AD test server of tests/samba (started by .ci/run): ldap://127.0.0.1:389 and ldaps://127.0.0.1:636,
 ' domain DC=corp,DC=example with OU=LexTest (alice, bob, carol, LexGroup; dave deleted). Tests
 ' that write use users of their own, or put the entry back as it was.
 Public Class ActiveDirectoryTests
@@ -107,7 +106,7 @@ Public Class ActiveDirectoryTests
         If TypeOf f Is Global.LEX.dlg_msgbox Then CType(f, Global.LEX.dlg_msgbox).btn_right.PerformClick() Else f.Close()
     End Sub
 
-    ' --- #1 connect --------------------------------------------------------------------------
+    ' --- connect -----------------------------------------------------------------------------
 
     <Fact>
     Public Sub Connect_shows_the_domain_with_AD_icons_and_columns()
@@ -172,7 +171,7 @@ Public Class ActiveDirectoryTests
              End Sub)
     End Sub
 
-    ' --- #107 permissions --------------------------------------------------------------------
+    ' --- permissions -------------------------------------------------------------------------
 
     <Fact>
     Public Sub Permissions_list_every_ACE_and_an_added_one_is_on_the_server()
@@ -214,7 +213,7 @@ Public Class ActiveDirectoryTests
         End Try
     End Sub
 
-    ' --- #108 undelete -----------------------------------------------------------------------
+    ' --- undelete ----------------------------------------------------------------------------
 
     <Fact>
     Public Sub Undelete_brings_the_deleted_user_back_to_its_container()
@@ -243,7 +242,7 @@ Public Class ActiveDirectoryTests
         End Try
     End Sub
 
-    ' --- #109 set password -------------------------------------------------------------------
+    ' --- set password ------------------------------------------------------------------------
 
     <Fact>
     Public Sub Set_password_over_LDAPS_lets_the_user_bind_and_a_rejected_one_ends_in_the_write_error()
@@ -284,7 +283,7 @@ Public Class ActiveDirectoryTests
         End Try
     End Sub
 
-    ' --- #110 resolve SIDs -------------------------------------------------------------------
+    ' --- resolve SIDs ------------------------------------------------------------------------
 
     <Fact>
     Public Sub Resolve_SIDs_turns_the_SID_values_into_DNs()
@@ -310,7 +309,7 @@ Public Class ActiveDirectoryTests
              End Sub)
     End Sub
 
-    ' --- #98 linked attributes, #92 adjust page size ------------------------------------------
+    ' --- linked attributes, adjust page size ----------------------------------------------
 
     <Fact>
     Public Sub Linked_attribute_pairs_of_AD_come_from_the_schema()
@@ -362,7 +361,7 @@ Public Class ActiveDirectoryTests
              End Sub)
     End Sub
 
-    ' --- #66 Global Catalog search ------------------------------------------------------------
+    ' --- Global Catalog search ----------------------------------------------------------------
 
     <Fact>
     Public Sub GC_search_asks_the_global_catalog_with_the_empty_base()
@@ -387,7 +386,7 @@ Public Class ActiveDirectoryTests
              End Sub)
     End Sub
 
-    ' --- #73 the filter editor's SID editor ---------------------------------------------------
+    ' --- the filter editor's SID editor -------------------------------------------------------
 
     <Fact>
     Public Sub SID_editor_takes_the_objectSid_of_the_browsed_object()

@@ -1,6 +1,6 @@
 Imports System.Reflection
 
-' Issue 5: connect from the command line and browse the OpenLDAP test server.
+' Connect from the command line and browse the OpenLDAP test server.
 Public Class BrowseTests
 
     ''' <summary>

@@ -1,7 +1,7 @@
 Imports Microsoft.Win32
 Imports LEX
 
-' Issue 6: the connect dialog (dlg_connect), connection profiles and the start with a profile.
+' The connect dialog (dlg_connect), connection profiles and the start with a profile.
 Public Class ConnectTests
 
     Private Shared ReadOnly Host As String = LdapServer.Split(":"c)(0)
@@ -72,7 +72,7 @@ Public Class ConnectTests
                                   ProfilePath(name))
     End Sub
 
-    ' --- #1 connect -----------------------------------------------------------------------------
+    ' --- connect --------------------------------------------------------------------------------
 
     <Fact>
     Public Sub Connect_opens_the_dialog_and_the_typed_fields_connect_and_show_the_tree()
@@ -199,7 +199,7 @@ Public Class ConnectTests
              End Sub)
     End Sub
 
-    ' --- #10 auto-connect at start, a profile without a password ---------------------------------
+    ' --- auto-connect at start, a profile without a password -------------------------------------
 
     <Fact>
     Public Sub Start_connects_to_the_last_profile_and_asks_for_the_password_it_does_not_hold()
@@ -262,7 +262,7 @@ Public Class ConnectTests
              End Sub)
     End Sub
 
-    ' --- #2 new window, #3 save from the main window ----------------------------------------------
+    ' --- new window, save from the main window -------------------------------------------------
 
     <Fact>
     Public Sub New_LEX_opens_a_second_window_with_its_own_connect_dialog()

@@ -1,8 +1,7 @@
 Imports System.IO
 
-' Issue 7: editing attributes (#44-#49, #52, #60), creating, deleting, moving and renaming
-' objects (#62-#65) and the Tools converters (#100-#103), run through the main window's menus and
-' the dialogs they open, against the OpenLDAP test server. Each test works on entries of its own
+' Editing attributes, creating, deleting, moving and renaming objects and the Tools converters,
+' run through the main window's menus and the dialogs they open, against the OpenLDAP test server. Each test works on entries of its own
 ' below ou=groups, made before and removed after it.
 Public Class EditTests
     Implements IDisposable
@@ -138,7 +137,7 @@ Public Class EditTests
         If TypeOf f Is Global.LEX.dlg_msgbox Then CType(f, Global.LEX.dlg_msgbox).btn_right.PerformClick() Else f.Close()
     End Sub
 
-    ' --- #44 edit a value ----------------------------------------------------------------------
+    ' --- edit a value --------------------------------------------------------------------------
 
     <Fact>
     Public Sub Edited_mail_is_written_and_shown()
@@ -162,7 +161,7 @@ Public Class EditTests
              End Sub)
     End Sub
 
-    ' --- #45 quick edit ------------------------------------------------------------------------
+    ' --- quick edit ----------------------------------------------------------------------------
 
     <Fact>
     Public Sub Quick_edit_in_the_list_writes_the_typed_value()
@@ -185,7 +184,7 @@ Public Class EditTests
              End Sub)
     End Sub
 
-    ' --- #46 add an attribute -------------------------------------------------------------------
+    ' --- add an attribute -----------------------------------------------------------------------
 
     <Fact>
     Public Sub Added_attribute_gets_one_value_per_line()
@@ -209,7 +208,7 @@ Public Class EditTests
              End Sub)
     End Sub
 
-    ' --- #47 add a value; for objectClass an auxiliary class --------------------------------------
+    ' --- add a value; for objectClass an auxiliary class ------------------------------------------
 
     <Fact>
     Public Sub Added_value_joins_the_others_and_an_added_class_brings_its_must_attribute()
@@ -247,7 +246,7 @@ Public Class EditTests
              End Sub)
     End Sub
 
-    ' --- #48 remove attributes or values ----------------------------------------------------------
+    ' --- remove attributes or values --------------------------------------------------------------
 
     <Fact>
     Public Sub Removed_value_and_removed_attribute_are_gone_after_the_warning()
@@ -270,7 +269,7 @@ Public Class EditTests
              End Sub)
     End Sub
 
-    ' --- #49 set an empty value -------------------------------------------------------------------
+    ' --- set an empty value -----------------------------------------------------------------------
 
     <Fact>
     Public Sub Empty_value_is_written_where_the_syntax_allows_it_and_else_refused_and_shown_again()
@@ -298,7 +297,7 @@ Public Class EditTests
              End Sub)
     End Sub
 
-    ' --- #52 paste copied values -------------------------------------------------------------------
+    ' --- paste copied values -----------------------------------------------------------------------
 
     <Fact>
     Public Sub Copied_values_pasted_onto_another_object_are_written_there()
@@ -319,7 +318,7 @@ Public Class EditTests
              End Sub)
     End Sub
 
-    ' --- #60 edit several objects at once ---------------------------------------------------------
+    ' --- edit several objects at once -------------------------------------------------------------
 
     <Fact>
     Public Sub Value_set_in_the_multi_object_edit_is_written_to_every_selected_object()
@@ -358,7 +357,7 @@ Public Class EditTests
              End Sub)
     End Sub
 
-    ' --- #62 create an object ----------------------------------------------------------------------
+    ' --- create an object --------------------------------------------------------------------------
 
     ''' <summary>Sets the value of attribute row name in dlg_attributes through its value editor.</summary>
     Private Shared Sub SetInDialog(ByVal dlg As Global.LEX.dlg_attributes, ByVal name As String, ByVal value As String)
@@ -403,7 +402,7 @@ Public Class EditTests
              End Sub)
     End Sub
 
-    ' --- #63 delete with subtree -------------------------------------------------------------------
+    ' --- delete with subtree -----------------------------------------------------------------------
 
     <Fact>
     Public Sub Deleted_container_goes_with_its_whole_subtree()
@@ -435,7 +434,7 @@ Public Class EditTests
              End Sub)
     End Sub
 
-    ' --- #64 move ----------------------------------------------------------------------------------
+    ' --- move --------------------------------------------------------------------------------------
 
     <Fact>
     Public Sub Moved_object_lands_in_the_chosen_container()
@@ -488,7 +487,7 @@ Public Class EditTests
              End Sub)
     End Sub
 
-    ' --- #65 rename --------------------------------------------------------------------------------
+    ' --- rename ------------------------------------------------------------------------------------
 
     <Fact>
     Public Sub Renamed_object_has_the_new_name()
@@ -580,7 +579,7 @@ Public Class EditTests
              End Sub)
     End Sub
 
-    ' --- #100-#103 the converters ------------------------------------------------------------------
+    ' --- the converters ------------------------------------------------------------------
 
     Private Shared Function Converter(ByVal item As ToolStripMenuItem, ByVal title As String) As Global.LEX.dlg_editbox
         item.PerformClick()

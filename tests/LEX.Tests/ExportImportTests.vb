@@ -1,8 +1,7 @@
 Imports System.IO
 Imports System.Xml.Linq
 
-' Issue 12: export the object list (#81) and the attributes of an entry (#82), import an LDIF
-' file (#83), run through the main window's Tools menu and the dialogs it opens.
+' Export the object list and the attributes of an entry, import an LDIF file, run through the main window's Tools menu and the dialogs it opens.
 Public Class ExportImportTests
     Implements IDisposable
 
@@ -134,7 +133,7 @@ Public Class ExportImportTests
         Return output
     End Function
 
-    ' --- #81 export the object list ------------------------------------------------------------
+    ' --- export the object list ----------------------------------------------------------------
 
     <Fact>
     Public Sub Object_list_exports_as_csv_xml_ldif_and_xls_with_the_chosen_columns()
@@ -228,7 +227,7 @@ Public Class ExportImportTests
              End Sub)
     End Sub
 
-    ' --- #82 export attributes -----------------------------------------------------------------
+    ' --- export attributes ---------------------------------------------------------------------
 
     <Fact>
     Public Sub Attribute_export_writes_the_selected_entrys_values_binary_ones_as_hex()
@@ -268,7 +267,7 @@ Public Class ExportImportTests
              End Sub)
     End Sub
 
-    ' --- #83 import an LDIF file ---------------------------------------------------------------
+    ' --- import an LDIF file -------------------------------------------------------------------
 
     <Fact>
     Public Sub Ldif_import_adds_modifies_deletes_and_renames_entries()

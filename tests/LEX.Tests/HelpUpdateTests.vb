@@ -5,7 +5,7 @@ Imports System.Reflection
 Imports System.Threading
 Imports Microsoft.Win32
 
-' Issue 14: Help > About, Online Support, Check for Updates (menu and at start) and licence activation.
+' Help > About, Online Support, Check for Updates (menu and at start) and licence activation.
 ' The update check downloads its fixed URL through the proxy that http_proxy names (Mono reads it
 ' into WebRequest.DefaultWebProxy); here that proxy is a loopback server answering every GET with
 ' the checkupdate.txt it is given. Web links end in stubs/browser/xdg-open, first on PATH.

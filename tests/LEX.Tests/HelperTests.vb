@@ -2,7 +2,7 @@ Imports System.Runtime.InteropServices
 Imports System.Security.Cryptography
 Imports System.Text
 
-' Issue 3: the rules the helper functions carry - time conversions both ways, the password hashes,
+' The rules the helper functions carry - time conversions both ways, the password hashes,
 ' the licence refusal. (The profile round trip with a password is in ConnectTests.)
 Public Class HelperTests
     Implements IDisposable

@@ -3,9 +3,8 @@ Imports System.Reflection
 Imports Microsoft.Win32
 Imports System.Drawing
 
-' Issue 10: pipes (#84 run a program on the selected DNs, #85 the Pipe Factory) and issue 11:
-' favourites (#86 add, #87 open, #88 organise, #89 sort), run through the main window's menus and
-' the dialogs they open. Pipes and favourites live in the (Mono) registry of the test HOME; each
+' Pipes (run a program on the selected DNs, the Pipe Factory) and favourites (add, open,
+' organise, sort), run through the main window's menus and the dialogs they open. Pipes and favourites live in the (Mono) registry of the test HOME; each
 ' test starts with none, as a new user does, and leaves none.
 Public Class PipeFavTests
     Implements IDisposable
@@ -174,7 +173,7 @@ Public Class PipeFavTests
                     End Sub)
     End Sub
 
-    ' --- issue 10: pipes -------------------------------------------------------------------
+    ' --- pipes ----------------------------------------------------------------------------
 
     <Fact>
     Public Sub Pipe_made_in_the_factory_is_in_three_menus_runs_once_per_DN_and_leaves_them_when_deleted()
@@ -244,7 +243,7 @@ Public Class PipeFavTests
              End Sub)
     End Sub
 
-    ' --- issue 11: favourites --------------------------------------------------------------
+    ' --- favourites -----------------------------------------------------------------------
 
     <Fact>
     Public Sub Favourites_added_from_tree_list_and_menu_are_in_the_menu_and_choosing_one_shows_it()

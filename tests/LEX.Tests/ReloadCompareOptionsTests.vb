@@ -2,7 +2,7 @@ Imports System.Drawing
 Imports System.IO
 Imports Microsoft.Win32
 
-' Issue 13: Refresh and Reload Entire Tree, compare (also across windows and from the attribute
+' Refresh and Reload Entire Tree, compare (also across windows and from the attribute
 ' window), and Options kept in the registry.
 Public Class ReloadCompareOptionsTests
 

@@ -1,8 +1,8 @@
 Imports System.IO
 Imports System.Reflection
 
-' Issue 8: the search dialog and the search result window (#66, #36-#39); issue 9: the Filter
-' Factory, the filter editor's flag editors and the saved filters (#28, #69-#76), run against the
+' The search dialog and the search result window; the Filter Factory, the filter editor's flag
+' editors and the saved filters, run against the
 ' OpenLDAP test server through the main window's menus and the dialogs they open.
 Public Class SearchFilterTests
 
