@@ -137,7 +137,7 @@ Public NotInheritable Class RDSE
 End Class
 
 ' --------------------------------------------------------------------------
-' --- Slots of a G_schema record (built in search_schema_array, mod_ldap.2.vb)
+' --- Slots of a G_schema record (built in search_schema_array, mod_ldap.ConnectionAndFilters.vb)
 ' --------------------------------------------------------------------------
 Public Enum generic
     dirVersion = 1                  '{dirType, dirVersion}
