@@ -699,7 +699,7 @@ Public Class dlg_editbox_ace
         '   Returns: none
 
         If othersAreChanging Then Exit Sub
-        Dim da_me_ja_nein = othersAreChanging
+        Dim wasChanging = othersAreChanging
 
         Dim mask As Long = txt_mask.Text
         Dim key As String = ""
@@ -870,7 +870,7 @@ Public Class dlg_editbox_ace
                 cmb_validated.Enabled = False
             End If
         End If
-        othersAreChanging = da_me_ja_nein
+        othersAreChanging = wasChanging
         scopeGUIDString = ""
 
     End Sub

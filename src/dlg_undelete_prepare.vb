@@ -119,8 +119,8 @@ Public Class dlg_undelete_prepare
         Dim tn_parentNode As TreeNode = Nothing
         Dim distinguishedNameKeep As New Hashtable
         Dim distinguishedName_success As Hashtable
-        Dim dummy1 As String()
-        Dim dummy2 As String()
+        Dim objDNs As String()
+        Dim newRdns As String()
 
         Dim res_msg As New mod_undelete_result(Me)
         Dim k1 As Integer = 0
@@ -147,46 +147,46 @@ Public Class dlg_undelete_prepare
                 k1 = 0
 
                 'Recover the object
-                dummy1 = {distinguishedName}
-                dummy2 = {""}
+                objDNs = {distinguishedName}
+                newRdns = {""}
                 ' An empty container asks for the original location.
                 container = {CStr(IIf(Me.rdb_dedicated_ou.Checked = True, Me.txt_container.Text, ""))}
 
                 objectClass = {""}
                 errMsg = {""}
-                undelete_ad_obj(Me.parentLex.ldapCon, Me.parentLex.ldapConInfo.ldapControls, dummy1, dummy2, container, objectClass, errMsg)
+                undelete_ad_obj(Me.parentLex.ldapCon, Me.parentLex.ldapConInfo.ldapControls, objDNs, newRdns, container, objectClass, errMsg)
 
                 'Show result
-                For k = dummy1.Length - 1 To 0 Step -1
+                For k = objDNs.Length - 1 To 0 Step -1
                     If errMsg(k).Length = 0 Then
                         If get_node(container(k), Me.parentLex.ouTree, tn_parentNode) Then
                             Call reload_node(Me.parentLex, tn_parentNode, False, False, False)
                         End If
 
-                        lvit = New ListViewItem(get_rdn_pure(dummy2(k)), classIcon(objectClass(k), Me.parentLex))
+                        lvit = New ListViewItem(get_rdn_pure(newRdns(k)), classIcon(objectClass(k), Me.parentLex))
                         lvit.IndentCount = k1
                         ' On success the Tag is the new name, built from the returned RDN and the
                         ' target container.
-                        lvit.Tag = (dummy2(k)) & "," & (container(k))
+                        lvit.Tag = (newRdns(k)) & "," & (container(k))
                         lvit.SubItems.Add("x")
                         lvit_errCode = IIf(Me.adRecycleBin, "Restored ", "Reanimated ") & "here: " & container(k)
                         lvit.SubItems.Add(lvit_errCode)
                         res_msg.lst.Items.Add(lvit)
-                        res_msg.clipText &= "Success;" & dummy2(k) & "," & container(k) & vbNewLine
+                        res_msg.clipText &= "Success;" & newRdns(k) & "," & container(k) & vbNewLine
 
-                        If distinguishedNameKeep.ContainsKey(dummy1(k)) Then distinguishedNameKeep(dummy1(k)) = False
+                        If distinguishedNameKeep.ContainsKey(objDNs(k)) Then distinguishedNameKeep(objDNs(k)) = False
                     Else
-                        lvit = New ListViewItem(get_rdn_pure(dummy2(k)), classIcon(objectClass(k), Me.parentLex))
+                        lvit = New ListViewItem(get_rdn_pure(newRdns(k)), classIcon(objectClass(k), Me.parentLex))
                         lvit.ForeColor = lexv.C_defaultChangedColor
                         ' On failure the Tag keeps the deleted object's name, so it can be found
                         ' again.
-                        lvit.Tag = (dummy1(k))
+                        lvit.Tag = (objDNs(k))
                         lvit.IndentCount = k1
                         lvit.SubItems.Add("")
                         lvit_errCode = errMsg(k)
                         lvit.SubItems.Add(lvit_errCode)
                         res_msg.lst.Items.Add(lvit)
-                        res_msg.clipText &= "Error;" & dummy2(k) & "," & container(k) & ";" & errMsg(k) & vbNewLine
+                        res_msg.clipText &= "Error;" & newRdns(k) & "," & container(k) & ";" & errMsg(k) & vbNewLine
                     End If
 
                     'Increment TreeLevel for next entries
@@ -194,7 +194,7 @@ Public Class dlg_undelete_prepare
 
                     'Calculate width for column 0
                     With res_msg
-                        .lbl_dummy.Text = get_rdn_pure(dummy2(k))
+                        .lbl_dummy.Text = get_rdn_pure(newRdns(k))
                         ' k1 is already incremented here, so even the first row counts one 20 px
                         ' step. For example, a 100 px name on the second row gives 100 + 2 * 20 =
                         ' 140.

@@ -1227,26 +1227,26 @@ Public Class get_att_worker
                                    ByRef value As Object(), _
                                    ByVal hexValue As Boolean) As Boolean
 
-        Dim uboy() As Object
+        Dim storedValues() As Object
         Dim cc As Integer
 
         If Not parentList.Tag.ContainsKey(attrName) Then Return True
 
-        uboy = CType(parentList.Tag(attrName), Object())
+        storedValues = CType(parentList.Tag(attrName), Object())
 
-        If UBound(uboy) <> UBound(value) Then Return True
+        If UBound(storedValues) <> UBound(value) Then Return True
 
-        For cc = 0 To UBound(uboy)
-            If TypeOf uboy(cc) Is String AndAlso TypeOf value(cc) Is Byte() Then Return True
-            If TypeOf uboy(cc) Is Byte() AndAlso TypeOf value(cc) Is String Then Return True
-            If TypeOf uboy(cc) Is Byte() Then
-                If Not hexray_is_equal(CType(uboy(cc), Byte()), CType(value(cc), Byte())) Then
+        For cc = 0 To UBound(storedValues)
+            If TypeOf storedValues(cc) Is String AndAlso TypeOf value(cc) Is Byte() Then Return True
+            If TypeOf storedValues(cc) Is Byte() AndAlso TypeOf value(cc) Is String Then Return True
+            If TypeOf storedValues(cc) Is Byte() Then
+                If Not hexray_is_equal(CType(storedValues(cc), Byte()), CType(value(cc), Byte())) Then
                     Return True
                 End If
             Else
                 ' Under Option Compare Text this late-bound comparison ignores case, so a value
                 ' that changed only in letter case is not reported as changed.
-                If uboy(cc) <> value(cc) Then Return True
+                If storedValues(cc) <> value(cc) Then Return True
             End If
         Next
 

@@ -466,17 +466,17 @@ Partial Public Class lex
         ' The search state is recorded first. Sizes computed from a minimized window are not
         ' applied.
         If Me.WindowState = FormWindowState.Minimized Then Exit Sub
-        Dim ygo As Integer = IIf(toolBar = True, 25, 0) + IIf(adressBar = True, 25, 0)
-        ' Example: height 700 with toolbar and address bar (ygo 50) and status bar gives (700 - 50
+        Dim barsHeight As Integer = IIf(toolBar = True, 25, 0) + IIf(adressBar = True, 25, 0)
+        ' Example: height 700 with toolbar and address bar (barsHeight 50) and status bar gives (700 - 50
         ' - 24) / 5 = 125.2, stored as 125.
-        Dim zgo As Integer = (Me.Height - ygo - IIf(statusBar, 24, 0)) / 5
+        Dim sideButtonHeight As Integer = (Me.Height - barsHeight - IIf(statusBar, 24, 0)) / 5
         ' Example: width 900 gives a bottom button 100 px wide.
         Dim width As Integer = CInt(Me.Width / 9)
         ' Example: 50 + (700 - 125) / 2 = 337.5, which CInt rounds to even, giving 338.
-        Dim top As Integer = CInt(ygo + (Me.Height - zgo) / 2)
+        Dim top As Integer = CInt(barsHeight + (Me.Height - sideButtonHeight) / 2)
         Dim left As Integer = CInt((Me.Width - width) / 2)
-        btn_left.Height = zgo
-        btn_right.Height = zgo
+        btn_left.Height = sideButtonHeight
+        btn_right.Height = sideButtonHeight
         btn_down.Width = width
         btn_left.Location = New Point(-2, top)
         ' Keeps the right button 22 px plus the sizing border inside the right edge.

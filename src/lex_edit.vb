@@ -365,11 +365,11 @@ Partial Public Class lex
         Dim e_creatorsname As Boolean = False
         Dim e_modifiersname As Boolean = False
         Dim e_more As Boolean = False
-        Dim tanum As String
+        Dim columnName As String
 
         ' Option Compare Text makes these Case labels case-insensitive.
-        For Each tanum In lstAttrColumns.Values
-            Select Case tanum
+        For Each columnName In lstAttrColumns.Values
+            Select Case columnName
                 Case "~~objectType~~"
                     e_objecttype = True
                 Case "modifyTimestamp"

@@ -194,25 +194,25 @@ Partial Module mod_ad
 
         Dim mask As Object()
         Dim inheritance_str As String
-        Dim xObject_ho As ObjectAce
+        Dim objAce As ObjectAce
         Dim xObject As CommonAce
-        Dim xcplex As Boolean
+        Dim useRawScope As Boolean
 
         Try
-            xObject_ho = Nothing
+            objAce = Nothing
             xObject = Nothing
 
             If TypeOf (ace) Is System.Security.AccessControl.ObjectAce Then
-                xObject_ho = ace
-                inherited = xObject_ho.IsInherited
-                aceType = xObject_ho.AceType
-                SecurityIdentifier = xObject_ho.SecurityIdentifier
-                aceMask = xObject_ho.AccessMask
+                objAce = ace
+                inherited = objAce.IsInherited
+                aceType = objAce.AceType
+                SecurityIdentifier = objAce.SecurityIdentifier
+                aceMask = objAce.AccessMask
 
-                If xObject_ho.ObjectAceFlags And System.Security.AccessControl.ObjectAceFlags.ObjectAceTypePresent Then
-                    objectTypeG = xObject_ho.ObjectAceType
+                If objAce.ObjectAceFlags And System.Security.AccessControl.ObjectAceFlags.ObjectAceTypePresent Then
+                    objectTypeG = objAce.ObjectAceType
                     objectType = objectTypeG.ToString
-                    hasObjectType = xObject_ho.ObjectAceType
+                    hasObjectType = objAce.ObjectAceType
                     ' An all-zero GUID counts as no object type for the text and the name lookups.
                     ' hasObjectType still keeps the GUID.
                     If objectType = "00000000-0000-0000-0000-000000000000" Then
@@ -224,12 +224,12 @@ Partial Module mod_ad
                     ' Nothing on success.
                     hasObjectType = Nothing
                 End If
-                inheritance = xObject_ho.InheritanceFlags
-                propagation = xObject_ho.PropagationFlags
-                If xObject_ho.ObjectAceFlags And System.Security.AccessControl.ObjectAceFlags.InheritedObjectAceTypePresent Then
-                    inheritedObjectTypeG = xObject_ho.InheritedObjectAceType
+                inheritance = objAce.InheritanceFlags
+                propagation = objAce.PropagationFlags
+                If objAce.ObjectAceFlags And System.Security.AccessControl.ObjectAceFlags.InheritedObjectAceTypePresent Then
+                    inheritedObjectTypeG = objAce.InheritedObjectAceType
                     inheritedObjectType = inheritedObjectTypeG.ToString
-                    hasinheritedObjectType = xObject_ho.InheritedObjectAceType
+                    hasinheritedObjectType = objAce.InheritedObjectAceType
                     If inheritedObjectType = "00000000-0000-0000-0000-000000000000" Then
                         inheritedObjectType = ""
                     End If
@@ -237,7 +237,7 @@ Partial Module mod_ad
                     inheritedObjectType = ""
                     hasinheritedObjectType = Nothing
                 End If
-                audit_flag = xObject_ho.AuditFlags
+                audit_flag = objAce.AuditFlags
 
             ElseIf TypeOf (ace) Is System.Security.AccessControl.CommonAce Then
                 xObject = ace
@@ -284,13 +284,13 @@ Partial Module mod_ad
             mask = aceMask_to_boolarray(parentLex, aceMask, objectType)
 
             inheritance_str = ""
-            xcplex = False
+            useRawScope = False
             If inheritedObjectType <> "" Then
                 ' inheritance holds the raw InheritanceFlags value and is compared with
                 ' ActiveDirectorySecurityInheritance constants only by number, e.g.
                 ' ContainerInherit (1) matches All (1).
                 If inheritance = System.DirectoryServices.ActiveDirectorySecurityInheritance.None Then
-                    xcplex = True
+                    useRawScope = True
                 ElseIf propagation And System.Security.AccessControl.PropagationFlags.NoPropagateInherit Then
                     ' With an inherited object type, only NoPropagateInherit changes the text.
                     ' InheritOnly is not reflected.
@@ -307,44 +307,44 @@ Partial Module mod_ad
                             Case System.DirectoryServices.ActiveDirectorySecurityInheritance.All
                                 inheritance_str = "This object and all child objects"
                             Case Else
-                                xcplex = True
+                                useRawScope = True
                         End Select
 
                     Case System.Security.AccessControl.PropagationFlags.NoPropagateInherit
                         Select Case inheritance
                             Case System.DirectoryServices.ActiveDirectorySecurityInheritance.None
-                                xcplex = True
+                                useRawScope = True
                             Case System.DirectoryServices.ActiveDirectorySecurityInheritance.All, System.DirectoryServices.ActiveDirectorySecurityInheritance.Descendents
                                 inheritance_str = "This object and all direct child objects"
                             Case Else
-                                xcplex = True
+                                useRawScope = True
                         End Select
 
                     Case System.Security.AccessControl.PropagationFlags.InheritOnly
                         Select Case inheritance
                             Case System.DirectoryServices.ActiveDirectorySecurityInheritance.None
-                                xcplex = True
+                                useRawScope = True
                             Case System.DirectoryServices.ActiveDirectorySecurityInheritance.All
                                 inheritance_str = "Child objects only"
                             Case Else
-                                xcplex = True
+                                useRawScope = True
                         End Select
                     Case System.Security.AccessControl.PropagationFlags.NoPropagateInherit Or System.Security.AccessControl.PropagationFlags.InheritOnly
                         Select Case inheritance
                             Case System.DirectoryServices.ActiveDirectorySecurityInheritance.None
-                                xcplex = True
+                                useRawScope = True
                             Case System.DirectoryServices.ActiveDirectorySecurityInheritance.All
                                 inheritance_str = "Direct child objects only"
                             Case Else
-                                xcplex = True
+                                useRawScope = True
                         End Select
                     Case Else
-                        xcplex = True
+                        useRawScope = True
                 End Select
             End If
             ' Combinations without a plain-text scope show raw numbers, e.g. "[RAW] Propagation:
             ' 2, Inheritance: 0".
-            If xcplex Then
+            If useRawScope Then
 
                 If inheritedObjectType <> "" Then
                     inheritance_str = "[RAW] Propagation: " & propagation & ", " & "Inheritance: " & inheritance & ",""" & get_ad_class_attr_by_guid(parentLex, inheritedObjectType, True) & """ Objects"

@@ -61,17 +61,17 @@ Partial Module mod_ad
         Else
             ' Counts how many distinct right groups are present. Pairs such as 1/2 and 16/32 count
             ' as one group, so 3 gives 1 but 17 gives 2.
-            Dim lccz As Integer = 0
-            If (aceRights And 1) <> 0 OrElse (aceRights And 2) <> 0 Then lccz += 1
-            If (aceRights And 16) <> 0 OrElse (aceRights And 32) <> 0 Then lccz += 1
-            If (aceRights And 256) <> 0 Then lccz += 1
-            If (aceRights And 8) <> 0 Then lccz += 1
-            If (aceRights And 65536) <> 0 Then lccz += 1
-            If (aceRights And 64) <> 0 Then lccz += 1
+            Dim rightGroupCount As Integer = 0
+            If (aceRights And 1) <> 0 OrElse (aceRights And 2) <> 0 Then rightGroupCount += 1
+            If (aceRights And 16) <> 0 OrElse (aceRights And 32) <> 0 Then rightGroupCount += 1
+            If (aceRights And 256) <> 0 Then rightGroupCount += 1
+            If (aceRights And 8) <> 0 Then rightGroupCount += 1
+            If (aceRights And 65536) <> 0 Then rightGroupCount += 1
+            If (aceRights And 64) <> 0 Then rightGroupCount += 1
 
             ' With more than one group the entry cannot be shown as single checkboxes. Only slot 6
             ' is flagged, and the final block clears the rest.
-            If lccz > 1 Then
+            If rightGroupCount > 1 Then
                 result(6) = True
                 result(7) = ""
             Else

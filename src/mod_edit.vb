@@ -1219,7 +1219,7 @@ Module mod_edit
         Dim dlgMsg As dlg_msgbox
         Dim resultSID As String
         Dim curSID As Security.Principal.SecurityIdentifier
-        Dim homSID As Security.Principal.SecurityIdentifier
+        Dim primaryGroupSid As Security.Principal.SecurityIdentifier
         Dim dlgMsg1 As dlg_msgbox
 
 		ReDim myVals(-1)
@@ -1273,9 +1273,9 @@ Module mod_edit
                         ' the DACL read is tried once more.
                         If dlgMsg.ShowDialog() = DialogResult.Yes Then
                             'try to set owner to current user
-                            curSID = Nothing : homSID = Nothing : resultSID = ""
-                            If get_my_sid(parentLex, curSID, homSID, resultSID) AndAlso _
-                                set_ad_owner(parentLex, objDN, curSID, homSID, resultSID) Then
+                            curSID = Nothing : primaryGroupSid = Nothing : resultSID = ""
+                            If get_my_sid(parentLex, curSID, primaryGroupSid, resultSID) AndAlso _
+                                set_ad_owner(parentLex, objDN, curSID, primaryGroupSid, resultSID) Then
                                 'if success, retry to read the dacl, else leave as is with no access
                                 srequest = New SearchRequest(objDN, _
                                     "(objectClass=*)", _

@@ -49,7 +49,7 @@ Partial Friend Module mod_ldap
         Dim CtrlRef As Integer
         Dim msgTitle As String
         Dim searchRequest As SearchRequest
-        Dim polictAUXclass As Object()
+        Dim auxClasses As Object()
         Dim attributeValue As String
         Dim schemaErrorMessage As dlg_msgbox
         Dim safe_integer As Integer
@@ -269,7 +269,7 @@ Partial Friend Module mod_ldap
 
                     ' Each class starts with an empty list, so a class without auxiliary values
                     ' gets an empty array rather than the previous class's list.
-                    polictAUXclass = New String() {}
+                    auxClasses = New String() {}
 
                     ' Classes found in the schema NC but absent from the structure built from the
                     ' subschema entry are skipped.
@@ -277,20 +277,20 @@ Partial Friend Module mod_ldap
 
                         If htObjectClassInfo.ContainsKey("auxiliaryClass") Then
                             For cnt = 0 To UBound(htObjectClassInfo("auxiliaryClass"))
-                                ReDim Preserve polictAUXclass(UBound(polictAUXclass) + 1)
-                                polictAUXclass(UBound(polictAUXclass)) = htObjectClassInfo("auxiliaryClass")(cnt)
+                                ReDim Preserve auxClasses(UBound(auxClasses) + 1)
+                                auxClasses(UBound(auxClasses)) = htObjectClassInfo("auxiliaryClass")(cnt)
                             Next
                         End If
 
                         If htObjectClassInfo.ContainsKey("systemAuxiliaryClass") Then
                             For cnt = 0 To UBound(htObjectClassInfo("systemAuxiliaryClass"))
-                                ReDim Preserve polictAUXclass(UBound(polictAUXclass) + 1)
-                                polictAUXclass(UBound(polictAUXclass)) = htObjectClassInfo("systemAuxiliaryClass")(cnt)
+                                ReDim Preserve auxClasses(UBound(auxClasses) + 1)
+                                auxClasses(UBound(auxClasses)) = htObjectClassInfo("systemAuxiliaryClass")(cnt)
                             Next
                         End If
 
                         '///////////////////////// put auxiliary objectclasses to array
-                        lexv.G_schema(schIdx)(5)(attributeValue)(5) = polictAUXclass
+                        lexv.G_schema(schIdx)(5)(attributeValue)(5) = auxClasses
 
                     End If
 
@@ -343,13 +343,13 @@ Partial Friend Module mod_ldap
 
             For cnt = 0 To UBound(arr_cls_auxs)
                 If lexv.G_schema(schIdx)(5).ContainsKey(arr_cls_auxs(cnt)) Then
-                    polictAUXclass = lexv.G_schema(schIdx)(5)(arr_cls_auxs(cnt))(5)
-                    For safe_integer = 0 To UBound(polictAUXclass)
-                        If Array.IndexOf(lexv.G_schema(schIdx)(5)(attributeValue)(5), polictAUXclass(safe_integer)) < 0 Then
+                    auxClasses = lexv.G_schema(schIdx)(5)(arr_cls_auxs(cnt))(5)
+                    For safe_integer = 0 To UBound(auxClasses)
+                        If Array.IndexOf(lexv.G_schema(schIdx)(5)(attributeValue)(5), auxClasses(safe_integer)) < 0 Then
 
                             ReDim Preserve lexv.G_schema(schIdx)(5)(attributeValue)(5)(UBound(lexv.G_schema(schIdx)(5)(attributeValue)(5)) + 1)
 
-                            lexv.G_schema(schIdx)(5)(attributeValue)(5)(UBound(lexv.G_schema(schIdx)(5)(attributeValue)(5))) = polictAUXclass(safe_integer)
+                            lexv.G_schema(schIdx)(5)(attributeValue)(5)(UBound(lexv.G_schema(schIdx)(5)(attributeValue)(5))) = auxClasses(safe_integer)
 
                         End If
                     Next

@@ -17,7 +17,7 @@ Partial Module mod_ldap
         Dim idx As Integer
         Dim response As String
         Dim baseObjectClasses As Hashtable = New Hashtable(ciComparer)
-        Dim junk As String
+        Dim nameList As String
         Dim message,detail As String
         Dim baseFound As Boolean
         Dim validBases() As Object
@@ -148,8 +148,8 @@ Partial Module mod_ldap
                         ' For "NAME ( 'cn' 'commonName' )" the ")" is 21 characters into the tail,
                         ' so 17 characters are taken from posn+2, giving "'cn' 'commonName'"; the
                         ' quotes are then removed and the rest is split on spaces.
-                        junk=Mid(response,posn+2,InStr(Mid(response,posn),")",CompareMethod.Text)-4)
-                        attrList=Split(Replace(junk,"'","")," ")
+                        nameList=Mid(response,posn+2,InStr(Mid(response,posn),")",CompareMethod.Text)-4)
+                        attrList=Split(Replace(nameList,"'","")," ")
                     Else
                         ' For "NAME 'cn' DESC" the next space is at offset 5, so 2 characters from
                         ' posn+1 give "cn".

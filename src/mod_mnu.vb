@@ -369,7 +369,7 @@ Module mod_mnu
         Dim namespc As String = ""
         Dim CmdDis As String = ""
         Dim vPath As String = ""
-        Dim prgpth As String = ""
+        Dim execParams As String = ""
         Dim wrkingdir As String = ""
         Dim imgidx As Integer
         Dim itmidx As Integer
@@ -413,7 +413,7 @@ Module mod_mnu
                     hasValue = True
                     hasValue = hasValue And get_reg_str("HKEY_CURRENT_USER\SOFTWARE\CyviTor\LEX\" & keyName & parentKey, "CommandDisplay", CmdDis)
                     hasValue = hasValue And get_reg_str("HKEY_CURRENT_USER\SOFTWARE\CyviTor\LEX\" & keyName & parentKey, "ExexPath", vPath)
-                    hasValue = hasValue And get_reg_str("HKEY_CURRENT_USER\SOFTWARE\CyviTor\LEX\" & keyName & parentKey, "ExexParams", prgpth)
+                    hasValue = hasValue And get_reg_str("HKEY_CURRENT_USER\SOFTWARE\CyviTor\LEX\" & keyName & parentKey, "ExexParams", execParams)
                     hasValue = hasValue And get_reg_str("HKEY_CURRENT_USER\SOFTWARE\CyviTor\LEX\" & keyName & parentKey, "WorkingDir", wrkingdir)
                     hasValue = hasValue And get_reg_int("HKEY_CURRENT_USER\SOFTWARE\CyviTor\LEX\" & keyName & parentKey, "ImageIdx", imgidx)
                     hasValue = hasValue And get_reg_int("HKEY_CURRENT_USER\SOFTWARE\CyviTor\LEX\" & keyName & parentKey, "ItemIdx", itmidx)
@@ -426,7 +426,7 @@ Module mod_mnu
                             objEnvEn.Tag = New Object() {"MNU", "", "", 0, ""}
                             objEnvEn.Image = img.Images.Item(0)
                         Else
-                            objEnvEn.Tag = New Object() {CmdDis, vPath, prgpth, imgidx, wrkingdir}
+                            objEnvEn.Tag = New Object() {CmdDis, vPath, execParams, imgidx, wrkingdir}
                             ' An image index beyond the list falls back to image 1, and Tag(3) is
                             ' set to 1 so the next save stores that value.
                             If imgidx < img.Images.Count Then
