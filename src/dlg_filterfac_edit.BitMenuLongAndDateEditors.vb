@@ -55,7 +55,7 @@ Partial Public Class dlg_filterfac_edit
         ' FFFFFFFF gives -1.
         If tmpLong > 2147483647 Then
             tmpLong = (UInteger.MaxValue - tmpLong) + 1
-            varY = CInt(-CLng(tmpLong))
+            varY = CInt(-tmpLong)
         Else
             varY = tmpLong
         End If
