@@ -175,7 +175,7 @@ Public Class ActiveDirectoryTests
 
     <Fact>
     Public Sub Permissions_list_every_ACE_and_an_added_one_is_on_the_server()
-        Dim dn = NewUser("v15acl", "Passw0rd!User")
+        Dim dn = NewUser("adacl", "Passw0rd!User")
         Dim groupSid = Sid(GroupDn)
         Dim before = Descriptor(dn).DiscretionaryAcl
         OnUi(Sub()
@@ -246,7 +246,7 @@ Public Class ActiveDirectoryTests
 
     <Fact>
     Public Sub Set_password_over_LDAPS_lets_the_user_bind_and_a_rejected_one_ends_in_the_write_error()
-        Dim dn = NewUser("v15pass", "Passw0rd!User")
+        Dim dn = NewUser("adpass", "Passw0rd!User")
         Try
             OnUi(Sub()
                      Dim w As Global.LEX.lex = Nothing
@@ -277,7 +277,7 @@ Public Class ActiveDirectoryTests
                          CloseAll()
                      End Try
                  End Sub)
-            Assert.Equal(0, Ad("ldapsearch", "-LLL -s base -b """" dnsHostName", "", "v15pass@corp.example", "N3w-Pass.word").Item1)
+            Assert.Equal(0, Ad("ldapsearch", "-LLL -s base -b """" dnsHostName", "", "adpass@corp.example", "N3w-Pass.word").Item1)
         Finally
             Ad("ldapdelete", """" & dn & """")
         End Try

@@ -217,16 +217,16 @@ Public Class BrowseTests
                  Dim w = OpenAdmin()
                  Try
                      Assert.True(w.isFullyCached)
-                     LdapModify("dn: ou=v5tree,dc=lex,dc=test" & vbLf & "changetype: add" & vbLf & "objectClass: organizationalUnit" & vbLf & "ou: v5tree" & vbLf)
+                     LdapModify("dn: ou=browsetree,dc=lex,dc=test" & vbLf & "changetype: add" & vbLf & "objectClass: organizationalUnit" & vbLf & "ou: browsetree" & vbLf)
                      w.trv.SelectedNode = w.trv.Nodes(0)
                      w.btn_trv_reload.PerformClick()
-                     Assert.Contains("v5tree", ChildTexts(w.trv.Nodes(0)))
-                     LdapModify("dn: ou=v5tree,dc=lex,dc=test" & vbLf & "changetype: delete" & vbLf)
+                     Assert.Contains("browsetree", ChildTexts(w.trv.Nodes(0)))
+                     LdapModify("dn: ou=browsetree,dc=lex,dc=test" & vbLf & "changetype: delete" & vbLf)
                      w.btn_trv_recache.PerformClick()
                      WaitFor(Function() Not w.isOnCache)
-                     Assert.DoesNotContain("v5tree", ChildTexts(w.trv.Nodes(0)))
+                     Assert.DoesNotContain("browsetree", ChildTexts(w.trv.Nodes(0)))
                  Finally
-                     LdapModify("dn: ou=v5tree,dc=lex,dc=test" & vbLf & "changetype: delete" & vbLf)
+                     LdapModify("dn: ou=browsetree,dc=lex,dc=test" & vbLf & "changetype: delete" & vbLf)
                      CloseAll()
                  End Try
              End Sub)
@@ -350,13 +350,13 @@ Public Class BrowseTests
                  Try
                      SelectNode(w, "groups")
                      SelectRow(w, "cn=admins")
-                     LdapModify("dn: cn=v5reload,ou=groups,dc=lex,dc=test" & vbLf & "changetype: add" & vbLf & "objectClass: organizationalRole" & vbLf & "cn: v5reload" & vbLf)
+                     LdapModify("dn: cn=browsereload,ou=groups,dc=lex,dc=test" & vbLf & "changetype: add" & vbLf & "objectClass: organizationalRole" & vbLf & "cn: browsereload" & vbLf)
                      w.btn_lst_reload.PerformClick()
                      WaitList(w)
-                     Assert.Contains("v5reload", Rows(w))
+                     Assert.Contains("browsereload", Rows(w))
                      Assert.Equal("cn=admins,ou=groups,dc=lex,dc=test", CStr(w.lst.Items(w.lst.SelectedIndices(0)).Tag))
                  Finally
-                     LdapModify("dn: cn=v5reload,ou=groups,dc=lex,dc=test" & vbLf & "changetype: delete" & vbLf)
+                     LdapModify("dn: cn=browsereload,ou=groups,dc=lex,dc=test" & vbLf & "changetype: delete" & vbLf)
                      CloseAll()
                  End Try
              End Sub)
@@ -493,7 +493,7 @@ Public Class BrowseTests
     Public Sub Column_set_is_saved_to_a_file_and_loaded_by_its_name()
         OnUi(Sub()
                  Dim w = OpenAdmin("col", "cn,sn")
-                 Dim file As String = IO.Path.Combine(Global.LEX.lexv.G_storePath.Replace("\", "/"), Global.LEX.lexv.C_clmsetSubDir, "v5set.txt")
+                 Dim file As String = IO.Path.Combine(Global.LEX.lexv.G_storePath.Replace("\", "/"), Global.LEX.lexv.C_clmsetSubDir, "browseset.txt")
                  Try
                      IO.File.Delete(file)
                      WithDialogs(Sub() w.mnu_view_clmsave.PerformClick(),
@@ -504,13 +504,13 @@ Public Class BrowseTests
                                      Descendants(f).OfType(Of Button)().First(Function(b) b.Text = "Save").PerformClick()
                                  End Sub)
                      Assert.Equal("cn" & vbCrLf & "sn", IO.File.ReadAllText(file))
-                     Assert.Equal("v5set", w.lstAttrSet)
+                     Assert.Equal("browseset", w.lstAttrSet)
                      CloseAll()
 
                      w = OpenAdmin()
                      SelectNode(w, "many")
                      Assert.DoesNotContain(w.lst.Columns.Cast(Of ColumnHeader)(), Function(c) c.Text = "sn")
-                     Raise(w, "mnu_view_clmload_DropDownItemClicked", New ToolStripItemClickedEventArgs(New ToolStripMenuItem("v5set")))
+                     Raise(w, "mnu_view_clmload_DropDownItemClicked", New ToolStripItemClickedEventArgs(New ToolStripMenuItem("browseset")))
                      WaitList(w)
                      Dim row As String = PlainRow(w)
                      Assert.Equal("Entry " & row.Substring(8, 2), CellOf(w, row, "sn"))

@@ -136,7 +136,7 @@ Public Class ConnectTests
 
     <Fact>
     Public Sub Saved_profile_is_listed_and_a_new_start_with_prof_connects_with_it()
-        Dim name As String = "v6save" & Guid.NewGuid().ToString("N").Substring(0, 6)
+        Dim name As String = "profsave" & Guid.NewGuid().ToString("N").Substring(0, 6)
         OnUi(Sub()
                  Try
                      Dim w = OpenBare()
@@ -177,7 +177,7 @@ Public Class ConnectTests
 
     <Fact>
     Public Sub Deleting_a_profile_removes_its_file_and_its_list_entry()
-        Dim name As String = "v6del" & Guid.NewGuid().ToString("N").Substring(0, 6)
+        Dim name As String = "profdel" & Guid.NewGuid().ToString("N").Substring(0, 6)
         OnUi(Sub()
                  Try
                      Dim w = OpenBare()
@@ -203,7 +203,7 @@ Public Class ConnectTests
 
     <Fact>
     Public Sub Start_connects_to_the_last_profile_and_asks_for_the_password_it_does_not_hold()
-        Dim name As String = "v6auto" & Guid.NewGuid().ToString("N").Substring(0, 6)
+        Dim name As String = "profauto" & Guid.NewGuid().ToString("N").Substring(0, 6)
         Dim key As String = lexc.C_regRoot & "LDAP\"
         OnUi(Sub()
                  Dim oldLast As Object = Registry.GetValue(key, "AutoLogonLast", Nothing)
@@ -291,7 +291,7 @@ Public Class ConnectTests
 
     <Fact>
     Public Sub Save_from_the_main_window_writes_the_live_connection_as_a_profile()
-        Dim name As String = "v6main" & Guid.NewGuid().ToString("N").Substring(0, 6)
+        Dim name As String = "profmain" & Guid.NewGuid().ToString("N").Substring(0, 6)
         OnUi(Sub()
                  Try
                      NewStart()
@@ -317,7 +317,7 @@ Public Class ConnectTests
 
     <Fact>
     Public Sub Profile_password_line_is_stored_encrypted_and_reads_back_exactly()
-        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "v6prof" & Guid.NewGuid().ToString("N")) & IO.Path.DirectorySeparatorChar
+        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "profdir" & Guid.NewGuid().ToString("N")) & IO.Path.DirectorySeparatorChar
         IO.Directory.CreateDirectory(dir)
         Try
             Dim pass As String = "p@ss wörd;=" & vbTab & "€"

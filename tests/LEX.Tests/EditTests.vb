@@ -141,7 +141,7 @@ Public Class EditTests
 
     <Fact>
     Public Sub Edited_mail_is_written_and_shown()
-        Dim dn = Person("v7-edit", "mail: old@lex.test")
+        Dim dn = Person("edit-value", "mail: old@lex.test")
         OnUi(Sub()
                  Dim w = Open()
                  Try
@@ -165,7 +165,7 @@ Public Class EditTests
 
     <Fact>
     Public Sub Quick_edit_in_the_list_writes_the_typed_value()
-        Dim dn = Person("v7-quick", "givenName: Old")
+        Dim dn = Person("edit-quick", "givenName: Old")
         OnUi(Sub()
                  Dim w = Open()
                  Try
@@ -188,7 +188,7 @@ Public Class EditTests
 
     <Fact>
     Public Sub Added_attribute_gets_one_value_per_line()
-        Dim dn = Person("v7-addatt")
+        Dim dn = Person("edit-addatt")
         OnUi(Sub()
                  Dim w = Open()
                  Try
@@ -212,7 +212,7 @@ Public Class EditTests
 
     <Fact>
     Public Sub Added_value_joins_the_others_and_an_added_class_brings_its_must_attribute()
-        Dim dn = Person("v7-addval", "mail: one@lex.test")
+        Dim dn = Person("edit-addval", "mail: one@lex.test")
         OnUi(Sub()
                  Dim w = Open()
                  Try
@@ -235,11 +235,11 @@ Public Class EditTests
                      dlg.att.Items.Cast(Of ListViewItem)().First(Function(i) i.Text = "uid").Selected = True
                      dlg.ctx_att_edit.PerformClick()
                      Dim edit = OpenForm(Of Global.LEX.dlg_editbox)()
-                     edit.txt_value.Text = "v7uid"
+                     edit.txt_value.Text = "edituid"
                      edit.btn_ok.PerformClick()
                      dlg.btn_ok.PerformClick()
                      Assert.Contains("objectClass: uidObject", Values(dn, "objectClass"))
-                     Assert.Equal({"uid: v7uid"}, Values(dn, "uid"))
+                     Assert.Equal({"uid: edituid"}, Values(dn, "uid"))
                  Finally
                      CloseAll()
                  End Try
@@ -250,7 +250,7 @@ Public Class EditTests
 
     <Fact>
     Public Sub Removed_value_and_removed_attribute_are_gone_after_the_warning()
-        Dim dn = Person("v7-remove", "description: gone", "telephoneNumber: 1", "telephoneNumber: 2", "mail: stays@lex.test")
+        Dim dn = Person("edit-remove", "description: gone", "telephoneNumber: 1", "telephoneNumber: 2", "mail: stays@lex.test")
         OnUi(Sub()
                  Dim w = Open()
                  Try
@@ -273,7 +273,7 @@ Public Class EditTests
 
     <Fact>
     Public Sub Empty_value_is_written_where_the_syntax_allows_it_and_else_refused_and_shown_again()
-        Dim dn = Person("v7-empty", "userPassword: secret", "description: kept")
+        Dim dn = Person("edit-empty", "userPassword: secret", "description: kept")
         OnUi(Sub()
                  Dim w = Open()
                  Try
@@ -301,8 +301,8 @@ Public Class EditTests
 
     <Fact>
     Public Sub Copied_values_pasted_onto_another_object_are_written_there()
-        Dim source = Person("v7-copy", "telephoneNumber: 11", "telephoneNumber: 22")
-        Dim target = Person("v7-paste")
+        Dim source = Person("edit-copy", "telephoneNumber: 11", "telephoneNumber: 22")
+        Dim target = Person("edit-paste")
         OnUi(Sub()
                  Dim w = Open()
                  Try
@@ -322,8 +322,8 @@ Public Class EditTests
 
     <Fact>
     Public Sub Value_set_in_the_multi_object_edit_is_written_to_every_selected_object()
-        Dim a = Person("v7-multi1", "description: a")
-        Dim b = Person("v7-multi2")
+        Dim a = Person("edit-multi1", "description: a")
+        Dim b = Person("edit-multi2")
         OnUi(Sub()
                  Dim w = Open()
                  Try
@@ -372,7 +372,7 @@ Public Class EditTests
 
     <Fact>
     Public Sub New_object_is_created_with_its_must_attributes_and_one_left_empty_is_refused()
-        Dim dn As String = "cn=v7-new," & Groups
+        Dim dn As String = "cn=edit-new," & Groups
         made.Add(dn)
         OnUi(Sub()
                  Dim w = Open()
@@ -381,8 +381,8 @@ Public Class EditTests
                      w.mnu_edit_create.PerformClick()
                      Dim dlg = OpenForm(Of Global.LEX.dlg_attributes)()
                      dlg.cmb_class.Text = "inetOrgPerson"
-                     SetInDialog(dlg, "cn", "v7-new")
-                     Assert.Equal("cn=v7-new", dlg.txt_rdn.Text)
+                     SetInDialog(dlg, "cn", "edit-new")
+                     Assert.Equal("cn=edit-new", dlg.txt_rdn.Text)
                      ' sn, a must attribute, is still empty
                      Dim seen = WithDialogs(Sub() dlg.btn_ok.PerformClick(), AddressOf Ok)
                      Assert.Single(seen)
@@ -406,13 +406,13 @@ Public Class EditTests
 
     <Fact>
     Public Sub Deleted_container_goes_with_its_whole_subtree()
-        Dim top = Entry("ou=v7-del", Groups, "objectClass: organizationalUnit", "ou: v7-del")
+        Dim top = Entry("ou=edit-del", Groups, "objectClass: organizationalUnit", "ou: edit-del")
         Dim inner = Entry("ou=inner", top, "objectClass: organizationalUnit", "ou: inner")
         Entry("cn=leaf1", top, "objectClass: person", "cn: leaf1", "sn: leaf1")
         Entry("cn=leaf2", inner, "objectClass: person", "cn: leaf2", "sn: leaf2")
-        Dim keep1 = Entry("ou=v7-keep1", Groups, "objectClass: organizationalUnit", "ou: v7-keep1")
+        Dim keep1 = Entry("ou=edit-keep1", Groups, "objectClass: organizationalUnit", "ou: edit-keep1")
         Entry("cn=leaf3", keep1, "objectClass: person", "cn: leaf3", "sn: leaf3")
-        Dim keep2 = Entry("ou=v7-keep2", Groups, "objectClass: organizationalUnit", "ou: v7-keep2")
+        Dim keep2 = Entry("ou=edit-keep2", Groups, "objectClass: organizationalUnit", "ou: edit-keep2")
         Entry("cn=leaf4", keep2, "objectClass: person", "cn: leaf4", "sn: leaf4")
         OnUi(Sub()
                  Dim w = Open()
@@ -438,8 +438,8 @@ Public Class EditTests
 
     <Fact>
     Public Sub Moved_object_lands_in_the_chosen_container()
-        Dim dn = Person("v7-move")
-        Dim moved As String = "cn=v7-move,ou=many," & Base
+        Dim dn = Person("edit-move")
+        Dim moved As String = "cn=edit-move,ou=many," & Base
         made.Add(moved)
         OnUi(Sub()
                  Dim w = Open()
@@ -463,9 +463,9 @@ Public Class EditTests
 
     <Fact>
     Public Sub Two_moved_objects_both_leave_the_list()
-        Dim dns = {Person("v7-move1"), Person("v7-move2")}
-        made.Add("cn=v7-move1,ou=many," & Base)
-        made.Add("cn=v7-move2,ou=many," & Base)
+        Dim dns = {Person("edit-move1"), Person("edit-move2")}
+        made.Add("cn=edit-move1,ou=many," & Base)
+        made.Add("cn=edit-move2,ou=many," & Base)
         OnUi(Sub()
                  Dim w = Open()
                  Try
@@ -491,8 +491,8 @@ Public Class EditTests
 
     <Fact>
     Public Sub Renamed_object_has_the_new_name()
-        Dim dn = Person("v7-ren")
-        Dim renamed As String = "cn=v7-renamed," & Groups
+        Dim dn = Person("edit-ren")
+        Dim renamed As String = "cn=edit-renamed," & Groups
         made.Add(renamed)
         OnUi(Sub()
                  Dim w = Open()
@@ -501,13 +501,13 @@ Public Class EditTests
                      Dim seen = WithDialogs(Sub() w.mnu_edit_rename.PerformClick(),
                                             Sub(f)
                                                 Dim r = CType(f, Global.LEX.dlg_rename)
-                                                Assert.Equal("cn=v7-ren", r.txt_newname.Text)
-                                                r.txt_newname.Text = "cn=v7-renamed"
+                                                Assert.Equal("cn=edit-ren", r.txt_newname.Text)
+                                                r.txt_newname.Text = "cn=edit-renamed"
                                                 r.btn_ok.PerformClick()
                                             End Sub)
                      Assert.Single(seen)
                      Assert.False(Exists(dn))
-                     Assert.Equal({"cn: v7-renamed"}, Values(renamed, "cn"))
+                     Assert.Equal({"cn: edit-renamed"}, Values(renamed, "cn"))
                      Assert.Equal(renamed, CStr(w.cmb_adr.Tag))
                  Finally
                      CloseAll()
@@ -517,7 +517,7 @@ Public Class EditTests
 
     <Fact>
     Public Sub In_read_only_mode_the_editor_only_shows_the_value()
-        Dim dn = Person("v7-ro", "mail: ro@lex.test")
+        Dim dn = Person("edit-ro", "mail: ro@lex.test")
         OnUi(Sub()
                  Try
                      Dim w As Global.LEX.lex = Nothing
@@ -543,7 +543,7 @@ Public Class EditTests
 
     <Fact>
     Public Sub Letters_in_an_integer_and_an_empty_must_attribute_end_in_the_servers_refusal()
-        Dim dn = Entry("cn=v7-posix", Groups, "objectClass: posixGroup", "cn: v7-posix", "gidNumber: 500")
+        Dim dn = Entry("cn=edit-posix", Groups, "objectClass: posixGroup", "cn: edit-posix", "gidNumber: 500")
         OnUi(Sub()
                  Dim w = Open()
                  Try
@@ -572,7 +572,7 @@ Public Class EditTests
                      dlg.btn_cancel.PerformClick()
 
                      Assert.Equal({"gidNumber: 500"}, Values(dn, "gidNumber"))
-                     Assert.Equal({"cn: v7-posix"}, Values(dn, "cn"))
+                     Assert.Equal({"cn: edit-posix"}, Values(dn, "cn"))
                  Finally
                      CloseAll()
                  End Try
