@@ -278,6 +278,19 @@ Module mod_loadsave
         Next
     End Sub
     ''' <summary>
+    ''' The name of a column set file: the column set folder is removed, whichever separator the
+    ''' file dialog gives, and so are the last 4 characters. Example: for folder S and file
+    ''' S\wide.txt this gives "wide". A file in another folder keeps its path. Cutting 4
+    ''' characters assumes a four-character extension such as ".txt"; a file picked through "All
+    ''' files" with another extension loses the wrong characters.
+    ''' </summary>
+    Private Function column_set_name(ByVal fileName As String) As String
+        Dim folder As String = G_storePath & C_clmsetSubDir
+        If Replace(fileName, "/", "\").StartsWith(Replace(folder & "\", "/", "\")) Then fileName = fileName.Substring(folder.Length + 1)
+        Return fileName.Substring(0, fileName.Length - 4)
+    End Function
+
+    ''' <summary>
     ''' clmsListSet changes only after a successful write. On cancel or error it keeps the caller's
     ''' value.
     ''' </summary>
@@ -314,12 +327,7 @@ Module mod_loadsave
                 oWrite = My.Computer.FileSystem.OpenTextFileWriter(lxdlg_savecolumnset.FileName, False, System.Text.Encoding.ASCII)
                 oWrite.Write(Join(columnSet, vbCrLf))
                 oWrite.Close()
-                ' The column set folder prefix is removed, whichever separator the dialog gives.
-                ' Example: for folder S and file S\wide.txt this leaves "wide.txt", and the next
-                ' line cuts 4 characters to give "wide". A file in another folder keeps its path.
-                clmsListSet = lxdlg_savecolumnset.FileName
-                If Replace(clmsListSet, "/", "\").StartsWith(Replace(G_storePath & C_clmsetSubDir & "\", "/", "\")) Then clmsListSet = clmsListSet.Substring((G_storePath & C_clmsetSubDir).Length + 1)
-                clmsListSet = clmsListSet.Substring(0, clmsListSet.Length - 4)
+                clmsListSet = column_set_name(lxdlg_savecolumnset.FileName)
             Catch ex As Exception
                 ' could not write file
                 Dim lxdlg_errmsgbox As dlg_msgbox = New dlg_msgbox("Column Set Error", _
@@ -376,10 +384,7 @@ Module mod_loadsave
                 ' written by other tools gives no empty last entry. An empty file still yields one
                 ' empty string, because Split of "" returns a single element.
                 columnSet = Split(oRead.ReadToEnd.Trim(" " + vbCrLf), vbCrLf)
-                clmSetName = Replace(clmSetName, G_storePath & C_clmsetSubDir & "\", "")
-                ' Cutting 4 characters assumes a four-character extension such as ".txt". A file
-                ' picked through "All files" with another extension loses the wrong characters.
-                clmSetName = clmSetName.Substring(0, clmSetName.Length - 4)
+                clmSetName = column_set_name(clmSetName)
                 Array.Sort(columnSet)
             Catch ex As Exception
                 ' could not read file
