@@ -143,7 +143,7 @@ Partial Public Class dlg_attributes
 
             ' When merging, values already on the attribute are skipped so they are not written
             ' twice.
-            If valueIndex(preExist, sglVal) < 0 Then
+            If Not array_contains(preExist, sglVal) Then
 
                 update_attributes(attName, Nothing, oNewVals(attName)(idx))
                 If TypeOf oNewVals(attName)(idx) Is String Then
@@ -161,13 +161,6 @@ Partial Public Class dlg_attributes
         Me.Update()
 
     End Sub
-
-    Private Function valueIndex(ByVal vals() As Object, ByVal val As Object) As Integer
-        For i As Integer = 0 To vals.Length - 1
-            If StructuralComparisons.StructuralEqualityComparer.Equals(vals(i), val) Then Return i
-        Next
-        Return -1
-    End Function
 
     Private Sub txt_edit_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles txt_edit.KeyDown
         Select Case e.KeyCode
