@@ -44,9 +44,7 @@ Partial Public Class dlg_options
         If Me.txt_pagesize.Text = "" Then
             temp_PageSize = 0
         Else
-            Dim intPageSize As Integer = 0
-            Integer.TryParse(Me.txt_pagesize.Text, intPageSize)
-            temp_PageSize = intPageSize
+            Integer.TryParse(Me.txt_pagesize.Text, temp_PageSize)
         End If
 
         'gab es eine Aenderung?
