@@ -275,7 +275,9 @@ Namespace System.DirectoryServices.Protocols
         ' Novell's Disconnect closes the stream while its reader thread still reads from it; Mono's
         ' SslStream then throws an AggregateException and its NetworkStream an ObjectDisposedException,
         ' which the reader (it catches IOException and ThreadAbortException) lets through, and that ends
-        ' the process. So the reader is stopped first.
+        ' the process. So the reader is stopped first: a TLS reader is aborted; on a plain connection the
+        ' socket's receive side is shut down, so the reader's read ends at end of stream, an IOException
+        ' it catches, and the reader stops on its own.
         ' Novell's internal Connection object behind an LdapConnection.
         Private Shared Function inner_connection(con As N.LdapConnection) As Object
             Return GetType(N.LdapConnection).GetField("conn", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(con)
@@ -286,7 +288,13 @@ Namespace System.DirectoryServices.Protocols
             If inner Is Nothing Then Return
             Dim reader As Threading.Thread = TryCast(inner.GetType().GetField("reader", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(inner), Threading.Thread)
             If reader Is Nothing OrElse reader Is Threading.Thread.CurrentThread Then Return
-            reader.Abort()
+            Dim client As Sockets.TcpClient = Nothing
+            If Not con.SecureSocketLayer Then client = TryCast(inner.GetType().GetField("socket", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(inner), Sockets.TcpClient)
+            If client Is Nothing Then
+                reader.Abort()
+            Else
+                client.Client.Shutdown(Sockets.SocketShutdown.Receive)
+            End If
             reader.Join(2000)
         End Sub
 
