@@ -52,7 +52,7 @@ Module mod_update
 
       Try
          Dim wclient As New WebClient
-         Dim s_file As String = mod_helper_convert.octet_to_ascii_crlf(wclient.DownloadData("http://www.updates.example/update/checkupdate.txt"))
+         Dim s_file As String = mod_helper_convert.octet_to_ascii_crlf(wclient.DownloadData("https://www.updates.example/update/checkupdate.txt"))
          s_list = Split(s_file, vbCrLf)
       Catch ex As Exception
          Return False

@@ -2,13 +2,15 @@ Imports System.IO
 Imports System.Net
 Imports System.Net.Sockets
 Imports System.Reflection
+Imports System.Security.Cryptography.X509Certificates
 Imports System.Threading
 Imports Microsoft.Win32
 
 ' Help > About, Online Support, Check for Updates (menu and at start) and licence activation.
-' The update check downloads its fixed URL through the proxy that http_proxy names (Mono reads it
-' into WebRequest.DefaultWebProxy); here that proxy is a loopback server answering every GET with
-' the checkupdate.txt it is given. Web links end in stubs/browser/xdg-open, first on PATH.
+' The update check downloads its fixed https URL through the proxy that http_proxy names (Mono reads
+' it into WebRequest.DefaultWebProxy); here that proxy is a loopback server that answers the tunnel
+' with TLS as the update host, whose certificate the test home trusts, and every GET with the
+' checkupdate.txt it is given. Web links end in stubs/browser/xdg-open, first on PATH.
 Public Class HelpUpdateTests
     Implements IDisposable
 
@@ -74,7 +76,7 @@ Public Class HelpUpdateTests
                      Dim w = OpenWindow()
                      server.Body = "[1.4]" & vbCrLf & "001;http://www.updates.example/lex-1.4.zip" & vbCrLf
                      w.mnu_help_updates.PerformClick()
-                     Assert.Equal("GET http://www.updates.example/update/checkupdate.txt HTTP/1.1", server.Requests.Single())
+                     Assert.Equal("CONNECT www.updates.example:443 HTTP/1.1", server.Requests.Single())
                      Dim upd = OpenForm(Of Global.LEX.dlg_msgbox_update)()
                      Assert.Equal("Version 1.4.001", upd.lbl_version.Text)
                      upd.btn_cancel.PerformClick()
@@ -263,13 +265,33 @@ Public Class HelpUpdateTests
     End Function
 
     ''' <summary>
-    ''' A loopback HTTP server used as the proxy: every GET is answered with Body; the request
-    ''' lines are kept.
+    ''' A loopback HTTP server used as the proxy: every GET, also one in a CONNECT tunnel, is
+    ''' answered with Body; the request lines sent to the proxy are kept.
     ''' </summary>
     Private NotInheritable Class UpdateServer
         Implements IDisposable
 
         Private ReadOnly listener As New TcpListener(IPAddress.Loopback, 0)
+
+        ''' <summary>
+        ''' A self-signed certificate for www.updates.example, made once with openssl and put into
+        ''' the trust store of Mono in the test home.
+        ''' </summary>
+        Private Shared ReadOnly hostCert As X509Certificate2 = MakeHostCert()
+
+        Private Shared Function MakeHostCert() As X509Certificate2
+            Dim dir As String = Path.Combine(Path.GetTempPath(), "lex-update-" & Process.GetCurrentProcess().Id)
+            Dim trust As String = Path.Combine(Environment.GetEnvironmentVariable("HOME"), ".config", ".mono", "new-certs", "Trust")
+            Directory.CreateDirectory(dir)
+            Directory.CreateDirectory(trust)
+            Dim psi As New ProcessStartInfo("bash", "-c ""cd '" & dir & "' && openssl req -x509 -newkey rsa:2048 -nodes -days 2 -subj /CN=www.updates.example -addext subjectAltName=DNS:www.updates.example -keyout key.pem -out cert.pem 2>/dev/null && openssl pkcs12 -export -in cert.pem -inkey key.pem -out cert.pfx -passout pass: -certpbe PBE-SHA1-3DES -keypbe PBE-SHA1-3DES -macalg sha1 && cp cert.pem '" & trust & "'/$(openssl x509 -in cert.pem -noout -subject_hash).0""")
+            psi.UseShellExecute = False
+            Using p As Process = Process.Start(psi)
+                p.WaitForExit()
+            End Using
+            Return New X509Certificate2(Path.Combine(dir, "cert.pfx"), "")
+        End Function
+
         Public ReadOnly Requests As New List(Of String)
         Public Property Body As String = ""
 
@@ -289,7 +311,8 @@ Public Class HelpUpdateTests
         Private Sub Serve()
             Try
                 Do
-                    Using client As TcpClient = listener.AcceptTcpClient(), stream As NetworkStream = client.GetStream()
+                    Using client As TcpClient = listener.AcceptTcpClient(), plain As NetworkStream = client.GetStream()
+                        Dim stream As Stream = plain
                         Dim reader As New StreamReader(stream, Text.Encoding.ASCII)
                         Dim line As String = reader.ReadLine()
                         SyncLock Requests
@@ -297,6 +320,16 @@ Public Class HelpUpdateTests
                         End SyncLock
                         Do While Not String.IsNullOrEmpty(reader.ReadLine())
                         Loop
+                        If line.StartsWith("CONNECT ") Then
+                            Dim ok As Byte() = Text.Encoding.ASCII.GetBytes("HTTP/1.1 200 Connection established" & vbCrLf & vbCrLf)
+                            plain.Write(ok, 0, ok.Length)
+                            Dim tls As New Security.SslStream(plain)
+                            tls.AuthenticateAsServer(hostCert)
+                            stream = tls
+                            reader = New StreamReader(stream, Text.Encoding.ASCII)
+                            Do While Not String.IsNullOrEmpty(reader.ReadLine())
+                            Loop
+                        End If
                         Dim data As Byte() = Text.Encoding.ASCII.GetBytes(Body)
                         Dim head As Byte() = Text.Encoding.ASCII.GetBytes("HTTP/1.1 200 OK" & vbCrLf & "Content-Length: " & data.Length & vbCrLf & "Connection: close" & vbCrLf & vbCrLf)
                         stream.Write(head, 0, head.Length)
