@@ -36,9 +36,9 @@ Module mod_ssl
             certReqOK = False
         End Try
 
-        'Recreate SSL connection (needed for certificate fetching)
+        'Recreate SSL connection (needed for certificate fetching); it reads the RootDSE anonymously, as the handler below accepts any certificate
         ldapCon.Dispose()
-        ldapCon = New LdapConnection(ldapConID, ldapCreds, CType(parentLex.ldapConInfo.ldapAuthType, System.DirectoryServices.Protocols.AuthType))
+        ldapCon = New LdapConnection(ldapConID, Nothing, System.DirectoryServices.Protocols.AuthType.Anonymous)
         ldapCon.SessionOptions.ProtocolVersion = 3
         ldapCon.SessionOptions.SecureSocketLayer = True
         x509Data = Nothing
@@ -47,7 +47,7 @@ Module mod_ssl
         ldapCon.SessionOptions.VerifyServerCertificate = New VerifyServerCertificateCallback(AddressOf check_server_cert_handler)
 
         Try
-            request = New SearchRequest(parentLex.ldapConInfo.ldapBase, "(objectClass=*)", SearchScope.Base, New String() {"1.1"})
+            request = New SearchRequest("", "(objectClass=*)", SearchScope.Base, New String() {"1.1"})
             response = CType(ldapCon.SendRequest(request), SearchResponse)
         Catch ex As Exception
             ldapCon.Dispose()
