@@ -191,9 +191,8 @@ ENDLINKED_1:
                             stringErrorMessage = tidyError(exReplace) & vbNewLine & vbNewLine & "LEX internals: Error raised in backlink:replace operation"
                             GoTo ERREXIT2
                         End Try
-                        ' After a replace on the target, the removal of objDN from the old target
-                        ' is skipped.
-                        oldValueIsNothingOrNoString = True
+                        ' The replace touched only the new target, so objDN is still removed from
+                        ' the old target below.
                         GoTo ENDLINKED_2
                     End If
                     If ex.Response.ResultCode <> ResultCode.AttributeOrValueExists AndAlso _

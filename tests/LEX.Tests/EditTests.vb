@@ -161,6 +161,36 @@ Public Class EditTests
              End Sub)
     End Sub
 
+    <Fact>
+    Public Sub Edited_linked_value_moves_the_link_from_the_old_to_the_new_target()
+        Dim dn As String = "cn=edit-link," & Groups
+        Dim oldTarget = Person("edit-link-old", "displayName: " & dn)
+        Dim newTarget = Person("edit-link-new", "displayName: someone")   ' single-valued, so the link replaces it
+        Person("edit-link", "seeAlso: " & oldTarget)
+        Dim saved = Global.LEX.lexv.G_linkedAttribsOpenLDAP
+        OnUi(Sub()
+                 Dim w = Open()
+                 Try
+                     ' as Options > Linked Attributes sets them
+                     w.ldapLinkedAttrHandling = True
+                     Global.LEX.lexv.G_linkedAttribsOpenLDAP = {"seeAlso;displayName;" & Global.LEX.lexv.C_linkedAttr_WriteThisAndBackLink_L}
+                     SelectRows(w, dn)
+                     SelectAtt(w, "seeAlso")
+                     w.mnu_edit_edit.PerformClick()
+                     Dim dlg = OpenForm(Of Global.LEX.dlg_editbox)()
+                     dlg.txt_value.Text = newTarget
+                     dlg.btn_ok.PerformClick()
+                     Assert.True(dlg.IsDisposed)
+                     Assert.Equal({"seeAlso: " & newTarget}, Values(dn, "seeAlso"))
+                     Assert.Equal({"displayName: " & dn}, Values(newTarget, "displayName"))
+                     Assert.Empty(Values(oldTarget, "displayName"))
+                 Finally
+                     Global.LEX.lexv.G_linkedAttribsOpenLDAP = saved
+                     CloseAll()
+                 End Try
+             End Sub)
+    End Sub
+
     ' --- quick edit ----------------------------------------------------------------------------
 
     <Fact>
