@@ -24,6 +24,7 @@ Partial Module mod_ldap
        
         Dim stringErrorMessage As String
         Dim oldValueIsNothing As Boolean, oldValueIsNothingOrNoString As Boolean
+        Dim newValueWasThere As Boolean, backLinkWasThere As Boolean
         Dim err As dlg_msgbox
 
         Dim writeBackLink As Boolean, writeSame As Boolean
@@ -137,6 +138,9 @@ Partial Module mod_ldap
                         stringErrorMessage = tidyError(ex) & vbNewLine & vbNewLine & "LEX internals: Error raised in add operation"
                         GoTo ERREXIT
                     End If
+                    ' The value found may be oldValue itself (only its case or spacing differs), which
+                    ' the delete below removes, so newValue is added again after it.
+                    newValueWasThere = True
                 Catch exCheck As Exception
                     stringErrorMessage = tidyError(exCheck) & vbNewLine & vbNewLine & "LEX internals: Error raised in check multi operation"
                     GoTo ERREXIT
@@ -161,6 +165,9 @@ ENDLINKED_1:
                     GoTo ERREXIT2
                 End If
             Catch ex As DirectoryOperationException
+                ' As above, the old target may be the new one, so objDN is written again after its
+                ' removal there.
+                backLinkWasThere = True
                 Try
                     searchReq = New SearchRequest(newValue, "(objectClass=*)", SearchScope.Base, New String() {linkedAttrName})
                     add_ldapcontrols(searchReq, ldapControls)
@@ -223,12 +230,17 @@ ENDLINKED_2:
                     modReq = New ModifyRequest(objDN, DirectoryAttributeOperation.Delete, attrName, New Object() {oldValue})
                     add_ldapcontrols(modReq, ldapControls)
                     ldapConnection.SendRequest(modReq)
+                    If newValueWasThere Then
+                        modReq = New ModifyRequest(objDN, DirectoryAttributeOperation.Add, attrName, New Object() {newValue})
+                        add_ldapcontrols(modReq, ldapControls)
+                        ldapConnection.SendRequest(modReq)
+                    End If
 
                 Catch ex As DirectoryOperationException
-                    ' NoSuchAttribute means the old value is already gone. An empty old value is
-                    ' tolerated too, because oldValueIsNothing lets an empty string reach this
-                    ' delete.
-                    If ex.Response.ResultCode <> ResultCode.NoSuchAttribute AndAlso Not IsNothing(oldValue) AndAlso oldValue.Length > 0 Then
+                    ' NoSuchAttribute means the old value is already gone, AttributeOrValueExists that
+                    ' newValue is still there. An empty old value is tolerated too, because
+                    ' oldValueIsNothing lets an empty string reach this delete.
+                    If ex.Response.ResultCode <> ResultCode.NoSuchAttribute AndAlso ex.Response.ResultCode <> ResultCode.AttributeOrValueExists AndAlso Not IsNothing(oldValue) AndAlso oldValue.Length > 0 Then
                         stringErrorMessage = tidyError(ex) & vbNewLine & vbNewLine & "LEX internals: Error raised in tidy operation"
                         GoTo ERREXIT
                     End If
@@ -249,8 +261,13 @@ ENDLINKED_2:
                     modReq = New ModifyRequest(CStr(oldValue), DirectoryAttributeOperation.Delete, linkedAttrName, New Object() {objDN})
                     add_ldapcontrols(modReq, ldapControls)
                     ldapConnection.SendRequest(modReq)
+                    If backLinkWasThere Then
+                        modReq = New ModifyRequest(CStr(newValue), DirectoryAttributeOperation.Add, linkedAttrName, New Object() {objDN})
+                        add_ldapcontrols(modReq, ldapControls)
+                        ldapConnection.SendRequest(modReq)
+                    End If
                 Catch ex As DirectoryOperationException
-                    If ex.Response.ResultCode <> ResultCode.NoSuchAttribute Then    'value equality is not checked, because first paramenter is just the old link and second is just newly written value: either it matches or it is not the old value - it really can't be that value is NOT EQUAL, because we have just written it on the other side
+                    If ex.Response.ResultCode <> ResultCode.NoSuchAttribute AndAlso ex.Response.ResultCode <> ResultCode.AttributeOrValueExists Then    'value equality is not checked, because first paramenter is just the old link and second is just newly written value: either it matches or it is not the old value - it really can't be that value is NOT EQUAL, because we have just written it on the other side
                         stringErrorMessage = tidyError(ex) & vbNewLine & vbNewLine & "LEX internals: Error raised in tidy operation"
                         GoTo ERREXIT2
                     End If

@@ -184,8 +184,40 @@ Public Class EditTests
                      Assert.Equal({"seeAlso: " & newTarget}, Values(dn, "seeAlso"))
                      Assert.Equal({"displayName: " & dn}, Values(newTarget, "displayName"))
                      Assert.Empty(Values(oldTarget, "displayName"))
+
+                     ' the same target with only its case changed keeps the link
+                     WaitAtt(w, dn)
+                     SelectAtt(w, "seeAlso")
+                     w.mnu_edit_edit.PerformClick()
+                     dlg = OpenForm(Of Global.LEX.dlg_editbox)()
+                     dlg.txt_value.Text = newTarget.ToUpper()
+                     dlg.btn_ok.PerformClick()
+                     Assert.True(dlg.IsDisposed)
+                     Assert.Equal({"displayName: " & dn}, Values(newTarget, "displayName"))
                  Finally
                      Global.LEX.lexv.G_linkedAttribsOpenLDAP = saved
+                     CloseAll()
+                 End Try
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Value_edited_only_in_case_stays_beside_the_other_values()
+        Dim dn = Person("edit-case", "description: team", "description: other")
+        OnUi(Sub()
+                 Dim w = Open()
+                 Try
+                     SelectRows(w, dn)
+                     SelectAtt(w, "description")
+                     w.ctx_att_multi.PerformClick()           ' one row per value
+                     SelectAtt(w, "description", "team")
+                     w.mnu_edit_edit.PerformClick()
+                     Dim dlg = OpenForm(Of Global.LEX.dlg_editbox)()
+                     dlg.txt_value.Text = "Team"
+                     dlg.btn_ok.PerformClick()
+                     Assert.True(dlg.IsDisposed)
+                     Assert.Equal({"description: other", "description: Team"}, Values(dn, "description"))
+                 Finally
                      CloseAll()
                  End Try
              End Sub)
