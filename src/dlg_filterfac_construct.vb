@@ -741,7 +741,8 @@ Public Class dlg_filterfac_construct
                     filterRegexNumerical = New Regex("^\((?<attr>[a-zA-z][\w\d\-]*)(?<rule>(:.+:)?)(?<op><=|>=|~=|<(?!=)|>(?!=)|(?<![<~>])=)(?<value>.*)\)$", RegexOptions.Compiled)
                     filterMatchObj = filterRegexNumerical.Match("(" & filterStr & ")")
                     If filterMatchObj.Success Then
-                        parentNode.Text = "(" + filterStr + ")"
+                        ' The escaped brackets, hidden from the bracket search in Load, are turned back.
+                        parentNode.Text = "(" + Replace(Replace(filterStr, "~~`~~", "\("), "~~´~~", "\)") + ")"
                         Return True
                     Else
                         ask_for_empty_filter("[Invalid syntax]:" & vbCrLf & vbCrLf & "(" & filterStr & ")")
