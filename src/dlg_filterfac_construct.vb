@@ -208,7 +208,7 @@ Public Class dlg_filterfac_construct
                     btn_parent_Click(Nothing, Nothing)
                 End If
             Case Keys.Insert
-                btn_child_Click(Nothing, Nothing)
+                If btn_child.Enabled Then btn_child_Click(Nothing, Nothing)
         End Select
     End Sub
 
@@ -460,6 +460,7 @@ Public Class dlg_filterfac_construct
     Private Sub btn_child_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_child.Click
         ' A new child gets the placeholder as both Text and Tag, so both outputs see it. It is
         ' inserted first among its siblings.
+        If IsNothing(trv.SelectedNode) Then Exit Sub
         Dim newChild As New TreeNode("(...)")
         newChild.Name = CType(nodeCounter, String)
         newChild.Tag = "(...)"
@@ -471,6 +472,7 @@ Public Class dlg_filterfac_construct
     ' ================================================================
     Private Sub btn_delete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_delete.Click
         ' get nodes and remove them from parents node list
+        If IsNothing(trv.SelectedNode) Then Exit Sub
         Dim myself As TreeNode = trv.SelectedNode
         Dim myParent As TreeNode = trv.SelectedNode.Parent
         ' Children are copied into an array first because removing them while For Each walks
