@@ -653,7 +653,7 @@ Public Class dlg_filterfac_construct
                 ' NOT
                 parentNode.Text = "NOT"
                 ' check for internal syntax
-                If Not filterStr.Substring(1, 1) = "(" OrElse _
+                If Not Mid(filterStr, 2, 1) = "(" OrElse _
                     Not filterStr.EndsWith(")") Then
                     ask_for_empty_filter("[Inner bracket pair missing]:" & vbCrLf & vbCrLf & "(" & filterStr & ")")
                     Return False

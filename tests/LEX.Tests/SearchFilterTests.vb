@@ -173,6 +173,52 @@ Public Class SearchFilterTests
     End Sub
 
     <Fact>
+    Public Sub Filter_constructor_gives_back_escaped_brackets_and_keeps_its_tree_valid()
+        OnUi(Sub()
+                 Dim w = OpenAdmin()
+                 Dim fac As Global.LEX.dlg_filterfac = Nothing
+                 Try
+                     w.mnu_tools_openfilterfac.PerformClick()
+                     fac = OpenForm(Of Global.LEX.dlg_filterfac)()
+                     Dim keyDown = GetType(Global.LEX.dlg_filterfac_construct).GetMethod("trv_KeyDown", BindingFlags.Instance Or BindingFlags.NonPublic)
+                     ' Insert on a leaf and on a NOT with its child adds nothing, as their Child button is off
+                     fac.txt_filter.Text = "(|(cn=a\(b\))(!(sn=Adams)))"
+                     fac.btn_construct.PerformClick()
+                     Dim con = OpenForm(Of Global.LEX.dlg_filterfac_construct)()
+                     For Each n In con.trv.Nodes(0).Nodes.Cast(Of TreeNode)().ToList()
+                         con.trv.SelectedNode = n
+                         keyDown.Invoke(con, {con.trv, New KeyEventArgs(Keys.Insert)})
+                     Next
+                     con.btn_ok.PerformClick()
+                     Assert.Equal("(|(cn=a\(b\))(!(sn=Adams)))", fac.txt_filter.Text)
+                     Assert.Equal(fac.txt_filter.Text, fac.realtiveFilter)
+                     ' the root deleted while the tree keeps the focus (Alt+D) leaves nothing selected: Insert and Delete do nothing
+                     fac.txt_filter.Text = "(&(sn=Adams))"
+                     fac.btn_construct.PerformClick()
+                     con = OpenForm(Of Global.LEX.dlg_filterfac_construct)()
+                     con.trv.SelectedNode = con.trv.Nodes(0)
+                     con.btn_delete.PerformClick()
+                     keyDown.Invoke(con, {con.trv, New KeyEventArgs(Keys.Insert)})
+                     keyDown.Invoke(con, {con.trv, New KeyEventArgs(Keys.Delete)})
+                     con.btn_ok.PerformClick()
+                     Assert.Equal("(sn=Adams)", fac.txt_filter.Text)
+                     ' a negation with nothing after "!" gets the syntax prompt; No closes the constructor and gives the factory back
+                     fac.txt_filter.Text = "(!)"
+                     Dim seen = WithDialogs(Sub()
+                                                fac.btn_construct.PerformClick()
+                                                Pump(500)
+                                            End Sub, Sub(f) CType(f, Global.LEX.dlg_msgbox).btn_right.PerformClick())
+                     Assert.Single(seen)
+                     Assert.Contains("Filter Syntax Error", seen(0))
+                     Assert.True(fac.Enabled)
+                 Finally
+                     If fac IsNot Nothing AndAlso Not fac.IsDisposed Then fac.Close()
+                     CloseAll()
+                 End Try
+             End Sub)
+    End Sub
+
+    <Fact>
     Public Sub Flag_editors_add_and_remove_the_bits_of_the_AD_flags()
         OnUi(Sub()
                  Dim w = OpenAdmin()
