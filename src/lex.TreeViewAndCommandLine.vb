@@ -706,10 +706,10 @@ Partial Public Class lex
         If Not attShowTrvItem Then
             If lastFormByCtx Then
                 lastForm.TopMost = True
-                lastFormByCtx = False
             End If
             lst.Focus()
             If lastFormByCtx Then lastForm.TopMost = False
+            lastFormByCtx = False
         End If
 
     End Sub

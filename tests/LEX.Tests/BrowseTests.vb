@@ -256,7 +256,10 @@ Public Class BrowseTests
                  Dim w = OpenAdmin()
                  Try
                      SelectNode(w, "people")
+                     ' a list row was the last thing clicked; the tree's context menu closes after Explore
+                     SelectRow(w, PlainRow(w))
                      Raise(w, "ctx_trv_ItemClicked", New ToolStripItemClickedEventArgs(w.ctx_trv_explore))
+                     Raise(w, "ctx_trv_Closing", New ToolStripDropDownClosingEventArgs(ToolStripDropDownCloseReason.ItemClicked))
                      Dim other As Global.LEX.lex = Nothing
                      WaitFor(Function()
                                  other = Application.OpenForms.OfType(Of Global.LEX.lex)().FirstOrDefault(Function(f) f IsNot w)
@@ -264,6 +267,7 @@ Public Class BrowseTests
                              End Function)
                      WaitList(other)
                      Assert.Equal(4, other.lstCache.Count)
+                     Assert.False(other.TopMost)
                  Finally
                      CloseAll()
                  End Try
