@@ -305,8 +305,8 @@ Partial Public Class lex
     End Sub
 
     Private Sub ctx_lst_PreviewKeyDown(sender As Object, e As PreviewKeyDownEventArgs) Handles ctx_lst.PreviewKeyDown
-        ' Any key, not only F1, opens help while the column-header menu is showing.
-        If ctx_lst_more.Visible Then mod_helper.online_help(Me, 101020205)
+        ' F1 opens help while the column-header menu is showing.
+        If e.KeyCode = Keys.F1 AndAlso ctx_lst_more.Visible Then mod_helper.online_help(Me, 101020205)
     End Sub
 
     Private Sub browse_to_subcontainer(ByVal containerName As String)

@@ -471,6 +471,28 @@ Public Class BrowseTests
     End Sub
 
     <Fact>
+    Public Sub Column_header_menu_opens_help_on_F1_and_not_on_other_keys()
+        OnUi(Sub()
+                 Dim w = OpenAdmin()
+                 Try
+                     SelectNode(w, "many")
+                     ' the list's context menu, right-clicked on the column headers
+                     Dim header As New Drawing.Point(10, w.lstColumnHeight \ 2)
+                     Cursor.Position = w.lst.PointToScreen(header)
+                     w.ctx_lst.Show(w.lst, header)
+                     Assert.True(w.ctx_lst_more.Visible)
+                     ' an arrow key moves in the menu; F1 asks for help (whose file is not installed here)
+                     Assert.Empty(WithDialogs(Sub() Raise(w, "ctx_lst_PreviewKeyDown", New PreviewKeyDownEventArgs(Keys.Down)), AddressOf CloseDialog))
+                     Dim seen = WithDialogs(Sub() Raise(w, "ctx_lst_PreviewKeyDown", New PreviewKeyDownEventArgs(Keys.F1)), AddressOf CloseDialog)
+                     Assert.Single(seen)
+                     Assert.Contains("help", seen(0))
+                 Finally
+                     CloseAll()
+                 End Try
+             End Sub)
+    End Sub
+
+    <Fact>
     Public Sub More_columns_adds_a_chosen_schema_attribute()
         OnUi(Sub()
                  Dim w = OpenAdmin()
