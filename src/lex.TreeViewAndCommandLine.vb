@@ -531,14 +531,16 @@ Partial Public Class lex
                 cmb_adr.Tag = newDN
                 cmb_adr.Text = CStr(IIf(outNovDNs, get_novdn(newDN), newDN))
             Else
-                'reload parent
+                'reload parent (the root has none)
                 lbl_status1.Text = "Adjusting tree..."
-                reload_node(Me, e.Node.Parent, False, False, False)
-                For Each reloadNode In e.Node.Parent.Nodes
-                    If reloadNode.Text = e.Label OrElse reloadNode.Text = oldLabelText Then
-                        reload_subtree(Me, reloadNode, False, False)
-                    End If
-                Next
+                If Not IsNothing(e.Node.Parent) Then
+                    reload_node(Me, e.Node.Parent, False, False, False)
+                    For Each reloadNode In e.Node.Parent.Nodes
+                        If reloadNode.Text = e.Label OrElse reloadNode.Text = oldLabelText Then
+                            reload_subtree(Me, reloadNode, False, False)
+                        End If
+                    Next
+                End If
                 show_new_lst()
                 e.CancelEdit = True
             End If

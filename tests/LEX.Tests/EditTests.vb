@@ -578,6 +578,31 @@ Public Class EditTests
     End Sub
 
     <Fact>
+    Public Sub Root_node_whose_rename_the_server_refuses_keeps_its_name()
+        OnUi(Sub()
+                 Dim w = Open()
+                 Try
+                     Dim root As TreeNode = w.trv.Nodes(0)
+                     Dim name As String = root.Text
+                     w.trv.Focus()
+                     w.trv.SelectedNode = root
+                     ' F2 in the tree, a new name, Enter: the server does not rename its base entry
+                     w.GetType().GetMethod("trv_Key", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(w, {w.trv, New KeyEventArgs(Keys.F2)})
+                     Dim seen = WithDialogs(Sub()
+                                                w.trv.Controls.OfType(Of TextBox)().First(Function(b) b.Visible).Text = "lexx"
+                                                root.EndEdit(False)
+                                            End Sub, AddressOf Ok)
+                     Assert.Single(seen)
+                     Assert.Contains("Could not rename", seen(0))
+                     Assert.Equal(name, root.Text)
+                     Assert.Equal(Base, CStr(root.Tag))
+                 Finally
+                     CloseAll()
+                 End Try
+             End Sub)
+    End Sub
+
+    <Fact>
     Public Sub In_read_only_mode_the_editor_only_shows_the_value()
         Dim dn = Person("edit-ro", "mail: ro@lex.test")
         OnUi(Sub()
