@@ -136,12 +136,15 @@ Public Class dlg_rename
                 parentLex.cmb_adr.Tag = renamerslt
             ElseIf inTrv Then
                 ' On failure, siblings whose text matches either the old or the new name are
-                ' reloaded. The tree then shows whichever name the server actually holds.
-                For Each nd In parentLex.trv.SelectedNode.Parent.Nodes
-                    If nd.Text = get_rdn_pure(renamerslt) OrElse nd.Text = parentLex.trv.SelectedNode.Text Then
-                        reload_subtree(parentLex, nd, False, False)
-                    End If
-                Next
+                ' reloaded. The tree then shows whichever name the server actually holds. The root
+                ' has no siblings and keeps its name.
+                If Not IsNothing(parentLex.trv.SelectedNode.Parent) Then
+                    For Each nd In parentLex.trv.SelectedNode.Parent.Nodes
+                        If nd.Text = get_rdn_pure(renamerslt) OrElse nd.Text = parentLex.trv.SelectedNode.Text Then
+                            reload_subtree(parentLex, nd, False, False)
+                        End If
+                    Next
+                End If
                 parentLex.show_new_lst()
             Else
                 If parentLex.containerClasses.Contains(parentLex.lst.Items(parentLex.lst.SelectedIndices(0)).ToolTipText) AndAlso Not IsNothing(parentLex.trv.SelectedNode) Then

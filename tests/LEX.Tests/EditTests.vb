@@ -596,6 +596,15 @@ Public Class EditTests
                      Assert.Contains("Could not rename", seen(0))
                      Assert.Equal(name, root.Text)
                      Assert.Equal(Base, CStr(root.Tag))
+
+                     ' the same through the tree menu's Rename dialog
+                     w.GetType().GetMethod("ctx_trv_ItemClicked", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(w, {w.ctx_trv, New ToolStripItemClickedEventArgs(w.ctx_trv_rename)})
+                     Dim ren = Application.OpenForms.OfType(Of Global.LEX.dlg_rename)().Single()
+                     ren.txt_newname.Text = "dc=lexx"
+                     seen = WithDialogs(Sub() ren.btn_ok.PerformClick(), AddressOf Ok)
+                     Assert.Single(seen)
+                     Assert.True(ren.IsDisposed)
+                     Assert.Equal(name, root.Text)
                  Finally
                      CloseAll()
                  End Try
