@@ -744,7 +744,7 @@ Public Class dlg_filterfac_construct
                     filterMatchObj = filterRegexNumerical.Match("(" & filterStr & ")")
                     If filterMatchObj.Success Then
                         ' The escaped brackets, hidden from the bracket search in Load, are turned back.
-                        parentNode.Text = "(" + Replace(Replace(filterStr, "~~`~~", "\("), "~~´~~", "\)") + ")"
+                        parentNode.Text = "(" + Replace(Replace(filterStr, lexc.C_facDummy1, "\("), lexc.C_facDummy2, "\)") + ")"
                         Return True
                     Else
                         ask_for_empty_filter("[Invalid syntax]:" & vbCrLf & vbCrLf & "(" & filterStr & ")")
